@@ -1,23 +1,6 @@
 Imports vm
-Namespace Global.ixranex
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
-    ''' <summary>
-    ''' Set to the same name that is passed to the hand constructor in each activity.
-    ''' </summary>
-    Public Hand_Filename As String 'GLOBAL
-    Public currentActivity As String
-#Region " Windows Form Designer generated code "
-
-
-    Friend WithEvents Timer_Hand As System.Windows.Forms.Timer
-    Friend WithEvents LabelActivity As System.Windows.Forms.Label
-    Friend WithEvents FrameActivity As System.Windows.Forms.GroupBox
-    Friend WithEvents picHand As System.Windows.Forms.PictureBox
-    Friend WithEvents picBack1 As System.Windows.Forms.PictureBox
-    Friend WithEvents picBack2 As System.Windows.Forms.PictureBox
-
-#End Region
 
     Sub Lollypop_2()
         Dim scanPosition As Integer, peg As Integer, count As Integer
@@ -1088,4 +1071,3 @@ Partial Public Class Form1
     End Sub
 
 End Class
-End Namespace

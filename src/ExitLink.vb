@@ -1,0 +1,14 @@
+''' <summary>
+''' The exit link shown while activities run; a double click on it ends the run like Esc.
+''' </summary>
+Module ExitLink
+    Public Sub ShowExitLink()
+        Form1.LabelExitLink.Text = "Double click here to exit"
+        Form1.LabelExitLink.BringToFront()
+        Form1.LabelExitLink.Visible = True
+    End Sub
+
+    Public Sub HideExitLink()
+        Form1.LabelExitLink.Visible = False
+    End Sub
+End Module

@@ -1,0 +1,55 @@
+Imports System.Reflection
+
+''' <summary>
+''' Drives the program's own Form1 default instance on the test's thread: raises its events,
+''' presses keys through its key handlers and answers its message boxes.
+''' </summary>
+Module Driver
+    Public Answers As New Queue(Of String)
+    Public Dialogs As New List(Of String)
+    Private WithEvents answerTimer As Timer
+
+    Function Form() As vm.Form1
+        Dim f As vm.Form1 = vm.My.MyProject.Forms.Form1
+        If Not f.Visible Then f.Show() : Application.DoEvents()
+        If answerTimer Is Nothing Then answerTimer = New Timer With {.Interval = 50} : answerTimer.Start()
+        Return f
+    End Function
+
+    ''' <summary>Calls a control's protected On... method, as a user's action would.</summary>
+    Sub Fire(ByVal c As Control, ByVal method As String, Optional ByVal e As EventArgs = Nothing)
+        Dim m = c.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {If(e, EventArgs.Empty).GetType()}, Nothing)
+        If m Is Nothing Then m = GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic)
+        m.Invoke(c, {If(e, EventArgs.Empty)})
+    End Sub
+
+    Sub Click(ByVal c As Control)
+        Fire(c, "OnClick")
+    End Sub
+
+    Sub Press(ByVal key As Keys)
+        Dim f = Form()
+        Fire(f, "OnKeyDown", New KeyEventArgs(key))
+        Fire(f, "OnKeyUp", New KeyEventArgs(key))
+    End Sub
+
+    ''' <summary>Runs the action on every tick of a Forms timer made on this thread.</summary>
+    Function Every(ByVal ms As Integer, ByVal action As Action) As Timer
+        Dim t As New Timer With {.Interval = ms}
+        AddHandler t.Tick, Sub() action()
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>Answers each open message box with the next queued button text.</summary>
+    Private Sub answerTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles answerTimer.Tick
+        For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If TypeOf box Is vm.Form1 OrElse Not box.Modal Then Continue For
+            Dim answer = If(Answers.Count > 0, Answers.Dequeue(), "OK")
+            Dialogs.Add(box.Text)
+            For Each b In box.Controls.OfType(Of Button)()
+                If b.Text = answer Then b.PerformClick()
+            Next
+        Next
+    End Sub
+End Module
