@@ -41,6 +41,33 @@ Module Driver
         Return t
     End Function
 
+    ''' <summary>
+    ''' Runs activity number index from the login's Start Activities under step scanning as a
+    ''' student with id 9001, pressing Enter and Space in turn whenever the activity waits for
+    ''' a step, so that every stop is selected cycle after cycle; Esc after limitSeconds. Returns
+    ''' the csv line that write_stats added.
+    ''' </summary>
+    Function Play(ByVal index As Integer, Optional ByVal limitSeconds As Integer = 120) As String
+        Dim f = Form()
+        Click(f.PicStart)
+        Settings.setStudentId = 9001 : Settings.setStudentName = "Tester"
+        Settings.setScanType = Settings.STEP_SCAN : Settings.setKillCycles = 1
+        Dim csv = vm.globvars.appPath & "stats_9001_student.csv"
+        File.Delete(csv) : File.Delete(Path.ChangeExtension(csv, "txt"))
+        f.CheckActivity.SetItemChecked(index, True)
+        Dim started = Now, enterNext = True
+        Dim t = Every(40, Sub()
+                              If Now.Subtract(started).TotalSeconds > limitSeconds Then Press(Keys.Escape)
+                              If Not New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "wait_for_step") Then Exit Sub
+                              Press(If(enterNext, Keys.Enter, Keys.Space))
+                              enterNext = Not enterNext
+                          End Sub)
+        Answers.Enqueue("OK")
+        Click(f.ButtonStartActivities)
+        t.Stop()
+        Return File.ReadAllLines(csv).Last()
+    End Function
+
     ''' <summary>Answers each open message box with the next queued button text.</summary>
     Private Sub answerTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles answerTimer.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
