@@ -33,17 +33,9 @@ Partial Public Class Form1
         Dim search_option As String
         Dim found_available_number As Integer
 
-        ' These defaults and the name go into Settings before the checks below, so they stay there
-        ' even when the add is refused.
-        Settings.setScanType = 2
-        Settings.setScanSeconds = 3
-        Settings.setKillCycles = 32000
-        changeKillCycle = 32000
-
         'we must assume that teacher deleted students, basically guess at an unused ID number
         'search the option names and find an open student ID
         TextAddStudent.Text = LTrim(RTrim(TextAddStudent.Text))
-        Settings.setStudentName = TextAddStudent.Text
 
         If Len(TextAddStudent.Text) = 0 Then
             MsgBox("Please enter a student name", MsgBoxStyle.OkOnly, "Virtual Motor Skills")
@@ -56,6 +48,14 @@ Partial Public Class Form1
             MsgBox("Student already exists", MsgBoxStyle.OkOnly, "Virtual Motor Skills")
             Exit Sub
         End If
+
+        ' The defaults and the name go into Settings only once the add is accepted, so a refused
+        ' add leaves the selected student's settings for the Save buttons.
+        Settings.setScanType = 2
+        Settings.setScanSeconds = 3
+        Settings.setKillCycles = 32000
+        changeKillCycle = 32000
+        Settings.setStudentName = TextAddStudent.Text
 
         ' Student IDs start at 1111, and the search takes the first number with no options file.
         ' If 1111 and 1113 exist it picks 1112, so an ID freed by a delete is used again.
@@ -613,6 +613,7 @@ yy2:
         If answer = MsgBoxResult.Cancel Then Exit Sub
 
         FrameLogon.Visible = False
+        Me.Focus()
 
         ' Activities run in list order, because only one of the If blocks below can match a given
         ' i; the order of the blocks does not matter.

@@ -7,6 +7,8 @@ Imports System.Reflection
 Module Driver
     Public Answers As New Queue(Of String)
     Public Dialogs As New List(Of String)
+    ''' <summary>The message text of each box in Dialogs (Mono's message box keeps it in msgbox_text).</summary>
+    Public Messages As New List(Of String)
     Private WithEvents answerTimer As Timer
 
     Function Form() As vm.Form1
@@ -74,6 +76,7 @@ Module Driver
             If TypeOf box Is vm.Form1 OrElse Not box.Modal Then Continue For
             Dim answer = If(Answers.Count > 0, Answers.Dequeue(), "OK")
             Dialogs.Add(box.Text)
+            Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(box)))
             For Each b In box.Controls.OfType(Of Button)()
                 If b.Text = answer Then b.PerformClick()
             Next
