@@ -613,6 +613,8 @@ yy2:
         If answer = MsgBoxResult.Cancel Then Exit Sub
 
         FrameLogon.Visible = False
+        ' The form takes the focus from the hidden Start Activities button, so that Space and Enter
+        ' in an activity do not click it again (Mono leaves the focus on a hidden button).
         Me.Focus()
 
         ' Activities run in list order, because only one of the If blocks below can match a given

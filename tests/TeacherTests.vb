@@ -274,4 +274,31 @@ Public Class TeacherTests
         Assert.False(File.Exists(StatsFile(1111, "csv")))
         Assert.False(File.Exists(StatsFile(1111, "txt")))
     End Sub
+
+    ''' <summary>
+    ''' The User Guide picture runs the first "explorer" on PATH with the guide beside the program:
+    ''' here a test-made one that writes down what it was handed.
+    ''' </summary>
+    <Fact>
+    Sub UserGuidePictureOpensTheGuideWithExplorer()
+        Dim folder = Path.Combine(Path.GetTempPath(), "vm-explorer-" & Process.GetCurrentProcess().Id)
+        Dim handed = Path.Combine(folder, "handed")
+        Dim searchPath = Environment.GetEnvironmentVariable("PATH")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "explorer"), "#!/bin/sh" & vbLf & "echo ""$@"" > " & handed & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(folder, "explorer")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", folder & Path.PathSeparator & searchPath)
+        Try
+            Click(Form().PicUserGuide)
+            Dim started = Now
+            Do Until File.Exists(handed) AndAlso File.ReadAllText(handed).EndsWith(vbLf) OrElse Now.Subtract(started).TotalSeconds > 10
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Equal(globvars.appPath & "aobj_user_guide.htm", File.ReadAllText(handed).TrimEnd())
+            Assert.Contains("<h2>Start: Student Login</h2>", File.ReadAllText(globvars.appPath & "aobj_user_guide.htm"))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", searchPath)
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
 End Class

@@ -6,7 +6,7 @@
 ''' </summary>
 Module Explorer
     Function Main(ByVal args() As String) As Integer
-        ' Shell passes the rest of the command line unquoted, so a path with spaces comes in parts.
+        ' The document comes as one argument or, when its path has spaces, in parts.
         Dim document As String = String.Join(" ", args)
         If Not IO.File.Exists(document) Then
             Console.Error.WriteLine("explorer: cannot find " & document)
