@@ -613,6 +613,7 @@ yy2:
         If answer = MsgBoxResult.Cancel Then Exit Sub
 
         FrameLogon.Visible = False
+        Me.Focus() ' Mono leaves the focus on the hidden Start Activities button, and Space would click it again
 
         ' Activities run in list order, because only one of the If blocks below can match a given
         ' i; the order of the blocks does not matter.

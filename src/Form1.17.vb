@@ -57,6 +57,7 @@ Partial Public Class Form1
         Dim boxes() As PictureBox = {Graphic1, Graphic2, Graphic3, Graphic4, Graphic5, Graphic6, Graphic7, Graphic8, Graphic9}
         g.pb = boxes(n - 1)
         g.pb.Image = Image.FromFile(file)
+        g.pb.Size = g.pb.Image.Size ' Mono sizes a hidden AutoSize box only when it is shown; placement reads the size first
         g.XoffSet = xOffset
         g.YoffSet = yOffset
     End Sub
