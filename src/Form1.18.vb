@@ -209,11 +209,11 @@ DONEWITHSTEP:
             switchStrings(pegBoardFiles(x), pegBoardFiles(y))
         Next x
 
-        picBack1.Left = 10 : picBack1.Top = 600
+        picBack1.Left = 20 : picBack1.Top = 600
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "table_for_pegs.jpg")
         picBack1.Visible = True
 
-        ' The blocks lie on the table 115 px apart: 35, 150, 265, 380, 495. The hand grips a block
+        ' The blocks lie on the table 115 px apart: 45, 160, 275, 390, 505. The hand grips a block
         ' 10 px below its top.
         For x = 1 To 5
             set_file(appPath & pegBoardFiles(x), x, BLOCKS(x), 0, 10)
