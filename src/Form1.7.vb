@@ -86,6 +86,7 @@ Partial Public Class Form1
         ' The box bottom sits on y = 665, and the lid picture goes directly above it.
         set_location(500, 665 - PEGBOARDGFX(1).pb.Height, PEGBOARDGFX(1).pb)
         picBack2.Image = System.Drawing.Image.FromFile(appPath & "wafer_box_top.jpg")
+        picBack2.Size = picBack2.Image.Size 'Mono sizes an AutoSize box only while it is visible
         picBack2.Left = PEGBOARDGFX(1).pb.Left : picBack2.Top = PEGBOARDGFX(1).pb.Top - picBack2.Height
         picBack2.Visible = True
 
@@ -394,6 +395,7 @@ DONEWITHSTEP:
         set_file(appPath & pegBoardBoxFiles(1), 5, PEGBOARDGFX(1), 205, 60)
         set_location(430, 665 - PEGBOARDGFX(1).pb.Height, PEGBOARDGFX(1).pb)
         picBack2.Image = System.Drawing.Image.FromFile(appPath & "pencil_holder.jpg")
+        picBack2.Size = picBack2.Image.Size 'Mono sizes an AutoSize box only while it is visible
         picBack2.Left = 680 : picBack2.Top = 665 - picBack2.Height
         picBack2.Visible = True
 
