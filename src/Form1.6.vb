@@ -1087,7 +1087,6 @@ Partial Public Class Form1
 
                                     'this adds the queue portion like the other classes.
                                     pegboardInfo(1).hasPeg = counter_pic
-                                    peggie = 0
 
                                 End If
 

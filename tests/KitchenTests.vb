@@ -2,8 +2,7 @@ Imports vm
 
 ''' <summary>
 ''' Plays the kitchen and household activities from the login's Start Activities to their reward
-''' screens; Play selects every stop in turn, so the press and error counts are known in advance
-''' except for the shuffled shoes.
+''' screens; Play selects every stop in turn, so the press and error counts are known in advance.
 ''' </summary>
 Public Class KitchenTests
     <Fact>
@@ -13,9 +12,9 @@ Public Class KitchenTests
 
     <Fact>
     Sub Shoes()
+        ' The first shoe fits the first box (6 presses, 2 wrong) or the second (5 presses, 1 wrong).
         Dim line = Play(17)
-        Assert.Contains("Finished the activity", line)
-        Assert.EndsWith("," & Str(Settings.activityNumPresses) & "," & Str(Settings.activityNumWrong), line)
+        Assert.True(line.EndsWith(",Finished the activity, 6, 2") Or line.EndsWith(",Finished the activity, 5, 1"), line)
     End Sub
 
     <Fact>
