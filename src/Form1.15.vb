@@ -613,6 +613,8 @@ yy2:
         If answer = MsgBoxResult.Cancel Then Exit Sub
 
         FrameLogon.Visible = False
+        ' Mono leaves the keys with the hidden Start Activities button, where Space clicks it again.
+        Me.Focus()
 
         ' Activities run in list order, because only one of the If blocks below can match a given
         ' i; the order of the blocks does not matter.

@@ -57,6 +57,8 @@ Partial Public Class Form1
         Dim boxes() As PictureBox = {Graphic1, Graphic2, Graphic3, Graphic4, Graphic5, Graphic6, Graphic7, Graphic8, Graphic9}
         g.pb = boxes(n - 1)
         g.pb.Image = Image.FromFile(file)
+        ' Mono sizes a hidden AutoSize box only when it is shown; Windows sizes it here.
+        g.pb.Size = g.pb.Image.Size
         g.XoffSet = xOffset
         g.YoffSet = yOffset
     End Sub
