@@ -595,6 +595,8 @@ Partial Public Class Form1
         rew_num = LTrim(RTrim(Str(Reward_JPG_Number)))
         PicReward.BringToFront()
         PicReward.Image = Image.FromFile(appPath & "reward_thumbs_up_" & rew_num & ".jpg")
+        ' Mono sizes an AutoSize box only while it is visible; the centring below reads the size.
+        PicReward.Size = PicReward.Image.Size
         ' This centers the picture against the frame's size; for example, a 600-wide frame and a
         ' 200-wide picture give Left = 200.
         PicReward.Left = (FrameActivity.Width - PicReward.Width) / 2

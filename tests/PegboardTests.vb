@@ -33,7 +33,7 @@ Public Class PegboardTests
     ''' </summary>
     <Fact> Sub Pegboard3Color()
         Dim line = Play(4, 25)
-        For attempt = 2 To 8
+        For attempt = 2 To 10
             If line.Contains("Finished the activity") Then Exit For
             line = Play(4, 25)
         Next

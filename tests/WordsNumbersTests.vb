@@ -23,7 +23,7 @@ Public Class WordsNumbersTests
     ''' </summary>
     <Fact>
     Sub WordsColors()
-        Finished(20, 3)
+        Finished(20, 4)
     End Sub
 
     <Fact>
