@@ -3,7 +3,7 @@
 ''' </summary>
 Module ExitLink
     Public Sub ShowExitLink()
-        Form1.LabelExitLink.Text = "Double click here to exit"
+        Form1.LabelExitLink.Text = "Exit"
         Form1.LabelExitLink.BringToFront()
         Form1.LabelExitLink.Visible = True
     End Sub
