@@ -14,6 +14,8 @@ Public Class MenuTests
         Assert.Equal(27, f.CheckActivity.Items.Count)
         Click(f.Button4)
         Assert.True(f.PanelLogo.Visible)
+        Click(f.PictureBox1)
+        Assert.True(f.IsDisposed)
     End Sub
 
     <Theory>
