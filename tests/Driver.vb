@@ -43,26 +43,42 @@ Module Driver
         Return t
     End Function
 
+    ''' <summary>The name of the activity Sub that waits in wait_for_step now, or Nothing.</summary>
+    Function Waiting() As String
+        Dim frames = New StackTrace().GetFrames()
+        Dim i = Array.FindIndex(frames, Function(fr) fr.GetMethod().Name = "wait_for_step")
+        Return If(i < 0, Nothing, frames(i + 1).GetMethod().Name)
+    End Function
+
     ''' <summary>
-    ''' Runs activity number index from the login's Start Activities under step scanning as a
-    ''' student with id 9001, pressing Enter and Space in turn whenever the activity waits for
-    ''' a step, so that every stop is selected cycle after cycle; Esc after limitSeconds. Returns
-    ''' the csv line that write_stats added.
+    ''' Runs activity number index from the login's Start Activities as a student with id 9001;
+    ''' Esc after limitSeconds. Under step scanning (the default) it presses Enter and Space in
+    ''' turn whenever the activity waits for a step, so that every stop is selected cycle after
+    ''' cycle. Given timedSeconds, it scans timed at that interval and presses Enter at each wait
+    ''' once the hand has stepped by itself to a new stop. Returns the csv line write_stats added.
     ''' </summary>
-    Function Play(ByVal index As Integer, Optional ByVal limitSeconds As Integer = 120) As String
+    Function Play(ByVal index As Integer, Optional ByVal limitSeconds As Integer = 120, Optional ByVal timedSeconds As Double = 0) As String
         Dim f = Form()
         Click(f.PicStart)
         Settings.setStudentId = 9001 : Settings.setStudentName = "Tester"
-        Settings.setScanType = Settings.STEP_SCAN : Settings.setKillCycles = 1
+        Settings.setScanType = If(timedSeconds > 0, Settings.TIME_SCAN, Settings.STEP_SCAN)
+        If timedSeconds > 0 Then Settings.setScanSeconds = timedSeconds
+        Settings.setKillCycles = 1
         Dim csv = vm.globvars.appPath & "stats_9001_student.csv"
         File.Delete(csv) : File.Delete(Path.ChangeExtension(csv, "txt"))
         f.CheckActivity.SetItemChecked(index, True)
-        Dim started = Now, enterNext = True
+        Dim started = Now, enterNext = True, lastLeft = -1
         Dim t = Every(40, Sub()
                               If Now.Subtract(started).TotalSeconds > limitSeconds Then Press(Keys.Escape)
-                              If Not New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "wait_for_step") Then Exit Sub
-                              Press(If(enterNext, Keys.Enter, Keys.Space))
-                              enterNext = Not enterNext
+                              If Waiting() Is Nothing Then Exit Sub
+                              If timedSeconds > 0 Then
+                                  If f.picHand.Left = lastLeft Then Exit Sub
+                                  lastLeft = f.picHand.Left
+                                  Press(Keys.Enter)
+                              Else
+                                  Press(If(enterNext, Keys.Enter, Keys.Space))
+                                  enterNext = Not enterNext
+                              End If
                           End Sub)
         Answers.Enqueue("OK")
         Click(f.ButtonStartActivities)

@@ -60,10 +60,9 @@ Public Class TeacherTests
         Dim waited As New List(Of String)
         Dim n = 0
         Dim t = Every(40, Sub()
-                              Dim frames = New StackTrace().GetFrames()
-                              Dim i = Array.FindIndex(frames, Function(fr) fr.GetMethod().Name = "wait_for_step")
-                              If i < 0 Then Exit Sub
-                              waited.Add(frames(i + 1).GetMethod().Name)
+                              Dim activity = Waiting()
+                              If activity Is Nothing Then Exit Sub
+                              waited.Add(activity)
                               Dim key = If(n < presses.Length, presses(n), Keys.Escape)
                               n += 1
                               If key = Keys.None Then Fire(f.LabelExitLink, "OnDoubleClick") Else Press(key)
