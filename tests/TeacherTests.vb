@@ -187,12 +187,8 @@ Public Class TeacherTests
         Assert.Equal(" 200", File.ReadAllLines(OptionsFile(1190))(2))
     End Sub
 
-    ''' <summary>
-    ''' With a stats file the buttons hand it to Process.Start; under Mono that throws
-    ''' Win32Exception "Access denied" (see BUILD-NOTES), so here it only must not say "No data".
-    ''' </summary>
     <Fact>
-    Sub ViewStudentDataTellsWhenThereIsNoData()
+    Sub ViewStudentDataOpensTheStatsFilesOrTellsThereIsNoData()
         MakeStudent("Ann", 1190, Settings.STEP_SCAN, 3, 32000)
         Dim f = Options("Ann")
         f.TabControl1.SelectedTab = f.TabPage4
@@ -201,12 +197,8 @@ Public Class TeacherTests
         Assert.Equal({"No data collected for student Ann", "No data collected for student Ann"}, Messages.ToArray())
         Settings.activityNumPresses = 1
         Settings.write_stats()
-        For Each view In {f.Button6, f.Button7}
-            Try
-                Click(view)
-            Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
-            End Try
-        Next
+        Assert.Equal(StatsFile(1190, "csv"), Explored(Sub() Click(f.Button6)))
+        Assert.Equal(StatsFile(1190, "txt"), Explored(Sub() Click(f.Button7)))
         Assert.Equal(2, Messages.Count)
     End Sub
 
@@ -275,29 +267,34 @@ Public Class TeacherTests
     End Sub
 
     ''' <summary>
-    ''' The User Guide picture runs the first "explorer" on PATH with the guide beside the program:
-    ''' here a test-made one that writes down what it was handed.
+    ''' Runs the action with a test-made "explorer" first on PATH that writes down what it was
+    ''' handed, and returns that.
     ''' </summary>
-    <Fact>
-    Sub UserGuidePictureOpensTheGuideWithExplorer()
-        Dim folder = Path.Combine(Path.GetTempPath(), "vm-explorer-" & Process.GetCurrentProcess().Id)
+    Private Shared Function Explored(ByVal action As Action) As String
+        Dim folder = Path.Combine(Path.GetTempPath(), "vm-explorer-" & Path.GetRandomFileName())
         Dim handed = Path.Combine(folder, "handed")
         Dim searchPath = Environment.GetEnvironmentVariable("PATH")
         Directory.CreateDirectory(folder)
         File.WriteAllText(Path.Combine(folder, "explorer"), "#!/bin/sh" & vbLf & "echo ""$@"" > " & handed & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(folder, "explorer")).WaitForExit()
+        Shell("chmod +x " & Path.Combine(folder, "explorer"), AppWinStyle.Hide, True)
         Environment.SetEnvironmentVariable("PATH", folder & Path.PathSeparator & searchPath)
         Try
-            Click(Form().PicUserGuide)
+            action()
             Dim started = Now
             Do Until File.Exists(handed) AndAlso File.ReadAllText(handed).EndsWith(vbLf) OrElse Now.Subtract(started).TotalSeconds > 10
                 Threading.Thread.Sleep(50)
             Loop
-            Assert.Equal(globvars.appPath & "aobj_user_guide.htm", File.ReadAllText(handed).TrimEnd())
-            Assert.Contains("<h2>Start: Student Login</h2>", File.ReadAllText(globvars.appPath & "aobj_user_guide.htm"))
+            Return If(File.Exists(handed), File.ReadAllText(handed).TrimEnd(), Nothing)
         Finally
             Environment.SetEnvironmentVariable("PATH", searchPath)
             Directory.Delete(folder, True)
         End Try
+    End Function
+
+    ''' <summary>The User Guide picture runs the first "explorer" on PATH with the guide beside the program.</summary>
+    <Fact>
+    Sub UserGuidePictureOpensTheGuideWithExplorer()
+        Assert.Equal(globvars.appPath & "aobj_user_guide.htm", Explored(Sub() Click(Form().PicUserGuide)))
+        Assert.Contains("<h2>Start: Student Login</h2>", File.ReadAllText(globvars.appPath & "aobj_user_guide.htm"))
     End Sub
 End Class
