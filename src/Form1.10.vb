@@ -546,6 +546,7 @@ Partial Public Class Form1
 
                             picBack1.Left = 1
                             picBack1.Top = 550
+                            If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                             picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                             picBack1.Visible = True
 
@@ -563,6 +564,7 @@ Partial Public Class Form1
                             pfb.Stop()                                       'kill conveyor belt noise
                             picBack1.Left = 1                               'stop conveyor belt when band gets to hand
                             picBack1.Top = 550
+                            If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                             picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                             picBack1.Visible = True
 

@@ -500,6 +500,7 @@ Partial Public Class Form1
 
                                 picBack1.Left = 1
                                 picBack1.Top = 550
+                                If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                                 picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                                 picBack1.Visible = True
                                 '*************************************************************************
@@ -520,6 +521,7 @@ Partial Public Class Form1
                                 '*************************************************************************
                                 picBack1.Left = 1
                                 picBack1.Top = 550
+                                If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                                 picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                                 picBack1.Visible = True
                                 '*************************************************************************

@@ -142,6 +142,7 @@ Partial Public Class Form1
 
         picBack1.Left = 1
         picBack1.Top = 550
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = Image.FromFile(globvars.appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
@@ -201,6 +202,7 @@ Partial Public Class Form1
         count = count + 1
         picBack1.Left = 1
         picBack1.Top = 550
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = Image.FromFile(globvars.appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
@@ -223,6 +225,7 @@ Partial Public Class Form1
 
         picBack1.Left = 1
         picBack1.Top = 550
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = Image.FromFile(globvars.appPath & "conveyer_rollers_inactive.jpg")
         picBack1.Visible = True
 
@@ -463,6 +466,7 @@ Partial Public Class Form1
                         If count < 7 Then
                             picBack1.Left = 1
                             picBack1.Top = 550
+                            If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                             picBack1.Image = Image.FromFile(globvars.appPath & "conveyer_rollers_active.jpg")
                             picBack1.Visible = True
 
@@ -479,6 +483,7 @@ Partial Public Class Form1
 
                             picBack1.Left = 1
                             picBack1.Top = 550
+                            If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                             picBack1.Image = Image.FromFile(globvars.appPath & "conveyer_rollers_inactive.jpg")
                             picBack1.Visible = True
                             ' The belt slot at stop 1 now holds object number count. grab_peg

@@ -376,6 +376,7 @@ Partial Public Class Form1
                     If speed < 6 Then
                         picBack1.Left = 1
                         picBack1.Top = 600
+                        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                         picBack1.Visible = True
                         bbb.SoundLocation = appPath & "aobj_conveyer.wav" : bbb.Load() : bbb.PlayLooping()
@@ -387,6 +388,7 @@ Partial Public Class Form1
                         bbb.Stop()
                         picBack1.Left = 1
                         picBack1.Top = 600
+                        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                         picBack1.Visible = True
                         ' This marks the new item as waiting at stop 1 and empties the hand. When
@@ -674,6 +676,7 @@ Partial Public Class Form1
                             ' Str puts a leading space before a positive number, hence the
                             ' trimming. Size_Red 2 and frame 5 give "rings_2_5.jpg". Frames 1 to 8
                             ' play on pickup.
+                            If g(Dest).pb.Image IsNot Nothing Then g(Dest).pb.Image.Dispose()
                             g(Dest).pb.Image = Image.FromFile(appPath & "rings_" & LTrim(RTrim(Str(Size_Red))) & "_" & _
                                      LTrim(RTrim(Str(i))) & ".jpg")
 
@@ -729,6 +732,7 @@ Partial Public Class Form1
 
                             Timer_Hand.Start()
 
+                            If g(Dest).pb.Image IsNot Nothing Then g(Dest).pb.Image.Dispose()
                             g(Dest).pb.Image = Image.FromFile(appPath & "rings_" & LTrim(RTrim(Str(Size_Red))) & "_" & _
                                      LTrim(RTrim(Str(i))) & ".jpg")
 

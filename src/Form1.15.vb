@@ -883,6 +883,7 @@ yy2:
         For index As Integer = 1 To parm_close_amount
 
             Dim fn As String = globvars.appPath + Hand_Filename & "_" & LTrim(RTrim(CStr(index))) & ".jpg"
+            If picHand.Image IsNot Nothing Then picHand.Image.Dispose()
             picHand.Image = System.Drawing.Image.FromFile(fn)
 
             'wait for next frame time to show next frame
@@ -911,6 +912,7 @@ yy2:
         For index As Integer = parm_close_amount To 1 Step -1
 
             Dim fn As String = globvars.appPath + Hand_Filename & "_" & LTrim(RTrim(CStr(index))) & ".jpg"
+            If picHand.Image IsNot Nothing Then picHand.Image.Dispose()
             picHand.Image = System.Drawing.Image.FromFile(fn)
 
             'wait for next frame time to show next frame

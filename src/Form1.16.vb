@@ -217,8 +217,9 @@ Partial Public Class Form1
     Private Sub PicUserGuide_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PicUserGuide.Click
 
         ' appPath is joined directly to the file name, so it must end with a directory separator.
-        ' Shell returns at once and the guide opens in its own process.
-        VB.Shell("explorer " & appPath & "aobj_user_guide.htm", AppWinStyle.NormalFocus)
+        ' The quotes keep a path with spaces as one argument. Shell returns at once and the guide
+        ' opens in its own process.
+        VB.Shell("explorer """ & appPath & "aobj_user_guide.htm""", AppWinStyle.NormalFocus)
     End Sub
 
     '------------------------------------------------------------------------------

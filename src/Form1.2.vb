@@ -263,6 +263,7 @@ Partial Public Class Form1
             ' The table top is level with the bottom of the boxes. A box dropped on a table
             ' slot is lowered until its bottom reaches this line.
             picBack1.Top = pegFileNames(1).pb.Top + pegFileNames(1).pb.Height
+            If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
             picBack1.Image = Image.FromFile(appPath & "table_for_pegs.jpg")
             picBack1.Visible = True
 

@@ -525,6 +525,7 @@ Partial Public Class Form1
                         Timer_Hand.Start()
                         ' Str gives a leading space for positive numbers, so the trims are needed:
                         ' val 3 gives " 3", then "3", then "cup_3.jpg".
+                        If gCup(scanCounter).pb.Image IsNot Nothing Then gCup(scanCounter).pb.Image.Dispose()
                         gCup(scanCounter).pb.Image = Image.FromFile(appPath & "cup_" & LTrim(RTrim(Str(val))) & ".jpg")
                         gCup(scanCounter).pb.Refresh()
                         Do While Not Show_Next_Frame
@@ -594,6 +595,7 @@ Partial Public Class Form1
         End If
         rew_num = LTrim(RTrim(Str(Reward_JPG_Number)))
         PicReward.BringToFront()
+        If PicReward.Image IsNot Nothing Then PicReward.Image.Dispose()
         PicReward.Image = Image.FromFile(appPath & "reward_thumbs_up_" & rew_num & ".jpg")
         ' Mono sizes an AutoSize box only while it is visible; the centring below reads the size.
         PicReward.Size = PicReward.Image.Size

@@ -687,6 +687,7 @@ Partial Public Class Form1
 
         picBack1.Left = 1
         picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
         shuffle_state = True
@@ -788,6 +789,7 @@ Partial Public Class Form1
         counter_pic += 1
         picBack1.Left = 1
         picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
@@ -808,6 +810,7 @@ Partial Public Class Form1
 
         picBack1.Left = 1
         picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
         picBack1.Visible = True
 
@@ -1065,6 +1068,7 @@ Partial Public Class Form1
                                 If counter_pic < 3 Then
                                     picBack1.Left = 1
                                     picBack1.Top = 600
+                                    If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                                     picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                                     picBack1.Visible = True
 
@@ -1082,6 +1086,7 @@ Partial Public Class Form1
 
                                     picBack1.Left = 1
                                     picBack1.Top = 600
+                                    If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                                     picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                                     picBack1.Visible = True
 

@@ -120,6 +120,7 @@ Partial Public Class Form1
         'Start conveyer
         numPegs = numPegs + 1
         picBack1.Left = 1 : picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
@@ -133,6 +134,7 @@ Partial Public Class Form1
         End While
         rbiAudio.Stop()
         picBack1.Left = 1 : picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
         picBack1.Visible = True
 
@@ -426,6 +428,7 @@ DONEWITHSTEP:
         'Start conveyer
         numPegs = numPegs + 1
         picBack1.Left = 1 : picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
@@ -438,6 +441,7 @@ DONEWITHSTEP:
         End While
         rbiAudio.Stop()
         picBack1.Left = 1 : picBack1.Top = 600
+        If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
         picBack1.Visible = True
 

@@ -736,6 +736,7 @@ JUMP:
 						'''''put a new peg in front of the conveyer
 						picBack1.Left = 1
 						picBack1.Top = 550
+						If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
 						picBack1.Image = System.Drawing.Image.FromFile((appPath) & "conveyer_rollers_active.jpg")
 						picBack1.Visible = True
 						'''''''playing sound for conveyer
@@ -750,6 +751,7 @@ JUMP:
 						player.Stop()
 						picBack1.Left = 1
 						picBack1.Top = 550
+						If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
 						picBack1.Image = System.Drawing.Image.FromFile((appPath) & "conveyer_rollers_inactive.jpg")
 						picBack1.Visible = True
 						' The newly arrived item becomes the one at the pickup spot.

@@ -131,6 +131,7 @@ Public Class hand
 
         For i = 1 To parm_close_amount
             fullFileName = appPath & fileName & "_" & CStr(LTrim(RTrim(i))) & ".jpg"
+            If Form1.picHand.Image IsNot Nothing Then Form1.picHand.Image.Dispose()
             Form1.picHand.Image = Image.FromFile(fullFileName)
             Application.DoEvents()
             For slow = 1 To parm_killCycles

@@ -141,9 +141,9 @@ Module Settings
         activityDuration = activityEndTime.Subtract(activityStartTime)
         Dim seconds As Integer
         Dim minutes As Integer
-        ' For example, 125.4 seconds gives 125.4 Mod 60 = 5.4, stored as 5, and Int(125.4 / 60) =
+        ' For example, 125.4 seconds gives Int(125.4 Mod 60) = 5 seconds, and Int(125.4 / 60) =
         ' 2 minutes.
-        seconds = activityDuration.TotalSeconds Mod 60
+        seconds = Int(activityDuration.TotalSeconds Mod 60)
         minutes = Int(activityDuration.TotalSeconds / 60)
 
         wStream.WriteLine("Activity Duration = " & Str(minutes) & " minutes and " & Str(seconds) & " seconds")

@@ -7,7 +7,7 @@
 Namespace Global.System.Diagnostics
     Public Class Process
         Public Shared Sub Start(ByVal fileName As String)
-            Microsoft.VisualBasic.Shell("explorer " & fileName, AppWinStyle.NormalFocus)
+            Microsoft.VisualBasic.Shell("explorer """ & fileName & """", AppWinStyle.NormalFocus)
         End Sub
     End Class
 End Namespace

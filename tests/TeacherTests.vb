@@ -268,14 +268,14 @@ Public Class TeacherTests
 
     ''' <summary>
     ''' Runs the action with a test-made "explorer" first on PATH that writes down what it was
-    ''' handed, and returns that.
+    ''' handed, an argument a line, and returns that.
     ''' </summary>
     Private Shared Function Explored(ByVal action As Action) As String
         Dim folder = Path.Combine(Path.GetTempPath(), "vm-explorer-" & Path.GetRandomFileName())
         Dim handed = Path.Combine(folder, "handed")
         Dim searchPath = Environment.GetEnvironmentVariable("PATH")
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, "explorer"), "#!/bin/sh" & vbLf & "echo ""$@"" > " & handed & vbLf)
+        File.WriteAllText(Path.Combine(folder, "explorer"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > " & handed & vbLf)
         Shell("chmod +x " & Path.Combine(folder, "explorer"), AppWinStyle.Hide, True)
         Environment.SetEnvironmentVariable("PATH", folder & Path.PathSeparator & searchPath)
         Try
@@ -291,10 +291,20 @@ Public Class TeacherTests
         End Try
     End Function
 
-    ''' <summary>The User Guide picture runs the first "explorer" on PATH with the guide beside the program.</summary>
+    ''' <summary>
+    ''' The User Guide picture runs the first "explorer" on PATH with the guide beside the program, as
+    ''' one argument also where the program's folder has spaces.
+    ''' </summary>
     <Fact>
     Sub UserGuidePictureOpensTheGuideWithExplorer()
         Assert.Equal(globvars.appPath & "aobj_user_guide.htm", Explored(Sub() Click(Form().PicUserGuide)))
+        Dim installed = globvars.appPath
+        globvars.appPath = "/opt/Virtual Motor Skills/"
+        Try
+            Assert.Equal("/opt/Virtual Motor Skills/aobj_user_guide.htm", Explored(Sub() Click(Form().PicUserGuide)))
+        Finally
+            globvars.appPath = installed
+        End Try
         Assert.Contains("<h2>Start: Student Login</h2>", File.ReadAllText(globvars.appPath & "aobj_user_guide.htm"))
     End Sub
 End Class

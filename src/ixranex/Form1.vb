@@ -962,6 +962,7 @@ Partial Public Class Form1
                         End While
 
 
+                        If objects(peg).pb.Image IsNot Nothing Then objects(peg).pb.Image.Dispose()
                         ' After the shuffle requiredColor is only "green" or "orange", so anything
                         ' not green gets the orange image.
                         If pegboard(scanPosition).requiredColor = "green" Then
@@ -995,6 +996,7 @@ Partial Public Class Form1
                         temp.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - temp.getYOffSet(), setKillCycles) 'Pick Up Peg
                         form_hand_close(holding(peg))
                         ' The bulb shows unlit as soon as it is gripped, before it is lifted.
+                        If objects(peg).pb.Image IsNot Nothing Then objects(peg).pb.Image.Dispose()
                         objects(peg).pb.Image = System.Drawing.Image.FromFile(appPath + "light_bulb_off.jpg")
                         System.Windows.Forms.Application.DoEvents()
                         ' The first lift clears the bulb from the socket top, and the second

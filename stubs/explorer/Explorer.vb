@@ -6,7 +6,7 @@
 ''' </summary>
 Module Explorer
     Function Main(ByVal args() As String) As Integer
-        ' The document comes as one argument or, when its path has spaces, in parts.
+        ' The document comes as one quoted argument; parts of an unquoted path are joined back.
         Dim document As String = String.Join(" ", args)
         If Not IO.File.Exists(document) Then
             Console.Error.WriteLine("explorer: cannot find " & document)
