@@ -1,6 +1,7 @@
 ''' <summary>
-''' The switch presses: the keyboard side is in Form1.17.vb, the mouse side in Form1.15.vb and
-''' Form1.16.vb. A press counts once until its key or button is released.
+''' The switch presses: the keyboard side is in Form1.KeysAndHelpers.vb, the mouse side in
+''' Form1.TeacherAndLogon.vb and Form1.MouseAndTypes.vb. A press counts once until its key or
+''' button is released.
 ''' </summary>
 Module Keystrokes
     Public up_clicked As Boolean = True
