@@ -51,7 +51,7 @@ Partial Public Class Form1
 
         ' The defaults and the name go into Settings only once the add is accepted, so a refused
         ' add leaves the selected student's settings for the Save buttons.
-        Settings.setScanType = 2
+        Settings.setScanType = TIME_SCAN
         Settings.setScanSeconds = 3
         Settings.setKillCycles = 32000
         changeKillCycle = 32000
@@ -156,8 +156,8 @@ yy2:
     Private Sub ButtonSaveScan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSaveScan.Click
 
         ' If neither radio button is checked, the scan type keeps its previous value.
-        If RadioScanStep.Checked = True Then Settings.setScanType = 1
-        If RadioScanTimed.Checked = True Then Settings.setScanType = 2
+        If RadioScanStep.Checked = True Then Settings.setScanType = STEP_SCAN
+        If RadioScanTimed.Checked = True Then Settings.setScanType = TIME_SCAN
         Settings.setScanSeconds = TrackBar1.Value
 
         Settings.write_student_options(Settings.setStudentId)
@@ -229,8 +229,8 @@ yy2:
         'put the appropriate screen options on the options screen
 
         Settings.read_student_options(parm_studentName)
-        If Settings.setScanType = 1 Then RadioScanStep.Checked = True
-        If Settings.setScanType = 2 Then RadioScanTimed.Checked = True
+        If Settings.setScanType = STEP_SCAN Then RadioScanStep.Checked = True
+        If Settings.setScanType = TIME_SCAN Then RadioScanTimed.Checked = True
         ' A TrackBar throws if Value is outside its Minimum to Maximum range, so the saved scan
         ' seconds must lie within the slider's range.
         TrackBar1.Value = Settings.setScanSeconds
@@ -240,8 +240,8 @@ yy2:
 
     Private Sub move_hand()
 
-        Dim [if] As Double
-        Dim ix As Integer
+        Dim stepCount As Double
+        Dim startLeft As Integer
         Dim i As Double
 
         stopSpeedTest = False
@@ -256,9 +256,9 @@ yy2:
         Button3.Visible = False
         Application.DoEvents()
 
-        ix = PicHandSpeed.Left
+        startLeft = PicHandSpeed.Left
 
-        For [if] = 1 To 300 'number of times the hand will operate
+        For stepCount = 1 To 300 'number of times the hand will operate
 
             PicHandSpeed.Left = PicHandSpeed.Left + 1
 
@@ -266,10 +266,10 @@ yy2:
             For i = 1 To newKillCycle
             Next i
 
-        Next [if]
+        Next stepCount
 
         ' The picture goes back to its starting Left, so every run starts from the same place.
-        PicHandSpeed.Left = ix
+        PicHandSpeed.Left = startLeft
 
         Button1.Visible = True
         Button2.Visible = True
@@ -294,8 +294,6 @@ yy2:
 
         'put the students in the combo box on the options screen
         studentlist.Items.Clear()
-
-        Dim Current_students As String = ""
 
         Dim di As New IO.DirectoryInfo(globvars.appPath)
         Dim aryFi As IO.FileInfo() = di.GetFiles("student_*_options.lgn")
@@ -353,8 +351,6 @@ yy2:
         Dim j As Integer
 
         ListLogon.Items.Clear()
-
-        Dim Current_students As String = ""
 
         Dim di As New IO.DirectoryInfo(globvars.appPath)
         Dim aryFi As IO.FileInfo() = di.GetFiles("student_*_options.lgn")
@@ -443,8 +439,6 @@ yy2:
 
     Private Function duplicate_name(ByVal parm_name As String) As Boolean
 
-        Dim Current_students As String = ""
-
         Dim di As New IO.DirectoryInfo(globvars.appPath)
         Dim aryFi As IO.FileInfo() = di.GetFiles("student_*_options.lgn")
         Dim fi As IO.FileInfo
@@ -481,7 +475,7 @@ yy2:
         Dim search_option As String
         Dim found_available_number As Integer
 
-        Settings.setScanType = 2
+        Settings.setScanType = TIME_SCAN
         Settings.setScanSeconds = 3
         Settings.setKillCycles = 32000
         changeKillCycle = 32000
@@ -559,11 +553,11 @@ yy2:
         Settings.read_student_options(Settings.setStudentName)
 
         ' Step scanning uses two switches, Space and Enter; timed scanning uses one switch, Enter.
-        If Settings.setScanType = 1 Then
+        If Settings.setScanType = STEP_SCAN Then
             LabelLogonScanType.Text = "Access Method for " + Settings.setStudentName + " is Step Scanning" + vbCr + vbCr + "Two Switches" + vbCr + vbCr + "Switch Emulation" + vbCr + "<Space> key steps, <Enter> key selects"
         End If
 
-        If Settings.setScanType = 2 Then
+        If Settings.setScanType = TIME_SCAN Then
             LabelLogonScanType.Text = "Access Method for " + Settings.setStudentName + " is timed scanning with " + LTrim(RTrim(Str(Settings.setScanSeconds))) + " second scan intervals" + vbCr + vbCr + "One Switch" + vbCr + vbCr + "Switch Emulation" + vbCr + "<Enter> key selects"
         End If
 
@@ -622,8 +616,8 @@ yy2:
 
             CheckState = CheckActivity.GetItemCheckState(i)
             msg = ""
-            If Settings.setScanType = 1 Then msg = "Step Scanning - <Space> key scans, <Enter> key or left mouse click selects"
-            If Settings.setScanType = 2 Then msg = "Timed Scanning - <Enter> key or left mouse click selects, scan seconds = " + Str(Settings.setScanSeconds)
+            If Settings.setScanType = STEP_SCAN Then msg = "Step Scanning - <Space> key scans, <Enter> key or left mouse click selects"
+            If Settings.setScanType = TIME_SCAN Then msg = "Timed Scanning - <Enter> key or left mouse click selects, scan seconds = " + Str(Settings.setScanSeconds)
 
             settingInfo = "Logged in as " + Settings.setStudentName + "            Scan Settings: " + msg
             LabelInfo.Text = settingInfo + "          " + "Erroneous presses =  0"
@@ -882,7 +876,7 @@ yy2:
 
         For index As Integer = 1 To parm_close_amount
 
-            Dim fn As String = globvars.appPath + Hand_Filename & "_" & LTrim(RTrim(CStr(index))) & ".jpg"
+            Dim fn As String = globvars.appPath + Hand_Filename & "_" & CStr(index) & ".jpg"
             If picHand.Image IsNot Nothing Then picHand.Image.Dispose()
             picHand.Image = System.Drawing.Image.FromFile(fn)
 
@@ -911,7 +905,7 @@ yy2:
 
         For index As Integer = parm_close_amount To 1 Step -1
 
-            Dim fn As String = globvars.appPath + Hand_Filename & "_" & LTrim(RTrim(CStr(index))) & ".jpg"
+            Dim fn As String = globvars.appPath + Hand_Filename & "_" & CStr(index) & ".jpg"
             If picHand.Image IsNot Nothing Then picHand.Image.Dispose()
             picHand.Image = System.Drawing.Image.FromFile(fn)
 

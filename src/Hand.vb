@@ -130,7 +130,7 @@ Public Class hand
         Dim fullFileName As String
 
         For i = 1 To parm_close_amount
-            fullFileName = appPath & fileName & "_" & CStr(LTrim(RTrim(i))) & ".jpg"
+            fullFileName = appPath & fileName & "_" & CStr(i) & ".jpg"
             If Form1.picHand.Image IsNot Nothing Then Form1.picHand.Image.Dispose()
             Form1.picHand.Image = Image.FromFile(fullFileName)
             Application.DoEvents()
@@ -148,7 +148,7 @@ Public Class hand
         Dim fullFileName As String
 
         For i = parm_close_amount To 1 Step -1
-            fullFileName = appPath & fileName & "_" & CStr(LTrim(RTrim(i))) & ".jpg"
+            fullFileName = appPath & fileName & "_" & CStr(i) & ".jpg"
             Form1.picHand.Image = Image.FromFile(fullFileName)
             Application.DoEvents()
             For slow = 1 To parm_killCycles

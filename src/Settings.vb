@@ -33,8 +33,6 @@ Module Settings
         Dim Di As New IO.DirectoryInfo(appPath)
         Dim aryFi As IO.FileInfo() = Di.GetFiles("student_*_options.lgn")
         Dim fi As IO.FileInfo
-        Dim tempStudentName As String
-        Dim tempStudentId As Integer
         Dim rStream As IO.StreamReader
         Dim inputRecord As String
 
@@ -47,8 +45,7 @@ Module Settings
             If parm_studentname = setStudentName Then
                 inputRecord = rStream.ReadLine()
                 ' Val skips leading spaces and yields 0 for text that is not a number.
-                tempStudentId = CInt(Val(inputRecord))
-                Student_id = tempStudentId
+                Student_id = CInt(Val(inputRecord))
                 rStream.Close()
                 Exit For
             Else
