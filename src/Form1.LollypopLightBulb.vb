@@ -7,7 +7,7 @@ Partial Public Class Form1
 
         Dim stops(4) As scanStops, holding(4) As Integer, closePosition As Integer
         Dim k As Integer, y As Integer
-        Dim temp As hand
+        Dim robotHand As hand
         Dim objects(), objectsholder() As graphic
         Dim pegboard() As pegboardInfo
         Dim pegboardPegInfo() As pegInfo
@@ -31,8 +31,8 @@ Partial Public Class Form1
         '*************Labels*********************************************************
 
         Dim Shuffle1, Shuffle2, colorMatch, allDoneFlag As Boolean
-        Dim bumpspeed, color As Integer
-        Dim MyPlayer As New Media.SoundPlayer
+        Dim bumpspeed, swapIndex As Integer
+        Dim player As New Media.SoundPlayer
 
         LabelActivity.Text = "Put the Lollypops on the Sticks"
         Shuffle2 = False
@@ -85,12 +85,12 @@ Partial Public Class Form1
             For k = 1 To 2
                 ' Rnd returns from 0 up to but not including 1, so 2 * Rnd() + 1 runs from 1 to
                 ' just under 3 and Int gives 1 or 2. For example, Rnd 0.7 gives Int(2.4) = 2. When
-                ' color equals k the swap changes nothing.
-                color = Int((2 * Rnd()) + 1)
+                ' swapIndex equals k the swap changes nothing.
+                swapIndex = Int((2 * Rnd()) + 1)
                 ' The picture and its tag are swapped at the same index, so each item keeps the
                 ' tag that matches its image.
-                switchStrings(HolderC(k), HolderC(color))
-                switchStrings(objects(k).color, objects(color).color)
+                switchStrings(HolderC(k), HolderC(swapIndex))
+                switchStrings(objects(k).color, objects(swapIndex).color)
             Next
 
         End If
@@ -99,11 +99,11 @@ Partial Public Class Form1
         If Shuffle2 = True Then 'Type + Color
 
             For k = 1 To 2
-                color = Int((2 * Rnd()) + 1)
-                switchStrings(HolderT(k), HolderT(color))
-                ' Holder slots are pegboard 3 and 4 while HolderT uses 1 and 2, so k + 2 and color
+                swapIndex = Int((2 * Rnd()) + 1)
+                switchStrings(HolderT(k), HolderT(swapIndex))
+                ' Holder slots are pegboard 3 and 4 while HolderT uses 1 and 2, so k + 2 and swapIndex
                 ' + 2 keep each stick picture paired with its required tag.
-                switchStrings(pegboard(k + 2).requiredColor, pegboard(color + 2).requiredColor)
+                switchStrings(pegboard(k + 2).requiredColor, pegboard(swapIndex + 2).requiredColor)
             Next
 
         End If
@@ -131,20 +131,20 @@ Partial Public Class Form1
         Hand_Filename = "hand_medium"
 
         Timer_Hand.Interval = 25
-        temp = New hand(3, closePosition, "open", "hand_medium", 65, 160)
+        robotHand = New hand(3, closePosition, "open", "hand_medium", 65, 160)
 
         '********** Set the end positions into the stops array corresponding to the screen
         For count = 1 To 2
-            ' Lines the hand's grip offset up with the item's offset. temp must be built first for
+            ' Lines the hand's grip offset up with the item's offset. robotHand must be built first for
             ' getXOffSet.
-            stops(count).x = (objects(count).pb.Left + objects(count).XoffSet) - temp.getXOffSet
+            stops(count).x = (objects(count).pb.Left + objects(count).XoffSet) - robotHand.getXOffSet
             stops(count).y = closePosition
         Next
         For count = 3 To 4
             ' Same grip alignment as the items, shifted a further 130 pixels left for the sticks.
             ' Stops must increase in x from 1 to 4, because the hand only moves right between
             ' stops.
-            stops(count).x = (objectsholder(count - 2).pb.Left + objectsholder(count - 2).XoffSet) - temp.getXOffSet - 130
+            stops(count).x = (objectsholder(count - 2).pb.Left + objectsholder(count - 2).XoffSet) - robotHand.getXOffSet - 130
             stops(count).y = closePosition
         Next
 
@@ -178,20 +178,20 @@ Partial Public Class Form1
         '******** Start the Main part of the program. It just loops to get var input
         System.Windows.Forms.Application.DoEvents()
 
-        MyPlayer.SoundLocation = appPath + "announce_lollypops.wav"
-        MyPlayer.Load()
+        player.SoundLocation = appPath + "announce_lollypops.wav"
+        player.Load()
         ' PlaySync holds the hand until the spoken announcement ends. Later Play calls let the
         ' hand move while sounds run.
-        MyPlayer.PlaySync()
+        player.PlaySync()
 
         ' The hand starts at stop 1, which matches scanPosition = 1 below.
-        temp.move_right_until(stops(1).x, setKillCycles) 'bring hand to first scan position
+        robotHand.move_right_until(stops(1).x, setKillCycles) 'bring hand to first scan position
 
         scanPosition = 1
 
-        MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
-        MyPlayer.Load()
-        MyPlayer.Play()
+        player.SoundLocation = appPath + "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         ' The loop ends only by Escape (Exit Sub) or when both holders are filled (Exit Do).
         Do While 1 = 1
@@ -211,24 +211,24 @@ Partial Public Class Form1
             If pressed_enter = True Then
 
                 activityNumPresses = activityNumPresses + 1 'He hit enter smashing buttons count it
-                MyPlayer.SoundLocation = appPath + "aobj_enter_pressed.wav"
-                MyPlayer.Load()
-                MyPlayer.Play()
+                player.SoundLocation = appPath + "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
             Else
                 scanPosition = scanPosition + 1
                 If scanPosition > 4 Then
                     scanPosition = 1 'back to the beginning
 
-                    MyPlayer.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
-                    MyPlayer.Load()
-                    MyPlayer.PlayLooping()
+                    player.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
 
                     If peg = 0 Then
                         ' The hand goes at least 3 pixels left of stop 1, so the rightward loop
                         ' below ends exactly at stops(1).x. Fewer kill cycles per pixel make the
                         ' return faster than a normal step.
-                        temp.move_left_until(stops(scanPosition).x - 3, setKillCycles / 8) 'bring hand to start position
+                        robotHand.move_left_until(stops(scanPosition).x - 3, setKillCycles / 8) 'bring hand to start position
 
                     Else
 
@@ -236,20 +236,20 @@ Partial Public Class Form1
                         ' so the item stays in the grip.
                         While Not picHand.Left <= stops(scanPosition).x - 3
 
-                            temp.move_left_amount(1, setKillCycles / 16)
+                            robotHand.move_left_amount(1, setKillCycles / 16)
                             move_amount(objects(peg), "left", 1)
                         End While
 
                     End If
 
                     ' Ends the looping return sound. It must come after the hand has arrived.
-                    MyPlayer.Stop()
+                    player.Stop()
 
                 End If
 
-                MyPlayer.SoundLocation = appPath + "aobj_hand_next.wav"
-                MyPlayer.Load()
-                MyPlayer.Play()
+                player.SoundLocation = appPath + "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
 
 
                 ' The hand only moves right. A stop to the left of the hand would leave the hand
@@ -257,18 +257,18 @@ Partial Public Class Form1
                 While picHand.Left < stops(scanPosition).x
 
                     If peg > 0 Then
-                        temp.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
                         move_amount(objects(peg), "right", 1)
                     Else
-                        temp.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
 
                     End If
 
                 End While
 
-                MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
-                MyPlayer.Load()
-                MyPlayer.Play()
+                player.SoundLocation = appPath + "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 ' A step press only moves the hand. It skips the action code and the completion
                 ' check, and it is not added to activityNumPresses.
@@ -286,19 +286,19 @@ Partial Public Class Form1
                     If (peg = 0) Then 'peg is available
 
                         peg = pegboard(scanPosition).hasPeg
-                        temp.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - temp.getYOffSet(), setKillCycles) 'Pick Up Peg
+                        robotHand.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - robotHand.getYOffSet(), setKillCycles) 'Pick Up Peg
 
                         ' holding is 10 for every item, so this grip is the same as the empty grab
                         ' below.
                         form_hand_close(holding(peg))
 
-                        MyPlayer.SoundLocation = appPath + "aobj_grab_peg.wav"
-                        MyPlayer.Load()
-                        MyPlayer.Play()
+                        player.SoundLocation = appPath + "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1) 'move with the hand for a while
                             ' Clearing the slot during the lift leaves it empty. From here peg
                             ' alone tracks the item.
@@ -315,23 +315,23 @@ Partial Public Class Form1
                         ' in the slot, then lifts it back. The item stays in the hand.
                         While objects(peg).pb.Top + objects(peg).pb.Height < objects(pegboard(scanPosition).hasPeg).pb.Top
 
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
 
-                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1)
 
                         End While
@@ -345,23 +345,23 @@ Partial Public Class Form1
                         BADSTAT()
                         ' The hand is empty, so the grab is only shown and BADSTAT records the
                         ' mistake.
-                        temp.move_down_until(picBack1.Top - objects(1).pb.Height - 200, setKillCycles) 'move down
+                        robotHand.move_down_until(picBack1.Top - objects(1).pb.Height - 200, setKillCycles) 'move down
 
                         form_hand_close(10)
 
-                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
-                        temp.move_up_until(stops(scanPosition).y, setKillCycles)
+                        robotHand.move_up_until(stops(scanPosition).y, setKillCycles)
 
                     Else
 
                         ' picBack1.Top equals the items' starting bottom edge, so the item goes
                         ' back to its original height.
                         While objects(peg).pb.Top + objects(peg).pb.Height < picBack1.Top
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
@@ -372,9 +372,9 @@ Partial Public Class Form1
 
                         peg = 0
 
-                        MyPlayer.SoundLocation = appPath + "aobj_peg_down_light.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_down_light.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         ' peg is already 0 here, so the item number is read back through the slot.
                         ' holding(peg) would read holding(0), which the setup loop never fills.
@@ -382,7 +382,7 @@ Partial Public Class Form1
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
 
                         End While
 
@@ -403,22 +403,22 @@ Partial Public Class Form1
 
                         While objects(peg).pb.Top + objects(peg).pb.Height < objects(pegboard(scanPosition).hasPeg).pb.Top
 
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
 
-                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1)
                         End While
 
@@ -435,7 +435,7 @@ Partial Public Class Form1
                                 'lower the peg slowly until gravity makes it drop
 
                                 While objects(peg).pb.Top < objectsholder(scanPosition - 2).pb.Top - objects(peg).pb.Height
-                                    temp.move_down_amount(1, setKillCycles)
+                                    robotHand.move_down_amount(1, setKillCycles)
                                     move_amount(objects(peg), "down", 1) 'move with the hand for a while
                                 End While
 
@@ -454,9 +454,9 @@ Partial Public Class Form1
                                 End While
 
 
-                                MyPlayer.SoundLocation = appPath + "aobj_splat.wav"
-                                MyPlayer.Load()
-                                MyPlayer.PlaySync()
+                                player.SoundLocation = appPath + "aobj_splat.wav"
+                                player.Load()
+                                player.PlaySync()
 
                                 ' The completion check below only asks whether slots 3 and 4 are
                                 ' non-zero.
@@ -466,7 +466,7 @@ Partial Public Class Form1
 
                                 'bring the hand up
                                 While picHand.Top > stops(scanPosition).y
-                                    temp.move_up_amount(1, setKillCycles)
+                                    robotHand.move_up_amount(1, setKillCycles)
 
                                 End While
 
@@ -478,18 +478,18 @@ Partial Public Class Form1
                                 ' 1's top and lifted back, still in the hand. Both holders share
                                 ' one Top, so holder 1 serves for either stop.
                                 While objects(peg).pb.Top + objects(peg).pb.Height < objectsholder(1).pb.Top + 40
-                                    temp.move_down_amount(1, setKillCycles)
+                                    robotHand.move_down_amount(1, setKillCycles)
                                     move_amount(objects(peg), "down", 1) 'move with the hand for a while
                                 End While
 
-                                MyPlayer.SoundLocation = appPath + "aobj_say_colors_dont_match.wav"
+                                player.SoundLocation = appPath + "aobj_say_colors_dont_match.wav"
 
-                                MyPlayer.Load()
-                                MyPlayer.PlaySync()
+                                player.Load()
+                                player.PlaySync()
 
                                 'bring the hand up
                                 While picHand.Top > stops(scanPosition).y
-                                    temp.move_up_amount(1, setKillCycles)
+                                    robotHand.move_up_amount(1, setKillCycles)
                                     move_amount(objects(peg), "up", 1) 'move with the hand for a while
                                 End While
 
@@ -507,12 +507,12 @@ Partial Public Class Form1
                         ' Taking an item back out of a holder frees that holder, so the activity
                         ' cannot finish until the item is returned.
                         peg = pegboard(scanPosition).hasPeg
-                        temp.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - temp.getYOffSet(), setKillCycles) 'Pick Up Peg
+                        robotHand.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - robotHand.getYOffSet(), setKillCycles) 'Pick Up Peg
                         form_hand_close(holding(peg))
 
                         While picHand.Top > stops(scanPosition).y
                             ' Lifts at half the usual kill cycles per pixel.
-                            temp.move_up_amount(1, setKillCycles / 2)
+                            robotHand.move_up_amount(1, setKillCycles / 2)
                             move_amount(objects(peg), "up", 1) 'move with the hand for a while
                             System.Windows.Forms.Application.DoEvents()
                         End While
@@ -525,19 +525,19 @@ Partial Public Class Form1
 
                         ' Both holders were placed at the same Top, so holder 1 is the floor for
                         ' either stop.
-                        While picHand.Top + temp.getheight < objectsholder(1).pb.Top
-                            temp.move_down_amount(1, setKillCycles)
+                        While picHand.Top + robotHand.getheight < objectsholder(1).pb.Top
+                            robotHand.move_down_amount(1, setKillCycles)
                         End While
 
 
                         form_hand_close(10) 'tries wait until it grabs not know if it has a peg
-                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
                         form_hand_open(10)
 
                         While picHand.Top > stops(scanPosition).y
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         End While
 
                     End If
@@ -584,7 +584,7 @@ Partial Public Class Form1
 
         Dim stops(4) As scanStops, holding(4) As Integer, closePosition As Integer
         Dim k As Integer, y As Integer
-        Dim temp As hand
+        Dim robotHand As hand
         Dim objects(), objectsholder() As graphic
         Dim pegboard() As pegboardInfo
         Dim pegboardPegInfo() As pegInfo
@@ -606,8 +606,8 @@ Partial Public Class Form1
         '*************Labels*********************************************************
 
         Dim Shuffle1, Shuffle2, colorMatch, allDoneFlag As Boolean
-        Dim bumpspeed, color As Integer
-        Dim MyPlayer As New Media.SoundPlayer
+        Dim bumpspeed, swapIndex As Integer
+        Dim player As New Media.SoundPlayer
 
         LabelActivity.Text = "Connect the Lightbulbs"
         Shuffle2 = False
@@ -653,9 +653,9 @@ Partial Public Class Form1
 
             For k = 1 To 2
                 ' The same 1-or-2 draw as in Lollypop_2.
-                color = Int((2 * Rnd()) + 1)
-                switchStrings(HolderC(k), HolderC(color))
-                switchStrings(objects(k).color, objects(color).color)
+                swapIndex = Int((2 * Rnd()) + 1)
+                switchStrings(HolderC(k), HolderC(swapIndex))
+                switchStrings(objects(k).color, objects(swapIndex).color)
             Next
 
         End If
@@ -664,11 +664,11 @@ Partial Public Class Form1
         If Shuffle2 = True Then 'Type + Color
 
             For k = 1 To 2
-                color = Int((2 * Rnd()) + 1)
-                switchStrings(HolderT(k), HolderT(color))
+                swapIndex = Int((2 * Rnd()) + 1)
+                switchStrings(HolderT(k), HolderT(swapIndex))
                 ' Socket pictures and their "green" or "orange" tags are swapped in pairs, keeping
                 ' slots 3 and 4 consistent.
-                switchStrings(pegboard(k + 2).requiredColor, pegboard(color + 2).requiredColor)
+                switchStrings(pegboard(k + 2).requiredColor, pegboard(swapIndex + 2).requiredColor)
             Next
 
         End If
@@ -696,17 +696,17 @@ Partial Public Class Form1
         Hand_Filename = "bulb_gripper"
 
         Timer_Hand.Interval = 25
-        temp = New hand(3, closePosition, "open", "bulb_gripper", 55, 70)
+        robotHand = New hand(3, closePosition, "open", "bulb_gripper", 55, 70)
 
         '********** Set the end positions into the stops array corresponding to the screen
         For count = 1 To 2
-            stops(count).x = (objects(count).pb.Left + objects(count).XoffSet) - temp.getXOffSet
+            stops(count).x = (objects(count).pb.Left + objects(count).XoffSet) - robotHand.getXOffSet
             stops(count).y = closePosition
         Next
         For count = 3 To 4
             ' Unlike the stick stops there is no extra shift. Sockets are aligned by offsets
             ' alone.
-            stops(count).x = (objectsholder(count - 2).pb.Left + objectsholder(count - 2).XoffSet) - temp.getXOffSet
+            stops(count).x = (objectsholder(count - 2).pb.Left + objectsholder(count - 2).XoffSet) - robotHand.getXOffSet
             stops(count).y = closePosition
         Next
 
@@ -731,16 +731,16 @@ Partial Public Class Form1
         '******** Start the Main part of the program. It just loops to get var input
         System.Windows.Forms.Application.DoEvents()
 
-        MyPlayer.SoundLocation = appPath + "announce_lightbulbs.wav"
-        MyPlayer.Load()
-        MyPlayer.PlaySync()
+        player.SoundLocation = appPath + "announce_lightbulbs.wav"
+        player.Load()
+        player.PlaySync()
 
-        temp.move_right_until(stops(1).x, setKillCycles) 'bring hand to first scan position
+        robotHand.move_right_until(stops(1).x, setKillCycles) 'bring hand to first scan position
         scanPosition = 1
 
-        MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
-        MyPlayer.Load()
-        MyPlayer.Play()
+        player.SoundLocation = appPath + "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do While 1 = 1
             System.Windows.Forms.Application.DoEvents()
@@ -756,50 +756,50 @@ Partial Public Class Form1
             If pressed_enter = True Then
 
                 activityNumPresses = activityNumPresses + 1 'He hit enter smashing buttons count it
-                MyPlayer.SoundLocation = appPath + "aobj_enter_pressed.wav"
-                MyPlayer.Load()
-                MyPlayer.Play()
+                player.SoundLocation = appPath + "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
             Else
                 scanPosition = scanPosition + 1
                 If scanPosition > 4 Then
                     scanPosition = 1 'back to the beginning
 
-                    MyPlayer.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
-                    MyPlayer.Load()
-                    MyPlayer.PlayLooping()
+                    player.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
 
                     If peg = 0 Then
                         ' Stops at least 3 pixels left of stop 1 so the rightward loop below lands
                         ' exactly on it.
-                        temp.move_left_until(stops(scanPosition).x - 3, setKillCycles / 8) 'bring hand to start position
+                        robotHand.move_left_until(stops(scanPosition).x - 3, setKillCycles / 8) 'bring hand to start position
                     Else
                         While Not picHand.Left <= stops(scanPosition).x - 3
-                            temp.move_left_amount(1, setKillCycles / 16)
+                            robotHand.move_left_amount(1, setKillCycles / 16)
                             move_amount(objects(peg), "left", 1)
                         End While
 
                     End If
-                    MyPlayer.Stop()
+                    player.Stop()
                 End If
 
-                MyPlayer.SoundLocation = appPath + "aobj_hand_next.wav"
-                MyPlayer.Load()
-                MyPlayer.Play()
+                player.SoundLocation = appPath + "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
 
 
                 While picHand.Left < stops(scanPosition).x 'move the hand and a peg in hand if one is there
                     If peg > 0 Then
-                        temp.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
                         move_amount(objects(peg), "right", 1)
                     Else
-                        temp.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
                     End If
                 End While
 
-                MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
-                MyPlayer.Load()
-                MyPlayer.Play()
+                player.SoundLocation = appPath + "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 Continue Do
 
@@ -813,17 +813,17 @@ Partial Public Class Form1
                     If (peg = 0) Then 'peg is available
 
                         peg = pegboard(scanPosition).hasPeg
-                        temp.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - temp.getYOffSet(), setKillCycles) 'Pick Up Peg
+                        robotHand.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - robotHand.getYOffSet(), setKillCycles) 'Pick Up Peg
 
                         form_hand_close(holding(peg))
 
-                        MyPlayer.SoundLocation = appPath + "aobj_grab_peg.wav"
-                        MyPlayer.Load()
-                        MyPlayer.Play()
+                        player.SoundLocation = appPath + "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1) 'move with the hand for a while
                             pegboard(scanPosition).hasPeg = 0
 
@@ -836,23 +836,23 @@ Partial Public Class Form1
 
                         While objects(peg).pb.Top + objects(peg).pb.Height < objects(pegboard(scanPosition).hasPeg).pb.Top
 
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
 
-                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1)
 
 
@@ -865,21 +865,21 @@ Partial Public Class Form1
                     If peg = 0 Then 'Nothing there
 
                         BADSTAT()
-                        temp.move_down_until(picBack1.Top - objects(1).pb.Height - 200, setKillCycles) 'move down
+                        robotHand.move_down_until(picBack1.Top - objects(1).pb.Height - 200, setKillCycles) 'move down
 
                         form_hand_close(10)
 
-                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
-                        temp.move_up_until(stops(scanPosition).y, setKillCycles)
+                        robotHand.move_up_until(stops(scanPosition).y, setKillCycles)
 
                     Else
 
                         While objects(peg).pb.Top + objects(peg).pb.Height < picBack1.Top
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
@@ -888,16 +888,16 @@ Partial Public Class Form1
 
                         peg = 0
 
-                        MyPlayer.SoundLocation = appPath + "aobj_peg_down_light.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_down_light.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         ' peg is 0 here, so the item is read through the slot.
                         form_hand_open(holding(pegboard(scanPosition).hasPeg))
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
 
                         End While
 
@@ -918,23 +918,23 @@ Partial Public Class Form1
 
                         While objects(peg).pb.Top + objects(peg).pb.Height < objects(pegboard(scanPosition).hasPeg).pb.Top
 
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
 
-                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1)
 
                         End While
@@ -944,7 +944,7 @@ Partial Public Class Form1
                         'lower the peg slowly until gravity makes it drop
                         While objects(peg).pb.Top < objectsholder(scanPosition - 2).pb.Top - objects(peg).pb.Height
 
-                            temp.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(objects(peg), "down", 1)
 
                         End While
@@ -972,9 +972,9 @@ Partial Public Class Form1
                         End If
                         System.Windows.Forms.Application.DoEvents()
 
-                        MyPlayer.SoundLocation = appPath + "aobj_electric.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_electric.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         pegboard(scanPosition).hasPeg = peg
 
@@ -982,7 +982,7 @@ Partial Public Class Form1
 
                         'bring the hand up
                         While picHand.Top > stops(scanPosition).y
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         End While
 
                     End If
@@ -993,7 +993,7 @@ Partial Public Class Form1
                     If pegboard(scanPosition).hasPeg > 0 Then 'this grabs the peg
 
                         peg = pegboard(scanPosition).hasPeg
-                        temp.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - temp.getYOffSet(), setKillCycles) 'Pick Up Peg
+                        robotHand.move_down_until(objects(peg).pb.Top + objects(peg).YoffSet - robotHand.getYOffSet(), setKillCycles) 'Pick Up Peg
                         form_hand_close(holding(peg))
                         ' The bulb shows unlit as soon as it is gripped, before it is lifted.
                         If objects(peg).pb.Image IsNot Nothing Then objects(peg).pb.Image.Dispose()
@@ -1003,14 +1003,14 @@ Partial Public Class Form1
                         ' brings it to the stop height.
                         While objects(peg).pb.Top + objects(peg).pb.Height > objectsholder(scanPosition - 2).pb.Top
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1) 'move with the hand for a while
 
                         End While
                         System.Windows.Forms.Application.DoEvents()
                         While picHand.Top > stops(scanPosition).y
 
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(objects(peg), "up", 1) 'move with the hand for a while
 
                         End While
@@ -1022,19 +1022,19 @@ Partial Public Class Form1
 
                         BADSTAT()
 
-                        While picHand.Top + temp.getheight < objectsholder(1).pb.Top
-                            temp.move_down_amount(1, setKillCycles)
+                        While picHand.Top + robotHand.getheight < objectsholder(1).pb.Top
+                            robotHand.move_down_amount(1, setKillCycles)
                         End While
 
 
                         form_hand_close(10) 'tries wait until it grabs not know if it has a peg
-                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        MyPlayer.Load()
-                        MyPlayer.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
                         form_hand_open(10)
 
                         While picHand.Top > stops(scanPosition).y
-                            temp.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         End While
 
                     End If
