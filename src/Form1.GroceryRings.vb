@@ -11,7 +11,7 @@ Partial Public Class Form1
     ''' when all five items are bagged, or early on Escape.
     ''' </summary>
     Sub grocery_5()
-        Dim dragStartP, Dest, speed, i, k As Integer
+        Dim dragStartP, Dest, currentItem, i, k As Integer
         Dim tmp2(6) As Integer
         Dim scanArray() As scanStops
         ReDim scanArray(2)
@@ -42,13 +42,13 @@ Partial Public Class Form1
 
         Dim A As Boolean
         Dim startDest As Integer
-        Dim BB, AA As Boolean
+        Dim BB, shuffle As Boolean
 
-        Dim bbb As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         LabelActivity.Text = "Put all of the groceries into the bag"
 
 
-        AA = False
+        shuffle = False
         BB = False
         A = False
         doneActivity = False
@@ -95,8 +95,8 @@ Partial Public Class Form1
         ' This shuffles which image each of the five slots gets, and so the order in which items
         ' arrive. k is 1 to 5 because Rnd is below 1: Rnd 0.99 gives Int(5.95) = 5. c and
         ' g().color are swapped together so each slot keeps its own pair.
-        AA = True  ' RANDOMIZE
-        If AA Then
+        shuffle = True  ' RANDOMIZE
+        If shuffle Then
             For i = 1 To 5
                 k = Int((5 * Rnd()) + 1)
                 switchStrings(c(i), c(k))
@@ -115,7 +115,7 @@ Partial Public Class Form1
         picBack1.Top = 600
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
-        ' All five items start at the same spot, x = -86 on the belt top. Only g(speed) is slid
+        ' All five items start at the same spot, x = -86 on the belt top. Only g(currentItem) is slid
         ' in, and the rest wait there.
         set_location(-86, picBack1.Top - g(1).pb.Height, g(1).pb)
         set_location(-86, picBack1.Top - g(2).pb.Height, g(2).pb)
@@ -151,37 +151,37 @@ Partial Public Class Form1
         activityStatus = "Did not finish the activity"
 
         Application.DoEvents()
-        bbb.SoundLocation = appPath & "announce_groceries.wav"
-        bbb.Load()
-        bbb.PlaySync()
+        player.SoundLocation = appPath & "announce_groceries.wav"
+        player.Load()
+        player.PlaySync()
         handObject.move_right_until(scanArray(1).x - handObject.getXOffSet, setKillCycles)
         Dim scanLoc As Integer
         scanLoc = 1
 
 
-        bbb.SoundLocation = appPath & "aobj_scan_noise.wav" : bbb.Load() : bbb.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
 
-        ' speed is both the index into g of the item now on the conveyor and the count of items
+        ' currentItem is both the index into g of the item now on the conveyor and the count of items
         ' brought in. It is 1 for the first item and reaches 6 after the fifth is bagged, which
         ' ends the loop.
-        speed = 0
+        currentItem = 0
 
 
         '분리선
-        speed = speed + 1
+        currentItem = currentItem + 1
         picBack1.Left = 1
         picBack1.Top = 600
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
-        bbb.SoundLocation = appPath & "aobj_conveyer.wav" : bbb.Load() : bbb.PlayLooping()
+        player.SoundLocation = appPath & "aobj_conveyer.wav" : player.Load() : player.PlayLooping()
         ' The item slides right one pixel per tick until it reaches stop 1 at x = 170, with the
         ' rollers shown active and the conveyor sound looping.
-        While g(speed).pb.Left < scanArray(1).x
-            g(speed).pb.Left = g(speed).pb.Left + 1
+        While g(currentItem).pb.Left < scanArray(1).x
+            g(currentItem).pb.Left = g(currentItem).pb.Left + 1
             kill_time(setKillCycles)
             Application.DoEvents()
         End While
-        bbb.Stop()
+        player.Stop()
         picBack1.Left = 1
         picBack1.Top = 600
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
@@ -208,13 +208,13 @@ Partial Public Class Form1
             If pressed_enter Then
                 activityNumPresses = activityNumPresses + 1
 
-                bbb.SoundLocation = appPath & "aobj_enter_pressed.wav" : bbb.Load() : bbb.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav" : player.Load() : player.Play()
 
             Else
                 scanLoc = scanLoc + 1
                 If scanLoc > 2 Then
                     scanLoc = 1
-                    bbb.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : bbb.Load() : bbb.PlayLooping()
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : player.Load() : player.PlayLooping()
 
                     ' This wraps from the last stop back to stop 1. With an empty hand it moves at
                     ' one eighth of the usual delay, while a held item moves with the hand one
@@ -232,12 +232,12 @@ Partial Public Class Form1
 
                     End If
 
-                    bbb.Stop()
+                    player.Stop()
 
                 End If
                 If scanLoc = 1 Then
 
-                    bbb.SoundLocation = appPath & "aobj_hand_next.wav" : bbb.Load() : bbb.Play()
+                    player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
 
                     While picHand.Left < scanArray(scanLoc).x - handObject.getXOffSet
 
@@ -250,7 +250,7 @@ Partial Public Class Form1
 
                     End While
                 Else
-                    bbb.SoundLocation = appPath & "aobj_hand_next.wav" : bbb.Load() : bbb.Play()
+                    player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
                     ' scanArray(2).x already has the hand X offset subtracted, so picHand.Left is
                     ' compared with it directly, while stop 1 subtracts the offset here.
                     While picHand.Left < scanArray(scanLoc).x
@@ -266,7 +266,7 @@ Partial Public Class Form1
                 End If
 
 
-                bbb.SoundLocation = appPath & "aobj_scan_noise.wav" : bbb.Load() : bbb.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
                 Continue While
             End If
 
@@ -278,7 +278,7 @@ Partial Public Class Form1
                         Dest = PB(scanLoc).hasPeg
                         handObject.move_down_until(g(Dest).pb.Top + g(Dest).YoffSet - handObject.getYOffSet, setKillCycles)
                         form_hand_close(currentPeg(1))
-                        bbb.SoundLocation = appPath & "aobj_grab_peg.wav" : bbb.Load() : bbb.Play()
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav" : player.Load() : player.Play()
                         ' This lifts the item to scan height. PB(scanLoc).hasPeg is cleared so
                         ' stop 1 reads as empty.
                         While picHand.Top > scanArray(scanLoc).y
@@ -299,8 +299,8 @@ Partial Public Class Form1
                             move_amount(g(Dest), "down", 1)
                             k = k + 1
                         End While
-                        bbb.SoundLocation = appPath & "aobj_coin_collide.wav" : bbb.Load() : bbb.PlaySync()
-                        bbb.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_coin_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : player.Load() : player.PlaySync()
                         For i = 1 To k
                             handObject.move_up_amount(1, setKillCycles)
                             move_amount(g(Dest), "up", 1)
@@ -317,7 +317,7 @@ Partial Public Class Form1
                         ' BADSTAT counts the error, and the spoken message explains it.
                         handObject.move_down_until(picBack1.Top - g(1).pb.Height - 200, setKillCycles)
                         form_hand_close(10)
-                        bbb.SoundLocation = appPath & "aobj_say_no_pickup.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                         form_hand_open(10)
                         handObject.move_up_until(scanArray(scanLoc).y, setKillCycles)
 
@@ -331,7 +331,7 @@ Partial Public Class Form1
                         End While
                         PB(scanLoc).hasPeg = Dest
                         Dest = 0
-                        bbb.SoundLocation = appPath & "aobj_garbage_collide.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
 
                         form_hand_open(currentPeg(1))
                         While picHand.Top > scanArray(scanLoc).y
@@ -365,35 +365,35 @@ Partial Public Class Form1
                     End While
                     g(Dest).pb.Visible = False
 
-                    bbb.SoundLocation = appPath & "aobj_paper_bag.wav" : bbb.Load() : bbb.PlaySync()
-                    bbb.SoundLocation = appPath & "aobj_say_very_good.wav" : bbb.Load() : bbb.PlaySync()
+                    player.SoundLocation = appPath & "aobj_paper_bag.wav" : player.Load() : player.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_very_good.wav" : player.Load() : player.PlaySync()
 
                     While picHand.Top > scanArray(scanLoc).y
                         handObject.move_up_amount(1, setKillCycles)
                     End While
 
-                    speed = speed + 1
-                    If speed < 6 Then
+                    currentItem = currentItem + 1
+                    If currentItem < 6 Then
                         picBack1.Left = 1
                         picBack1.Top = 600
                         If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                         picBack1.Visible = True
-                        bbb.SoundLocation = appPath & "aobj_conveyer.wav" : bbb.Load() : bbb.PlayLooping()
-                        While g(speed).pb.Left < scanArray(1).x
-                            g(speed).pb.Left = g(speed).pb.Left + 1
+                        player.SoundLocation = appPath & "aobj_conveyer.wav" : player.Load() : player.PlayLooping()
+                        While g(currentItem).pb.Left < scanArray(1).x
+                            g(currentItem).pb.Left = g(currentItem).pb.Left + 1
                             kill_time(setKillCycles)
                             Application.DoEvents()
                         End While
-                        bbb.Stop()
+                        player.Stop()
                         picBack1.Left = 1
                         picBack1.Top = 600
                         If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
                         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                         picBack1.Visible = True
                         ' This marks the new item as waiting at stop 1 and empties the hand. When
-                        ' speed reaches 6, neither happens and the loop ends below.
-                        PB(1).hasPeg = speed
+                        ' currentItem reaches 6, neither happens and the loop ends below.
+                        PB(1).hasPeg = currentItem
                         Dest = 0
                     End If
                 Else
@@ -403,7 +403,7 @@ Partial Public Class Form1
                     End While
 
                     form_hand_close(10)
-                    bbb.SoundLocation = appPath & "aobj_say_no_pickup.wav" : bbb.Load() : bbb.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                     form_hand_open(10)
                     While picHand.Top > scanArray(scanLoc).y
                         handObject.move_up_amount(1, setKillCycles)
@@ -416,8 +416,8 @@ Partial Public Class Form1
 
             doneActivity = True
             activityEndTime = Now
-            ' The activity is finished only once speed is 6, when all five items are bagged.
-            If speed < 6 Then doneActivity = False
+            ' The activity is finished only once currentItem is 6, when all five items are bagged.
+            If currentItem < 6 Then doneActivity = False
             If doneActivity Then
                 Exit While
             End If
@@ -459,7 +459,7 @@ Partial Public Class Form1
 
         ReDim currentPeg(6)
 
-        Dim Size_Red As Integer
+        Dim ringSize As Integer
         Dim next_ring As Integer
 
         clearPicBoxes()
@@ -477,12 +477,12 @@ Partial Public Class Form1
 
         Dim A As Boolean
         Dim startDest, scanLoc As Integer
-        Dim BB, y As Boolean
+        Dim BB, shuffle As Boolean
 
-        Dim bbb As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         LabelActivity.Text = "Put the rings on the peg from largest on the bottom to the smallest on top"
 
-        y = False
+        shuffle = False
         BB = False
         A = False
         doneActivity = False
@@ -520,8 +520,8 @@ Partial Public Class Form1
         PB(4).requiredColor = "ring"
 
         Randomize()
-        y = True
-        If y Then
+        shuffle = True
+        If shuffle Then
             For i = 1 To 3
                 ' This shuffles which ring image goes to each table position. c and g().color are
                 ' swapped together, so each position's color keeps naming the size in its image
@@ -575,14 +575,14 @@ Partial Public Class Form1
         activityStatus = "Did not finish the activity"
 
         Application.DoEvents()
-        bbb.SoundLocation = appPath & "announce_rings.wav"
-        bbb.Load()
-        bbb.PlaySync()
+        player.SoundLocation = appPath & "announce_rings.wav"
+        player.Load()
+        player.PlaySync()
         handObject.move_right_until(scanArray(1).x, setKillCycles)
 
         scanLoc = 1
 
-        bbb.SoundLocation = appPath & "aobj_scan_noise.wav" : bbb.Load() : bbb.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
 
         While (1)
             'Wait for button press
@@ -602,13 +602,13 @@ Partial Public Class Form1
             If pressed_enter Then
                 activityNumPresses = activityNumPresses + 1
 
-                bbb.SoundLocation = appPath & "aobj_enter_pressed.wav" : bbb.Load() : bbb.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav" : player.Load() : player.Play()
 
             Else
                 scanLoc = scanLoc + 1
                 If scanLoc > 4 Then
                     scanLoc = 1
-                    bbb.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : bbb.Load() : bbb.PlayLooping()
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : player.Load() : player.PlayLooping()
 
                     If Dest = 0 Then
 
@@ -625,12 +625,12 @@ Partial Public Class Form1
 
                     End If
 
-                    bbb.Stop()
+                    player.Stop()
 
                 End If
 
 
-                bbb.SoundLocation = appPath & "aobj_hand_next.wav" : bbb.Load() : bbb.Play()
+                player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
                 While picHand.Left < scanArray(scanLoc).x
 
                     If Dest > 0 Then
@@ -643,7 +643,7 @@ Partial Public Class Form1
                 End While
 
 
-                bbb.SoundLocation = appPath & "aobj_scan_noise.wav" : bbb.Load() : bbb.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
                 Continue While
             End If
 
@@ -655,17 +655,17 @@ Partial Public Class Form1
                     If Dest = 0 Then
                         Dest = PB(scanLoc).hasPeg
                         ' The size number picks the animation frames for this ring.
-                        Size_Red = Val(g(Dest).color)
+                        ringSize = Val(g(Dest).color)
                         handObject.move_down_until(g(Dest).pb.Top + g(Dest).YoffSet - handObject.getYOffSet, setKillCycles)
                         form_hand_close(currentPeg(Dest))
 
-                        bbb.SoundLocation = appPath & "aobj_grab_peg.wav" : bbb.Load() : bbb.Play()
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav" : player.Load() : player.Play()
                         While picHand.Top > scanArray(scanLoc).y
                             handObject.move_up_amount(1, setKillCycles)
                             move_amount(g(Dest), "up", 1)
                             PB(scanLoc).hasPeg = 0
                         End While
-                        bbb.SoundLocation = appPath & "rings_flip.wav" : bbb.Load() : bbb.Play()
+                        player.SoundLocation = appPath & "rings_flip.wav" : player.Load() : player.Play()
                         Timer_Hand.Interval = 30
                         Show_Next_Frame = False
 
@@ -674,10 +674,10 @@ Partial Public Class Form1
                             Timer_Hand.Start()
 
                             ' Str puts a leading space before a positive number, hence the
-                            ' trimming. Size_Red 2 and frame 5 give "rings_2_5.jpg". Frames 1 to 8
+                            ' trimming. ringSize 2 and frame 5 give "rings_2_5.jpg". Frames 1 to 8
                             ' play on pickup.
                             If g(Dest).pb.Image IsNot Nothing Then g(Dest).pb.Image.Dispose()
-                            g(Dest).pb.Image = Image.FromFile(appPath & "rings_" & LTrim(RTrim(Str(Size_Red))) & "_" & _
+                            g(Dest).pb.Image = Image.FromFile(appPath & "rings_" & LTrim(RTrim(Str(ringSize))) & "_" & _
                                      LTrim(RTrim(Str(i))) & ".jpg")
 
                             g(Dest).pb.Refresh()
@@ -690,7 +690,7 @@ Partial Public Class Form1
                             Show_Next_Frame = False
                             Timer_Hand.Stop()
                         Next
-                        bbb.Stop()
+                        player.Stop()
 
                     Else
                         BADSTAT()
@@ -700,8 +700,8 @@ Partial Public Class Form1
                             move_amount(g(Dest), "down", 1)
                             k = k + 1
                         End While
-                        bbb.SoundLocation = appPath & "aobj_garbage_collide.wav" : bbb.Load() : bbb.PlaySync()
-                        bbb.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : player.Load() : player.PlaySync()
                         For i = 1 To k
                             handObject.move_up_amount(1, setKillCycles)
                             move_amount(g(Dest), "up", 1)
@@ -716,14 +716,14 @@ Partial Public Class Form1
 
                         handObject.move_down_until(picBack1.Top - g(1).pb.Height - 200, setKillCycles)
                         form_hand_close(10)
-                        bbb.SoundLocation = appPath & "aobj_say_no_pickup.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                         form_hand_open(10)
                         handObject.move_up_until(scanArray(scanLoc).y, setKillCycles)
 
                     Else
-                        Size_Red = Val(g(Dest).color)
+                        ringSize = Val(g(Dest).color)
 
-                        bbb.SoundLocation = appPath & "rings_flip.wav" : bbb.Load() : bbb.Play()
+                        player.SoundLocation = appPath & "rings_flip.wav" : player.Load() : player.Play()
                         Timer_Hand.Interval = 30
                         Show_Next_Frame = False
 
@@ -733,7 +733,7 @@ Partial Public Class Form1
                             Timer_Hand.Start()
 
                             If g(Dest).pb.Image IsNot Nothing Then g(Dest).pb.Image.Dispose()
-                            g(Dest).pb.Image = Image.FromFile(appPath & "rings_" & LTrim(RTrim(Str(Size_Red))) & "_" & _
+                            g(Dest).pb.Image = Image.FromFile(appPath & "rings_" & LTrim(RTrim(Str(ringSize))) & "_" & _
                                      LTrim(RTrim(Str(i))) & ".jpg")
 
                             g(Dest).pb.Refresh()
@@ -743,7 +743,7 @@ Partial Public Class Form1
                             Show_Next_Frame = False
                             Timer_Hand.Stop()
                         Next
-                        bbb.Stop()
+                        player.Stop()
                         ' A ring can be put down at any empty table stop, not just the one it came
                         ' from, and that stop then records it.
                         While g(Dest).pb.Top + g(Dest).pb.Height < picBack1.Top
@@ -752,7 +752,7 @@ Partial Public Class Form1
                         End While
                         PB(scanLoc).hasPeg = Dest
                         Dest = 0
-                        bbb.SoundLocation = appPath & "aobj_garbage_collide.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
 
                         form_hand_open(currentPeg(PB(scanLoc).hasPeg))
                         While picHand.Top > scanArray(scanLoc).y
@@ -772,7 +772,7 @@ Partial Public Class Form1
                     ' ring is counted by BADSTAT and stays in the hand.
                     If Val(g(Dest).color) <> compCurPeg + 1 Then
                         BADSTAT()
-                        bbb.SoundLocation = appPath & "aobj_say_bigger_ring.wav" : bbb.Load() : bbb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_bigger_ring.wav" : player.Load() : player.PlaySync()
                     Else
                         next_ring = 40
                         form_hand_open(currentPeg(Dest))
@@ -790,9 +790,9 @@ Partial Public Class Form1
                         ' This raises the stack top by this ring's height. Starting from 560, a 60
                         ' px ring leaves 500 for the next.
                         tmp_y = tmp_y - g(Dest).pb.Height
-                        bbb.Stop()
-                        bbb.SoundLocation = appPath & "aobj_garbage_collide.wav" : bbb.Load() : bbb.PlaySync()
-                        bbb.SoundLocation = appPath & "aobj_say_very_good.wav" : bbb.Load() : bbb.PlaySync()
+                        player.Stop()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_very_good.wav" : player.Load() : player.PlaySync()
                         PB(scanLoc).hasPeg = Dest
                         Dest = 0
                         While picHand.Top > scanArray(scanLoc).y
@@ -802,7 +802,7 @@ Partial Public Class Form1
                 Else
                     ' An empty hand at the base only plays the message, and BADSTAT is not called
                     ' here.
-                    bbb.SoundLocation = appPath & "aobj_say_no_pickup.wav" : bbb.Load() : bbb.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                 End If
             End If
 

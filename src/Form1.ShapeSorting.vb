@@ -17,10 +17,10 @@ Partial Public Class Form1
         Dim scans(3) As scanStops
         Dim done As Boolean
         Dim grab_peg As Integer
-        Dim selectedGraphic As Integer
+        Dim scanLoc As Integer
         Dim i As Integer
         Dim j As Integer
-        Dim cycleHand As hand
+        Dim handObject As hand
         Dim permPegLocation() As pegboardInfo
         Dim tempPegLocation() As pegInfo
         Dim tempGraphicLocation() As graphic
@@ -28,16 +28,16 @@ Partial Public Class Form1
         Dim min_y As Integer
         Dim pictureFilenames() As String
         Dim baseFilenames() As String
-        Dim tempIndex() As Integer
+        Dim closeAmount() As Integer
         Dim Random_Shapes As Boolean
         Dim Random_Holes As Boolean
         Dim frequency As Integer
         Dim redone As Boolean
-        Dim sall As New SoundPlayer
+        Dim player As New SoundPlayer
 
         ReDim pictureFilenames(6)
         ReDim baseFilenames(6)
-        ReDim tempIndex(1)
+        ReDim closeAmount(1)
 
         clearPicBoxes()
         up_pressed = True
@@ -62,7 +62,7 @@ Partial Public Class Form1
         For i = 1 To 1
             scans(i).x = 0
             scans(i).y = 0
-            tempIndex(i) = 10
+            closeAmount(i) = 10
         Next i
 
         ' Show the form and pump messages so the centered frame is drawn before the images
@@ -159,13 +159,13 @@ Partial Public Class Form1
         min_y = 80
         Hand_Filename = "hand_medium"
         Timer_Hand.Interval = 25
-        cycleHand = New hand(3, min_y, "open", "hand_medium", 65, 165)
+        handObject = New hand(3, min_y, "open", "hand_medium", 65, 165)
 
         scans(1).x = 170
         scans(1).y = min_y
-        scans(2).x = holeGraphicLocation(1).pb.Left + holeGraphicLocation(1).XoffSet - cycleHand.getXOffSet - 50
+        scans(2).x = holeGraphicLocation(1).pb.Left + holeGraphicLocation(1).XoffSet - handObject.getXOffSet - 50
         scans(2).y = min_y
-        scans(3).x = holeGraphicLocation(2).pb.Left + holeGraphicLocation(1).XoffSet - cycleHand.getXOffSet - 50
+        scans(3).x = holeGraphicLocation(2).pb.Left + holeGraphicLocation(1).XoffSet - handObject.getXOffSet - 50
         scans(3).y = min_y
 
         For i = 1 To 6
@@ -186,17 +186,17 @@ Partial Public Class Form1
 
         ' PlaySync blocks until the announcement finishes, so the hand does not move during
         ' it.
-        sall.SoundLocation = appPath & "announce_shape_sorting.wav"
-        sall.Load()
-        sall.PlaySync()
+        player.SoundLocation = appPath & "announce_shape_sorting.wav"
+        player.Load()
+        player.PlaySync()
 
-        cycleHand.move_right_until(scans(1).x - cycleHand.getXOffSet, setKillCycles)
+        handObject.move_right_until(scans(1).x - handObject.getXOffSet, setKillCycles)
 
-        selectedGraphic = 1
+        scanLoc = 1
 
-        sall.SoundLocation = appPath & "aobj_scan_noise.wav"
-        sall.Load()
-        sall.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         count = 0
         count = count + 1
@@ -208,9 +208,9 @@ Partial Public Class Form1
 
         ' The conveyor sound loops only while the belt moves and is stopped as soon as the
         ' object arrives.
-        sall.SoundLocation = appPath & "aobj_conveyer.wav"
-        sall.Load()
-        sall.PlayLooping()
+        player.SoundLocation = appPath & "aobj_conveyer.wav"
+        player.Load()
+        player.PlayLooping()
 
         ' The object slides in one pixel per delay until its left edge reaches 170. From x -86
         ' that is 256 steps.
@@ -221,7 +221,7 @@ Partial Public Class Form1
             ' runs on the UI thread.
             Application.DoEvents()
         End While
-        sall.Stop()
+        player.Stop()
 
         picBack1.Left = 1
         picBack1.Top = 550
@@ -246,90 +246,90 @@ Partial Public Class Form1
 
             If pressed_enter Then
                 activityNumPresses = activityNumPresses + 1
-                sall.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                sall.Load()
-                sall.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
             Else
-                selectedGraphic = selectedGraphic + 1                                       'step
-                If selectedGraphic > 3 Then
+                scanLoc = scanLoc + 1                                       'step
+                If scanLoc > 3 Then
 
-                    selectedGraphic = 1
-                    sall.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    sall.Load()
-                    sall.PlayLooping()
+                    scanLoc = 1
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
 
                     ' Wrapping from stop 3 back to stop 1 runs at an eighth of the normal
                     ' delay (a sixteenth per pixel when carrying), and any carried object is
                     ' dragged along with the hand.
                     If grab_peg = 0 Then
-                        cycleHand.move_left_until(scans(selectedGraphic).x - cycleHand.getXOffSet, setKillCycles / 8)
+                        handObject.move_left_until(scans(scanLoc).x - handObject.getXOffSet, setKillCycles / 8)
                     Else
-                        While picHand.Left > scans(selectedGraphic).x - cycleHand.getXOffSet
-                            cycleHand.move_left_amount(1, setKillCycles / 16)
+                        While picHand.Left > scans(scanLoc).x - handObject.getXOffSet
+                            handObject.move_left_amount(1, setKillCycles / 16)
                             move_amount(tempGraphicLocation(grab_peg), "left", 1)
                         End While
                     End If
-                    sall.Stop()
+                    player.Stop()
                 End If
 
-                If selectedGraphic = 1 Then
-                    sall.SoundLocation = appPath & "aobj_hand_next.wav"
-                    sall.Load()
-                    sall.Play()
+                If scanLoc = 1 Then
+                    player.SoundLocation = appPath & "aobj_hand_next.wav"
+                    player.Load()
+                    player.Play()
 
-                    While picHand.Left < (scans(selectedGraphic).x - cycleHand.getXOffSet)
+                    While picHand.Left < (scans(scanLoc).x - handObject.getXOffSet)
                         If grab_peg > 0 Then
-                            cycleHand.move_right_amount(1, setKillCycles)
+                            handObject.move_right_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "right", 1)
                         Else
-                            cycleHand.move_right_amount(1, setKillCycles)
+                            handObject.move_right_amount(1, setKillCycles)
                         End If
                     End While
                 Else
-                    sall.SoundLocation = appPath & "aobj_hand_next.wav"
-                    sall.Load()
-                    sall.Play()
+                    player.SoundLocation = appPath & "aobj_hand_next.wav"
+                    player.Load()
+                    player.Play()
 
                     ' Stops 2 and 3 already have the hand's X offset taken off, so
                     ' picHand.Left is compared to them directly. Stop 1 is a raw point and
                     ' needs the offset subtracted.
-                    While picHand.Left < scans(selectedGraphic).x
+                    While picHand.Left < scans(scanLoc).x
                         If grab_peg > 0 Then
-                            cycleHand.move_right_amount(1, setKillCycles)
+                            handObject.move_right_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "right", 1)
                         Else
-                            cycleHand.move_right_amount(1, setKillCycles)
+                            handObject.move_right_amount(1, setKillCycles)
                         End If
                     End While
                 End If
 
-                sall.SoundLocation = appPath & "aobj_scan_noise.wav"
-                sall.Load()
-                sall.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 ' A step only moves the hand, so no grab or drop is tried on the same press.
                 Continue Do
             End If
 
             ' This is stop 1 only, the belt.
-            If selectedGraphic >= 1 And selectedGraphic <= 1 Then                'first pair of graphics
+            If scanLoc >= 1 And scanLoc <= 1 Then                'first pair of graphics
 
-                If permPegLocation(selectedGraphic).hasPeg > 0 Then            'has peg
+                If permPegLocation(scanLoc).hasPeg > 0 Then            'has peg
                     If grab_peg = 0 Then                                    'not currently carrying a peg; only carrying one peg at a time
 
-                        grab_peg = permPegLocation(selectedGraphic).hasPeg
-                        cycleHand.move_down_until(tempGraphicLocation(grab_peg).pb.Top + tempGraphicLocation(grab_peg).YoffSet - cycleHand.getYOffSet, setKillCycles)
-                        form_hand_close(tempIndex(1))
+                        grab_peg = permPegLocation(scanLoc).hasPeg
+                        handObject.move_down_until(tempGraphicLocation(grab_peg).pb.Top + tempGraphicLocation(grab_peg).YoffSet - handObject.getYOffSet, setKillCycles)
+                        form_hand_close(closeAmount(1))
 
-                        sall.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        sall.Load()
-                        sall.Play()
-                        While picHand.Top > scans(selectedGraphic).y
-                            cycleHand.move_up_amount(1, setKillCycles)
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
+                        While picHand.Top > scans(scanLoc).y
+                            handObject.move_up_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "up", 1)
                             ' The belt slot is marked empty while lifting, so it reads empty
                             ' once the object is in the hand.
-                            permPegLocation(selectedGraphic).hasPeg = 0
+                            permPegLocation(scanLoc).hasPeg = 0
                         End While
 
                     Else                                                    'currently carrying a peg and I cannot place it in this spot
@@ -338,22 +338,22 @@ Partial Public Class Form1
                         ' Lowers the carried object until its bottom meets the top of the
                         ' object on the belt. i counts the pixels so the hand can rise by
                         ' exactly that much afterwards.
-                        While tempGraphicLocation(grab_peg).pb.Top + tempGraphicLocation(grab_peg).pb.Height < tempGraphicLocation(permPegLocation(selectedGraphic).hasPeg).pb.Top
-                            cycleHand.move_down_amount(1, setKillCycles)
+                        While tempGraphicLocation(grab_peg).pb.Top + tempGraphicLocation(grab_peg).pb.Height < tempGraphicLocation(permPegLocation(scanLoc).hasPeg).pb.Top
+                            handObject.move_down_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "down", 1)
                             i = i + 1
                         End While
 
-                        sall.SoundLocation = appPath & "aobj_coin_collide.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_coin_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        sall.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         For j = 1 To i
-                            cycleHand.move_up_amount(1, setKillCycles)
+                            handObject.move_up_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "up", 1)
                         Next j
                     End If
@@ -364,43 +364,43 @@ Partial Public Class Form1
                         ' With an empty hand and nothing on the belt, the hand dips and closes
                         ' on empty air 200 pixels above where an object would sit, then
                         ' reopens.
-                        cycleHand.move_down_until(picBack1.Top - tempGraphicLocation(1).pb.Height - 200, setKillCycles)
+                        handObject.move_down_until(picBack1.Top - tempGraphicLocation(1).pb.Height - 200, setKillCycles)
                         form_hand_close(10)
 
-                        sall.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
-                        cycleHand.move_up_until(scans(selectedGraphic).y, setKillCycles)
+                        handObject.move_up_until(scans(scanLoc).y, setKillCycles)
                     Else                                                    'carrying something; nothing in hole
                         ' The carried object is set back down on the belt and becomes the
                         ' object in the slot again.
                         While tempGraphicLocation(grab_peg).pb.Top + tempGraphicLocation(grab_peg).pb.Height < picBack1.Top
-                            cycleHand.move_down_amount(1, setKillCycles)
+                            handObject.move_down_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "down", 1)
                         End While
-                        permPegLocation(selectedGraphic).hasPeg = grab_peg
+                        permPegLocation(scanLoc).hasPeg = grab_peg
                         grab_peg = 0
 
-                        sall.SoundLocation = appPath & "aobj_garbage_collide.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        form_hand_open(tempIndex(1))
-                        While picHand.Top > scans(selectedGraphic).y
-                            cycleHand.move_up_amount(1, setKillCycles)
+                        form_hand_open(closeAmount(1))
+                        While picHand.Top > scans(scanLoc).y
+                            handObject.move_up_amount(1, setKillCycles)
                         End While
                     End If
                 End If
             End If
 
-            If selectedGraphic >= 2 And selectedGraphic <= 3 Then                'second pair of graphics
+            If scanLoc >= 2 And scanLoc <= 3 Then                'second pair of graphics
                 If grab_peg > 0 Then                                        'currently carrying something
                     ' Stops 2 and 3 map to permPegLocation 7 and 8, which hold the container
                     ' shapes after the shuffle. Stop 2 is the container drawn at x 450 and
                     ' stop 3 the one at x 700.
-                    If tempGraphicLocation(grab_peg).color <> permPegLocation(selectedGraphic + 5).requiredColor Then                    'not the same shape as the container
+                    If tempGraphicLocation(grab_peg).color <> permPegLocation(scanLoc + 5).requiredColor Then                    'not the same shape as the container
                         BADSTAT()
                         tempGraphicLocation(grab_peg).pb.BringToFront()
                         holeGraphicLocation(1).pb.BringToFront()
@@ -410,16 +410,16 @@ Partial Public Class Form1
                         ' until its bottom is 10 pixels below the container's top edge, then
                         ' lifted back out.
                         While tempGraphicLocation(grab_peg).pb.Top + tempGraphicLocation(grab_peg).pb.Height < holeGraphicLocation(1).pb.Top + 10
-                            cycleHand.move_down_amount(1, setKillCycles)
+                            handObject.move_down_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "down", 1)
                         End While
 
-                        sall.SoundLocation = appPath & "aobj_say_shape_no_match.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_shape_no_match.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        While picHand.Top > scans(selectedGraphic).y
-                            cycleHand.move_up_amount(1, setKillCycles)
+                        While picHand.Top > scans(scanLoc).y
+                            handObject.move_up_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "up", 1)
                             System.Windows.Forms.Application.DoEvents()
                         End While
@@ -429,11 +429,11 @@ Partial Public Class Form1
                         ' Lowers the object until its top is 60 pixels above the container,
                         ' and then the hand lets go.
                         While tempGraphicLocation(grab_peg).pb.Top < holeGraphicLocation(1).pb.Top - 60
-                            cycleHand.move_down_amount(1, setKillCycles)
+                            handObject.move_down_amount(1, setKillCycles)
                             move_amount(tempGraphicLocation(grab_peg), "down", 1)
                         End While
 
-                        form_hand_open(tempIndex(1))
+                        form_hand_open(closeAmount(1))
 
                         tempGraphicLocation(grab_peg).pb.BringToFront()
                         holeGraphicLocation(1).pb.BringToFront()
@@ -448,16 +448,16 @@ Partial Public Class Form1
                         End While
                         tempGraphicLocation(grab_peg).pb.Visible = False
 
-                        sall.SoundLocation = appPath & "aobj_paper_bag.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_paper_bag.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        sall.SoundLocation = appPath & "aobj_say_very_good.wav"
-                        sall.Load()
-                        sall.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        While picHand.Top > scans(selectedGraphic).y
-                            cycleHand.move_up_amount(1, setKillCycles / 2)
+                        While picHand.Top > scans(scanLoc).y
+                            handObject.move_up_amount(1, setKillCycles / 2)
                             Application.DoEvents()
                         End While
                         ' count is the index of the object now on the belt, running from 1 to
@@ -470,16 +470,16 @@ Partial Public Class Form1
                             picBack1.Image = Image.FromFile(globvars.appPath & "conveyer_rollers_active.jpg")
                             picBack1.Visible = True
 
-                            sall.SoundLocation = appPath & "aobj_conveyer.wav"
-                            sall.Load()
-                            sall.PlayLooping()
+                            player.SoundLocation = appPath & "aobj_conveyer.wav"
+                            player.Load()
+                            player.PlayLooping()
 
                             While tempGraphicLocation(count).pb.Left < scans(1).x
                                 tempGraphicLocation(count).pb.Left = tempGraphicLocation(count).pb.Left + 1
                                 kill_time(setKillCycles)
                                 Application.DoEvents()
                             End While
-                            sall.Stop()
+                            player.Stop()
 
                             picBack1.Left = 1
                             picBack1.Top = 550
@@ -495,20 +495,20 @@ Partial Public Class Form1
 
                 Else                                                        'nothing in hand
                     BADSTAT()
-                    While picHand.Top + cycleHand.getheight < holeGraphicLocation(1).pb.Top
-                        cycleHand.move_down_amount(1, setKillCycles)
+                    While picHand.Top + handObject.getheight < holeGraphicLocation(1).pb.Top
+                        handObject.move_down_amount(1, setKillCycles)
                     End While
 
                     form_hand_close(10)
 
-                    sall.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                    sall.Load()
-                    sall.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
 
                     form_hand_open(10)
 
-                    While picHand.Top > scans(selectedGraphic).y
-                        cycleHand.move_up_amount(1, setKillCycles)
+                    While picHand.Top > scans(scanLoc).y
+                        handObject.move_up_amount(1, setKillCycles)
                     End While
                 End If
             End If

@@ -13,7 +13,7 @@ Partial Public Class Form1
 
 #Region "DEMO"
     Public Sub Silverware()
-        Dim hand_row As Integer
+        Dim i As Integer
 
         ' Indexes 1 to 4 are used: stop 1 is the belt pickup spot, and stops 2 to 4 are the
         ' holders.
@@ -30,11 +30,11 @@ Partial Public Class Form1
         Dim pegboard_sprite() As graphic
         Dim pegboard_file(6) As String
         Dim scan_file(6) As String
-        Dim no_pickup(1) As Integer
+        Dim closeAmount(1) As Integer
 
         Dim randomize_on As Boolean
         Dim randomize_pegboard As Boolean
-        Dim trial_count As Integer
+        Dim k As Integer
 
         Dim wait_time As Integer
 
@@ -50,7 +50,7 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim pfb As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         Dim encoding As Boolean
 
@@ -64,11 +64,11 @@ Partial Public Class Form1
         wait_time = 500
 
         'Initialize scan stops:
-        For hand_row = 1 To 1
-            scanStop(hand_row).x = 0
-            scanStop(hand_row).y = 0
-            no_pickup(hand_row) = 10
-        Next hand_row
+        For i = 1 To 1
+            scanStop(i).x = 0
+            scanStop(i).y = 0
+            closeAmount(i) = 10
+        Next i
 
         ' This method holds the UI thread in long loops. Showing the form and calling DoEvents
         ' lets it paint, and lets pending messages be handled, before the blocking steps.
@@ -187,13 +187,13 @@ Partial Public Class Form1
         scanStop(4).y = position
 
 
-        For hand_row = 1 To 6                                             'show all items
-            showGraphic(scan_sprite(hand_row))                             'show all interactive bands
-        Next hand_row
+        For i = 1 To 6                                             'show all items
+            showGraphic(scan_sprite(i))                             'show all interactive bands
+        Next i
 
-        For hand_row = 1 To 3
-            showGraphic(pegboard_sprite(hand_row))
-        Next hand_row
+        For i = 1 To 3
+            showGraphic(pegboard_sprite(i))
+        Next i
 
         Settings.activityName = currentActivity
         Settings.activityStartTime = Now()                              'set start time
@@ -201,18 +201,18 @@ Partial Public Class Form1
         Settings.activityNumWrong = 0
         Settings.activityStatus = "Did not finish the activity"
         Application.DoEvents()
-        pfb.SoundLocation = appPath & "announce_silverware.wav"
-        pfb.Load()
+        player.SoundLocation = appPath & "announce_silverware.wav"
+        player.Load()
         ' PlaySync blocks until the announcement ends, so the hand does not move while it plays.
-        pfb.PlaySync()                                                  'announces what activity is
+        player.PlaySync()                                                  'announces what activity is
 
         'Move to first scan point:
         hand.move_right_until(scanStop(1).x - hand.getXOffSet, Settings.setKillCycles)
 
         current_scan = 1                                                'current_scan is the is set of instructions in scanstops. Initialized, then incremented each time a pick is made
-        pfb.SoundLocation = appPath & "aobj_scan_noise.wav"
-        pfb.Load()
-        pfb.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         ' stepCount = 1 means item 1 is the one on the belt. The value also selects which
         ' scan_sprite slides in.
@@ -224,9 +224,9 @@ Partial Public Class Form1
         picBack1.Top = 550
         picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
-        pfb.SoundLocation = appPath & "aobj_conveyer.wav"
-        pfb.Load()
-        pfb.PlayLooping()                                               'moving conveyor belt
+        player.SoundLocation = appPath & "aobj_conveyer.wav"
+        player.Load()
+        player.PlayLooping()                                               'moving conveyor belt
 
         ' Only the item numbered stepCount moves. It slides 1 px per pass from x -86 until its
         ' Left reaches scanStop(1).x (170).
@@ -237,7 +237,7 @@ Partial Public Class Form1
         Loop
 
         'Conveyer belt movement only.
-        pfb.Stop()                                                      'kill conveyor belt noise
+        player.Stop()                                                      'kill conveyor belt noise
         picBack1.Left = 1                                               'stop conveyor belt when band gets to hand
         picBack1.Top = 550
         picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
@@ -263,9 +263,9 @@ Partial Public Class Form1
                 ' the completion check are skipped.
                 If pressed_enter Then                                   'coin is dropped, send to process to exchange bands and hands.
                     Settings.activityNumPresses = Settings.activityNumPresses + 1      'increment timielapsedli presses
-                    pfb.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    pfb.Load()
-                    pfb.Play()
+                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    player.Load()
+                    player.Play()
 
                 Else
                     current_scan = current_scan + 1
@@ -273,9 +273,9 @@ Partial Public Class Form1
                     'Has hand finished first pass? If so, back to beginning:
                     If current_scan > 4 Then
                         current_scan = 1
-                        pfb.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        pfb.Load()
-                        pfb.PlayLooping()                               'begin scanning sound back at the beginning of band
+                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        player.Load()
+                        player.PlayLooping()                               'begin scanning sound back at the beginning of band
 
                         If holdItem = 0 Then
                             'Move the hand back to the beginning.
@@ -291,7 +291,7 @@ Partial Public Class Form1
                         End If
 
                         'We are at the beginning. Stop the scanning noise.
-                        pfb.Stop()
+                        player.Stop()
 
                     End If
 
@@ -299,9 +299,9 @@ Partial Public Class Form1
                     ' right after the hand has already moved back to stop 1.
                     If current_scan = 1 Then
                         'Announce going to next item.
-                        pfb.SoundLocation = appPath & "aobj_hand_next.wav"
-                        pfb.Load()
-                        pfb.Play()
+                        player.SoundLocation = appPath & "aobj_hand_next.wav"
+                        player.Load()
+                        player.Play()
 
                         ' Another item to the right.
                         Do While picHand.Left < scanStop(current_scan).x - hand.getXOffSet
@@ -317,9 +317,9 @@ Partial Public Class Form1
 
                     Else
                         'Announce going to next item.
-                        pfb.SoundLocation = appPath & "aobj_hand_next.wav"
-                        pfb.Load()
-                        pfb.Play()
+                        player.SoundLocation = appPath & "aobj_hand_next.wav"
+                        player.Load()
+                        player.Play()
 
                         ' Another item to the right.
                         Do While picHand.Left < scanStop(current_scan).x
@@ -335,9 +335,9 @@ Partial Public Class Form1
                     End If
 
                     'Reinitiate hand noise, as long as no coin
-                    pfb.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    pfb.Load()
-                    pfb.Play()
+                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    player.Load()
+                    player.Play()
 
                     Continue Do
                 End If
@@ -357,11 +357,11 @@ Partial Public Class Form1
                         holdItem = scanpegboard(current_scan).hasPeg
 
                         hand.move_down_until(scan_sprite(holdItem).pb.Top + scan_sprite(holdItem).YoffSet - hand.getYOffSet, setKillCycles)
-                        form_hand_close(no_pickup(1))                    'closes hand 
+                        form_hand_close(closeAmount(1))                    'closes hand 
 
-                        pfb.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        pfb.Load()
-                        pfb.Play()                                       'grab band noise 
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()                                       'grab band noise 
                         Do While picHand.Top > scanStop(current_scan).y                  ' This moves it up every step.
                             hand.move_up_amount(1, setKillCycles)
 
@@ -378,9 +378,9 @@ Partial Public Class Form1
                         'Start with the hand down, and then move the object(s) down until
                         ' the bottom of the held band encounters the top of the band below it.
 
-                        trial_count = 0
+                        k = 0
 
-                        ' trial_count counts the pixels moved down, so the For loop below lifts
+                        ' k counts the pixels moved down, so the For loop below lifts
                         ' hand and item by exactly the same amount. This puts them back at scan
                         ' height.
                         Do While scan_sprite(holdItem).pb.Top + scan_sprite(holdItem).pb.Height < scan_sprite(scanpegboard(current_scan).hasPeg).pb.Top
@@ -389,23 +389,23 @@ Partial Public Class Form1
 
                             move_amount(scan_sprite(holdItem), "down", 1)   'moves band down 1 pixel
 
-                            trial_count = trial_count + 1
+                            k = k + 1
                         Loop
 
                         ' The held band bottom has encountered the top of the band below it.
                         ' Put the band back up. Do not return it.
-                        pfb.SoundLocation = appPath & "aobj_coin_collide.wav"
-                        pfb.Load()
-                        pfb.PlaySync()                                      'sounds if band collides
+                        player.SoundLocation = appPath & "aobj_coin_collide.wav"
+                        player.Load()
+                        player.PlaySync()                                      'sounds if band collides
 
-                        pfb.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        pfb.Load()
-                        pfb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        For hand_row = 1 To trial_count
+                        For i = 1 To k
                             hand.move_up_amount(1, setKillCycles)
                             move_amount(scan_sprite(holdItem), "up", 1)
-                        Next hand_row
+                        Next i
                     End If
 
                 Else
@@ -418,9 +418,9 @@ Partial Public Class Form1
                         hand.move_down_until(picBack1.Top - scan_sprite(1).pb.Height - 200, setKillCycles)
 
                         form_hand_close(10)                                      'closes hand
-                        pfb.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        pfb.Load()
-                        pfb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
                         form_hand_open(10)
                         hand.move_up_until(scanStop(current_scan).y, setKillCycles)
                     Else
@@ -436,10 +436,10 @@ Partial Public Class Form1
                         holdItem = 0
 
 
-                        pfb.SoundLocation = appPath & "aobj_garbage_collide.wav"
-                        pfb.Load()
-                        pfb.PlaySync()                                      'sounds if band collides 
-                        form_hand_open(no_pickup(1))
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav"
+                        player.Load()
+                        player.PlaySync()                                      'sounds if band collides 
+                        form_hand_open(closeAmount(1))
                         Do While picHand.Top > scanStop(current_scan).y                          ' This moves it up every step.
                             hand.move_up_amount(1, setKillCycles)
                         Loop
@@ -469,9 +469,9 @@ Partial Public Class Form1
                         Loop
 
                         ' Have the computer say "No good here."
-                        pfb.SoundLocation = appPath & "aobj_say_not_belong.wav"
-                        pfb.Load()
-                        pfb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_not_belong.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         While picHand.Top > scanStop(current_scan).y
                             hand.move_up_amount(1, setKillCycles)
@@ -495,7 +495,7 @@ Partial Public Class Form1
                         Loop
 
                         ' When the band is full down, open the hand.
-                        form_hand_open(no_pickup(1))
+                        form_hand_open(closeAmount(1))
 
                         ' Make the pegboard top layer again.
 
@@ -519,14 +519,14 @@ Partial Public Class Form1
                         ' when another item is slid in.
                         scan_sprite(holdItem).pb.Visible = False
 
-                        pfb.SoundLocation = appPath & "aobj_garbage_collide.wav"
-                        pfb.Load()
-                        pfb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         ' Have the computer say "Very good."
-                        pfb.SoundLocation = appPath & "aobj_say_very_good.wav"
-                        pfb.Load()
-                        pfb.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         While picHand.Top > scanStop(current_scan).y
                             hand.move_up_amount(1, setKillCycles / 2)
@@ -550,9 +550,9 @@ Partial Public Class Form1
                             picBack1.Image = Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                             picBack1.Visible = True
 
-                            pfb.SoundLocation = appPath & "aobj_conveyer.wav"
-                            pfb.Load()
-                            pfb.PlayLooping()                               'moving conveyor belt
+                            player.SoundLocation = appPath & "aobj_conveyer.wav"
+                            player.Load()
+                            player.PlayLooping()                               'moving conveyor belt
 
                             Do While scan_sprite(stepCount).pb.Left < scanStop(1).x
                                 scan_sprite(stepCount).pb.Left = scan_sprite(stepCount).pb.Left + 1
@@ -561,7 +561,7 @@ Partial Public Class Form1
                             Loop
 
                             'Conveyer belt movement only.
-                            pfb.Stop()                                       'kill conveyor belt noise
+                            player.Stop()                                       'kill conveyor belt noise
                             picBack1.Left = 1                               'stop conveyor belt when band gets to hand
                             picBack1.Top = 550
                             If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
@@ -587,9 +587,9 @@ Partial Public Class Form1
                     Loop
                     form_hand_close(10)
 
-                    pfb.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                    pfb.Load()
-                    pfb.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
                     Do While picHand.Top > scanStop(current_scan).y
                         hand.move_up_amount(1, setKillCycles)
