@@ -11,7 +11,7 @@ Partial Public Class Form1
         Dim myhand As hand
         Dim busy(6) As Integer, gripSize(6) As Integer, prevBusy As Integer
         Dim stopCoord(0 To 5) As scanStops
-        Dim oAggr As Integer
+        Dim ballsInCan As Integer
 
         Dim lower As Integer, scanLength As Integer 'Hand
         Dim oDest() As graphic, oBasket() As graphic, iPeg() As pegInfo ' graphic info
@@ -29,7 +29,7 @@ Partial Public Class Form1
 
 
         ' Balls dropped into the can. The activity finishes at 3.
-        oAggr = 0 ' count the balls in the can
+        ballsInCan = 0 ' count the balls in the can
         clearPicBoxes() ' initialize screen stuff
         up_pressed = True
         pressed_esc = False
@@ -291,7 +291,7 @@ Partial Public Class Form1
                             End While
 
 
-                            ' A ball put back in a slot does not count toward oAggr, so it has to
+                            ' A ball put back in a slot does not count toward ballsInCan, so it has to
                             ' be picked up again.
                             pb(ScanNumber).hasPeg = prevBusy
 
@@ -347,14 +347,14 @@ Partial Public Class Form1
 
 
                         ' Records the last ball dropped into the can. Completion here depends only
-                        ' on oAggr.
+                        ' on ballsInCan.
                         pb(ScanNumber).hasPeg = prevBusy
 
                         prevBusy = 0
 
-                        ' This is the only place oAggr grows. Each ball counts once, because it is
+                        ' This is the only place ballsInCan grows. Each ball counts once, because it is
                         ' hidden and prevBusy is cleared.
-                        oAggr = oAggr + 1
+                        ballsInCan = ballsInCan + 1
 
                         ' return to top of scan
                         While picHand.Top > stopCoord(ScanNumber).y
@@ -389,7 +389,7 @@ Partial Public Class Form1
                 activityEndTime = Now()
                 ' The activity finishes only when all three balls are in the can. activityEndTime
                 ' is reset on every action, so it ends up as the time of the last one.
-                If oAggr <> 3 Then done = False
+                If ballsInCan <> 3 Then done = False
 
                 If done = True Then Exit While
 

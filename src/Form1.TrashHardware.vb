@@ -15,10 +15,10 @@ Partial Public Class Form1
 		
 		Dim k2 As Integer
 		Dim i As Integer
-		Dim max As Integer
+		Dim scanNumber As Integer
 		
 		' Stops 1 to 4 sit over the four items and stop 5 over the can. Index 0 is unused.
-		Dim shutter(5) As scanStops
+		Dim stopCoord(5) As scanStops
 		
 		
 		Dim shelfLoc As Integer 'y co-ordinate of shelf/conveyor
@@ -41,7 +41,7 @@ Partial Public Class Form1
 		Dim peg_held As Integer
 		Dim wrong As Boolean
 		Dim full As Boolean
-		Dim x As Boolean
+		Dim finished As Boolean
 		Dim pointA As Integer
 		Dim speed As Integer
 		Dim j As Integer
@@ -51,11 +51,11 @@ Partial Public Class Form1
 		stat = False
 		wrong = False
 		full = False
-		x = False
+		finished = False
 		speed = 550
 		For j = 1 To 5
-			shutter(j).x = 0
-			shutter(j).y = 0
+			stopCoord(j).x = 0
+			stopCoord(j).y = 0
 			handClosedPicture(j) = 10
 		Next
 		Me.Show()
@@ -83,17 +83,17 @@ Partial Public Class Form1
 		requiredSpace(5).requiredColor = "trash"
 		'''''''randomizing
 		Randomize()
-		Dim loopTarget As Integer
+		Dim swapIndex As Integer
 		
 		stat = True
 		If stat = True Then
-			' loopTarget is Int(3 * Rnd()) + 1, so it is always 1, 2 or 3. Only the first three
+			' swapIndex is Int(3 * Rnd()) + 1, so it is always 1, 2 or 3. Only the first three
 			' items trade places, and item 4 keeps its spot. The file and the color swap together,
 			' so each picture keeps its own color.
 			For j = 1 To 3
-				loopTarget = Int((3 * Rnd()) + 1)
-				switchStrings(pegInstance(j), pegInstance(loopTarget))
-				switchStrings(movePeg(j).color, movePeg(loopTarget).color)
+				swapIndex = Int((3 * Rnd()) + 1)
+				switchStrings(pegInstance(j), pegInstance(swapIndex))
+				switchStrings(movePeg(j).color, movePeg(swapIndex).color)
 			Next j
 		End If
 		set_file((appPath) & pegInstance(1), 1, movePeg(1), 0, 0)
@@ -117,18 +117,18 @@ Partial Public Class Form1
 		Hand_Filename = "hand_medium"
 		Timer_Hand.Interval = 25
 		myhand = New hand(3, pointB, "open", "hand_medium", 65, 165)
-		'''''''''set shutter
+		'''''''''set stopCoord
 		For j = 1 To 4
 			' Item left edge plus its offset minus the hand's offset lines the hand's grip point
 			' up over the item.
-			shutter(j).x = movePeg(j).pb.Left + movePeg(j).XoffSet - myhand.getXOffSet
-			shutter(j).y = pointB
+			stopCoord(j).x = movePeg(j).pb.Left + movePeg(j).XoffSet - myhand.getXOffSet
+			stopCoord(j).y = pointB
 		Next
 		For j = 5 To 5
 			' j - 4 maps stop 5 to obstacle(1), the can. The extra 50 shifts the stop left of the
 			' can's grip point.
-			shutter(j).x = obstacle(j - 4).pb.Left + obstacle(j - 4).XoffSet - myhand.getXOffSet - 50
-			shutter(j).y = pointB
+			stopCoord(j).x = obstacle(j - 4).pb.Left + obstacle(j - 4).XoffSet - myhand.getXOffSet - 50
+			stopCoord(j).y = pointB
 		Next
 		For j = 1 To 4
 			showGraphic(movePeg(j))
@@ -146,9 +146,9 @@ Partial Public Class Form1
 		player.Load()
 		' PlaySync blocks, so scanning starts only after the announcement ends.
 		player.PlaySync()
-		myhand.move_right_until((shutter(1).x), setKillCycles)
+		myhand.move_right_until((stopCoord(1).x), setKillCycles)
 		'''''''sound for scanning
-		max = 1
+		scanNumber = 1
 		player.SoundLocation = appPath & "aobj_scan_noise.wav"
 		player.Load()
 		player.Play()
@@ -170,9 +170,9 @@ SCAN:
 			player.Play()
 			GoTo SAY
 		End If
-		max = max + 1
-		If max > 5 Then
-			max = 1
+		scanNumber = scanNumber + 1
+		If scanNumber > 5 Then
+			scanNumber = 1
 			player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
 			player.Load()
 			player.PlayLooping()
@@ -182,19 +182,19 @@ SCAN:
 				' Holding an item, hand and item step left together one pixel at a time at a
 				' sixteenth of the usual delay. An empty hand moves at an eighth. Both stop 4 px
 				' short of stop 1, and the rightward loop below then closes those 4 px.
-				While (picHand.Left > (shutter(max).x - 4))
+				While (picHand.Left > (stopCoord(scanNumber).x - 4))
 					myhand.move_left_amount(1, setKillCycles / 16)
 					move_amount(movePeg(peg_held), "left", 1)
 				End While
 			Else
-				myhand.move_left_until((shutter(max).x - 4), setKillCycles / 8)
+				myhand.move_left_until((stopCoord(scanNumber).x - 4), setKillCycles / 8)
 			End If
 			player.Stop()
 		End If
 		player.SoundLocation = appPath & "aobj_hand_next.wav"
 		player.Load()
 		player.Play()
-		While (picHand.Left < shutter(max).x)
+		While (picHand.Left < stopCoord(scanNumber).x)
 			If peg_held > 0 Then
 				myhand.move_right_amount(1, setKillCycles)
 				move_amount(movePeg(peg_held), "right", 1)
@@ -207,10 +207,10 @@ SCAN:
 		player.Play()
 		GoTo SCAN
 SAY: 
-		If max >= 1 And max <= 4 Then
-			If requiredSpace(max).hasPeg > 0 Then ' puts peg on board
+		If scanNumber >= 1 And scanNumber <= 4 Then
+			If requiredSpace(scanNumber).hasPeg > 0 Then ' puts peg on board
 				If peg_held = 0 Then ' if no peg is held then pickup peg
-					peg_held = requiredSpace(max).hasPeg
+					peg_held = requiredSpace(scanNumber).hasPeg
 					'''''increase its box to the standard height for pickup the peg;
 					myhand.move_down_until((movePeg(peg_held).pb.Top + movePeg(peg_held).YoffSet - myhand.getYOffSet), setKillCycles)
 					''''''grab the peg
@@ -220,10 +220,10 @@ SAY:
 					player.Load()
 					player.Play()
 					''''after having grabbed the peg, raise until top fo the movePege is high enough
-					While picHand.Top > (shutter(max).y)
+					While picHand.Top > (stopCoord(scanNumber).y)
 						myhand.move_up_amount(1, setKillCycles)
 						move_amount(movePeg(peg_held), "up", 1)
-						requiredSpace(max).hasPeg = 0
+						requiredSpace(scanNumber).hasPeg = 0
 					End While
 				Else  ''''' if a peg is held
 					''''''mentioned the mistake to the user
@@ -232,7 +232,7 @@ SAY:
 					' amount, back to scanning height.
 					Dim k4 As Integer = 0
 					''''bringing the held peg down until bottom of the held peg is lower than the top of the place peg
-					While (movePeg(peg_held).pb.Top + movePeg(peg_held).pb.Height) < movePeg(requiredSpace(max).hasPeg).pb.Top
+					While (movePeg(peg_held).pb.Top + movePeg(peg_held).pb.Height) < movePeg(requiredSpace(scanNumber).hasPeg).pb.Top
 						myhand.move_down_amount(1, setKillCycles)
 						move_amount(movePeg(peg_held), "down", 1)
 						k4 = k4 + 1
@@ -261,8 +261,8 @@ SAY:
 					player.Load()
 					player.PlaySync()
 					form_hand_open(10)
-					myhand.move_up_until((shutter(max).y), setKillCycles)
-					' JUMP skips the drop code. With max at 1 to 4, the can branch is skipped too,
+					myhand.move_up_until((stopCoord(scanNumber).y), setKillCycles)
+					' JUMP skips the drop code. With scanNumber at 1 to 4, the can branch is skipped too,
 					' so control reaches the completion check.
 					GoTo JUMP
 				End If
@@ -272,25 +272,25 @@ SAY:
 					myhand.move_down_amount(1, setKillCycles)
 					move_amount(movePeg(peg_held), "down", 1)
 				End While
-				requiredSpace(max).hasPeg = peg_held
+				requiredSpace(scanNumber).hasPeg = peg_held
 				peg_held = 0
 				player.SoundLocation = appPath & "aobj_garbage_collide.wav"
 				player.Load()
 				player.PlaySync()
 				' peg_held is already 0 here, so the picture index is read back through the spot
 				' that now holds the item.
-				form_hand_open(handClosedPicture(requiredSpace(max).hasPeg))
+				form_hand_open(handClosedPicture(requiredSpace(scanNumber).hasPeg))
 				''''after having dropped the peg, raise until top of the place peg is high enough
-				While (picHand.Top > (shutter(max).y))
+				While (picHand.Top > (stopCoord(scanNumber).y))
 					myhand.move_up_amount(1, setKillCycles)
 				End While
 			End If
 		End If
 JUMP: 
-		If max >= 5 And max <= 5 Then
+		If scanNumber >= 5 And scanNumber <= 5 Then
 			If peg_held > 0 Then ' puts peg on board
 				''''bringing the held peg down until bottom of the held peg is lower than the top of the place peg
-				While (movePeg(peg_held).pb.Top < (obstacle(max - 4).pb.Top - movePeg(peg_held).pb.Height))
+				While (movePeg(peg_held).pb.Top < (obstacle(scanNumber - 4).pb.Top - movePeg(peg_held).pb.Height))
 					myhand.move_down_amount(1, setKillCycles)
 					move_amount(movePeg(peg_held), "down", 1)
 				End While
@@ -299,9 +299,9 @@ JUMP:
 				' The item goes to the front first and the can after it, so the can is drawn over
 				' the item and it seems to drop inside.
 				movePeg(peg_held).pb.BringToFront()
-				obstacle(max - 4).pb.BringToFront()
+				obstacle(scanNumber - 4).pb.BringToFront()
 				''''bringing the held peg down until bottom of the held peg is above barrier
-				While movePeg(peg_held).pb.Top < obstacle(max - 4).pb.Top
+				While movePeg(peg_held).pb.Top < obstacle(scanNumber - 4).pb.Top
 					move_amount(movePeg(peg_held), "down", 1)
 					kill_time(setKillCycles)
 				End While
@@ -313,9 +313,9 @@ JUMP:
 				player.Load()
 				player.PlaySync()
 				' Slot 5 records the last item thrown. It is not part of the completion check.
-				requiredSpace(max).hasPeg = peg_held
+				requiredSpace(scanNumber).hasPeg = peg_held
 				peg_held = 0
-				While picHand.Top > (shutter(max).y)
+				While picHand.Top > (stopCoord(scanNumber).y)
 					myhand.move_up_amount(1, setKillCycles)
 				End While
 			Else  ''''' if no peg is held
@@ -328,18 +328,18 @@ JUMP:
 				player.Load()
 				player.PlaySync()
 				form_hand_open(10)
-				While picHand.Top > (shutter(max).y)
+				While picHand.Top > (stopCoord(scanNumber).y)
 					myhand.move_up_amount(1, setKillCycles)
 				End While
 			End If
 		End If
-		x = True
+		finished = True
 		activityEndTime = Now
 		' Finished only when all four ground spots are empty and nothing is held.
 		For j = 1 To 4
-			If requiredSpace(j).hasPeg <> 0 Or peg_held <> 0 Then x = False
+			If requiredSpace(j).hasPeg <> 0 Or peg_held <> 0 Then finished = False
 		Next j
-		If x = True Then GoTo DONE
+		If finished = True Then GoTo DONE
 		GoTo SCAN
 DONE: 
 		activityStatus = "Finished the activity"
@@ -355,15 +355,15 @@ DONE:
 		
 		Dim myhand As hand
 		
-		Dim gap As Integer
+		Dim conveyorItem As Integer
 		Dim k1 As Integer
 		Dim k2 As Integer
 		Dim i As Integer
 		Dim j As Integer
-		Dim max As Integer
+		Dim scanNumber As Integer
 		
 		' Stop 1 is the conveyor pickup at x 170. Stops 2 and 3 are over the two jars.
-		Dim shutter(3) As scanStops
+		Dim stopCoord(3) As scanStops
 		Dim k3 As Integer
 		Dim shelfLoc As Integer 'y co-ordinate of shelf/conveyor
 		Dim peg() As pegInfo 'objects being moved around
@@ -385,7 +385,7 @@ DONE:
 		Dim peg_held As Integer
 		Dim wrong As Boolean
 		Dim full As Boolean
-		Dim x As Boolean
+		Dim finished As Boolean
 		Dim pointA As Integer
 		Dim speed As Integer
 		Dim stat As Boolean
@@ -394,11 +394,11 @@ DONE:
 		stat = False
 		full = False
 		wrong = False
-		x = False
+		finished = False
 		speed = 500
 		For j = 1 To 1
-			shutter(j).x = 0
-			shutter(j).y = 0
+			stopCoord(j).x = 0
+			stopCoord(j).y = 0
 			handClosedPicture(j) = 10
 		Next
 		Me.Show()
@@ -434,17 +434,17 @@ DONE:
 		requiredSpace(8).requiredColor = "bolts"
 		'''''''randomizing
 		Randomize()
-		Dim loopTarget As Integer
+		Dim swapIndex As Integer
 		
 		stat = True
 		If stat = True Then
-			' loopTarget runs 1 to 6, so any item can land anywhere. File and color swap together,
+			' swapIndex runs 1 to 6, so any item can land anywhere. File and color swap together,
 			' so each picture keeps its nuts or bolts color. This order is the order items arrive
 			' on the conveyor.
 			For j = 1 To 6
-				loopTarget = Int((6 * Rnd()) + 1)
-				switchStrings(pegInstance(j), pegInstance(loopTarget))
-				switchStrings(movePeg(j).color, movePeg(loopTarget).color)
+				swapIndex = Int((6 * Rnd()) + 1)
+				switchStrings(pegInstance(j), pegInstance(swapIndex))
+				switchStrings(movePeg(j).color, movePeg(swapIndex).color)
 			Next j
 		End If
 		full = True
@@ -452,10 +452,10 @@ DONE:
 			' Jar pictures and the colors in slots 7 and 8 swap together, keeping each jar's
 			' picture matched to the color it accepts.
 			For j = 1 To 2
-				loopTarget = Int((2 * Rnd()) + 1)
-				switchStrings(obstacleInstance(j), obstacleInstance(loopTarget))
-				'''''''once found it random position, switch all its info with loopTarget's info
-				switchStrings(requiredSpace(j + 6).requiredColor, requiredSpace(loopTarget + 6).requiredColor)
+				swapIndex = Int((2 * Rnd()) + 1)
+				switchStrings(obstacleInstance(j), obstacleInstance(swapIndex))
+				'''''''once found it random position, switch all its info with swapIndex's info
+				switchStrings(requiredSpace(j + 6).requiredColor, requiredSpace(swapIndex + 6).requiredColor)
 			Next j
 		End If
 		set_file((appPath) & pegInstance(1), 1, movePeg(1), 0, 5)
@@ -487,12 +487,12 @@ DONE:
 		Hand_Filename = "hand"
 		Timer_Hand.Interval = 25
 		myhand = New hand(3, pointB, "open", "hand", 75, 180)
-		shutter(1).x = 170
-		shutter(1).y = pointB
-		shutter(2).x = movePegBoard(1).pb.Left + movePegBoard(1).XoffSet - myhand.getXOffSet - 50
-		shutter(2).y = pointB
-		shutter(3).x = movePegBoard(2).pb.Left + movePegBoard(1).XoffSet - myhand.getXOffSet - 50
-		shutter(3).y = pointB
+		stopCoord(1).x = 170
+		stopCoord(1).y = pointB
+		stopCoord(2).x = movePegBoard(1).pb.Left + movePegBoard(1).XoffSet - myhand.getXOffSet - 50
+		stopCoord(2).y = pointB
+		stopCoord(3).x = movePegBoard(2).pb.Left + movePegBoard(1).XoffSet - myhand.getXOffSet - 50
+		stopCoord(3).y = pointB
 		For j = 1 To 6
 			showGraphic(movePeg(j))
 		Next
@@ -510,15 +510,15 @@ DONE:
 		player.PlaySync()
 		' Stop 1 is a raw x, so the hand's offset is subtracted here and at every return to stop
 		' 1. The jar stops already include it.
-		myhand.move_right_until((shutter(1).x - myhand.getXOffSet), setKillCycles)
+		myhand.move_right_until((stopCoord(1).x - myhand.getXOffSet), setKillCycles)
 		'''''''sound for scanning
-		max = 1
+		scanNumber = 1
 		player.SoundLocation = appPath & "aobj_scan_noise.wav"
 		player.Load()
 		player.Play()
-		gap = 0
+		conveyorItem = 0
 		''''''take each peg to right before pointB
-		gap = gap + 1
+		conveyorItem = conveyorItem + 1
 		picBack1.Left = 1
 		picBack1.Top = 550
 		picBack1.Image = System.Drawing.Image.FromFile((appPath) & "conveyer_rollers_active.jpg")
@@ -529,8 +529,8 @@ DONE:
 		player.PlayLooping()
 		' Rolls the item right one pixel per step until its left edge reaches stop 1. DoEvents
 		' lets each step be drawn.
-		While movePeg(gap).pb.Left < shutter(1).x
-			movePeg(gap).pb.Left = movePeg(gap).pb.Left + 1
+		While movePeg(conveyorItem).pb.Left < stopCoord(1).x
+			movePeg(conveyorItem).pb.Left = movePeg(conveyorItem).pb.Left + 1
 			kill_time(setKillCycles)
 			System.Windows.Forms.Application.DoEvents()
 		End While
@@ -555,27 +555,27 @@ SCAN:
 			player.Play()
 			GoTo SAY
 		End If
-		max = max + 1
-		If max > 3 Then
-			max = 1
+		scanNumber = scanNumber + 1
+		If scanNumber > 3 Then
+			scanNumber = 1
 			player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
 			player.Load()
 			player.PlayLooping()
 			If peg_held Then
-				While (picHand.Left > (shutter(max).x - myhand.getXOffSet))
+				While (picHand.Left > (stopCoord(scanNumber).x - myhand.getXOffSet))
 					myhand.move_left_amount(1, setKillCycles / 16)
 					move_amount(movePeg(peg_held), "left", 1)
 				End While
 			Else
-				myhand.move_left_until((shutter(max).x - myhand.getXOffSet), setKillCycles / 8)
+				myhand.move_left_until((stopCoord(scanNumber).x - myhand.getXOffSet), setKillCycles / 8)
 			End If
 			player.Stop()
 		End If
-		If max = 1 Then
+		If scanNumber = 1 Then
 			player.SoundLocation = appPath & "aobj_hand_next.wav"
 			player.Load()
 			player.Play()
-			While (picHand.Left < (shutter(max).x - myhand.getXOffSet))
+			While (picHand.Left < (stopCoord(scanNumber).x - myhand.getXOffSet))
 				If peg_held > 0 Then
 					myhand.move_right_amount(1, setKillCycles)
 					move_amount(movePeg(peg_held), "right", 1)
@@ -587,7 +587,7 @@ SCAN:
 			player.SoundLocation = appPath & "aobj_hand_next.wav"
 			player.Load()
 			player.Play()
-			While (picHand.Left < shutter(max).x)
+			While (picHand.Left < stopCoord(scanNumber).x)
 				If peg_held > 0 Then
 					myhand.move_right_amount(1, setKillCycles)
 					move_amount(movePeg(peg_held), "right", 1)
@@ -601,10 +601,10 @@ SCAN:
 		player.Play()
 		GoTo SCAN
 SAY: 
-		If max >= 1 And max <= 1 Then
-			If requiredSpace(max).hasPeg > 0 Then ' puts peg on board
+		If scanNumber >= 1 And scanNumber <= 1 Then
+			If requiredSpace(scanNumber).hasPeg > 0 Then ' puts peg on board
 				If peg_held = 0 Then ' if no peg is held then pickup peg
-					peg_held = requiredSpace(max).hasPeg
+					peg_held = requiredSpace(scanNumber).hasPeg
 					'''''increase its box to the standard height for pickup the peg;
 					myhand.move_down_until((movePeg(peg_held).pb.Top + movePeg(peg_held).YoffSet - myhand.getYOffSet), setKillCycles)
 					''''''grab the peg
@@ -614,17 +614,17 @@ SAY:
 					player.Load()
 					player.Play()
 					''''after having grabbed the peg, raise until top fo the movePege is high enough
-					While picHand.Top > (shutter(max).y)
+					While picHand.Top > (stopCoord(scanNumber).y)
 						myhand.move_up_amount(1, setKillCycles)
 						move_amount(movePeg(peg_held), "up", 1)
-						requiredSpace(max).hasPeg = 0
+						requiredSpace(scanNumber).hasPeg = 0
 					End While
 				Else  ''''' if a peg is held
 					''''''mentioned the mistake to the user
 					BADSTAT()
 					Dim k4 As Integer = 0
 					''''bringing the held peg down until bottom of the held peg is lower than the top of the place peg
-					While (movePeg(peg_held).pb.Top + movePeg(peg_held).pb.Height) < movePeg(requiredSpace(max).hasPeg).pb.Top
+					While (movePeg(peg_held).pb.Top + movePeg(peg_held).pb.Height) < movePeg(requiredSpace(scanNumber).hasPeg).pb.Top
 						myhand.move_down_amount(1, setKillCycles)
 						move_amount(movePeg(peg_held), "down", 1)
 						k4 = k4 + 1
@@ -651,7 +651,7 @@ SAY:
 					player.Load()
 					player.PlaySync()
 					form_hand_open(10)
-					myhand.move_up_until((shutter(max).y), setKillCycles)
+					myhand.move_up_until((stopCoord(scanNumber).y), setKillCycles)
 					GoTo JUMP
 				End If
 				While ((movePeg(peg_held).pb.Top + movePeg(peg_held).pb.Height) < picBack1.Top)
@@ -659,24 +659,24 @@ SAY:
 					move_amount(movePeg(peg_held), "down", 1)
 				End While
 				' Dropping at the pickup spot puts the item back on the conveyor.
-				requiredSpace(max).hasPeg = peg_held
+				requiredSpace(scanNumber).hasPeg = peg_held
 				peg_held = 0
 				player.SoundLocation = appPath & "aobj_garbage_collide.wav"
 				player.Load()
 				player.PlaySync()
 				form_hand_open(handClosedPicture(1))
 				''''after having dropped the peg, raise until top of the place peg is high enough
-				While (picHand.Top > (shutter(max).y))
+				While (picHand.Top > (stopCoord(scanNumber).y))
 					myhand.move_up_amount(1, setKillCycles)
 				End While
 			End If
 		End If
 JUMP: 
-		If max >= 2 And max <= 3 Then
+		If scanNumber >= 2 And scanNumber <= 3 Then
 			If peg_held > 0 Then ' puts peg on board
-				' max + 5 maps stop 2 to slot 7 and stop 3 to slot 8, which hold the colors
+				' scanNumber + 5 maps stop 2 to slot 7 and stop 3 to slot 8, which hold the colors
 				' accepted by the first and second jar.
-				If movePeg(peg_held).color <> requiredSpace(max + 5).requiredColor Then
+				If movePeg(peg_held).color <> requiredSpace(scanNumber + 5).requiredColor Then
 					''''''mentioned the mistake to the user
 					BADSTAT()
 					''''bringing the held peg down until bottom of the held peg is lower than the top of the place peg
@@ -692,7 +692,7 @@ JUMP:
 					player.SoundLocation = appPath & "aobj_say_not_belong.wav"
 					player.Load()
 					player.PlaySync()
-					While picHand.Top > (shutter(max).y)
+					While picHand.Top > (stopCoord(scanNumber).y)
 						myhand.move_up_amount(1, setKillCycles)
 						move_amount(movePeg(peg_held), "up", 1)
 						System.Windows.Forms.Application.DoEvents()
@@ -725,14 +725,14 @@ JUMP:
 					player.SoundLocation = appPath & "aobj_say_very_good.wav"
 					player.Load()
 					player.PlaySync()
-					While picHand.Top > (shutter(max).y)
+					While picHand.Top > (stopCoord(scanNumber).y)
 						myhand.move_up_amount(1, setKillCycles / 2)
 						System.Windows.Forms.Application.DoEvents()
 					End While
-					' After six correct drops gap reaches 7. No item is rolled in, and the check
+					' After six correct drops conveyorItem reaches 7. No item is rolled in, and the check
 					' below ends the activity.
-					gap = gap + 1
-					If gap < 7 Then
+					conveyorItem = conveyorItem + 1
+					If conveyorItem < 7 Then
 						'''''put a new peg in front of the conveyer
 						picBack1.Left = 1
 						picBack1.Top = 550
@@ -743,8 +743,8 @@ JUMP:
 						player.SoundLocation = appPath & "aobj_conveyer.wav"
 						player.Load()
 						player.PlayLooping()
-						While movePeg(gap).pb.Left < shutter(1).x
-							movePeg(gap).pb.Left = movePeg(gap).pb.Left + 1
+						While movePeg(conveyorItem).pb.Left < stopCoord(1).x
+							movePeg(conveyorItem).pb.Left = movePeg(conveyorItem).pb.Left + 1
 							kill_time(setKillCycles)
 							System.Windows.Forms.Application.DoEvents()
 						End While
@@ -755,7 +755,7 @@ JUMP:
 						picBack1.Image = System.Drawing.Image.FromFile((appPath) & "conveyer_rollers_inactive.jpg")
 						picBack1.Visible = True
 						' The newly arrived item becomes the one at the pickup spot.
-						requiredSpace(1).hasPeg = gap
+						requiredSpace(1).hasPeg = conveyorItem
 						peg_held = 0
 					End If
 				End If
@@ -769,18 +769,18 @@ JUMP:
 				player.Load()
 				player.PlaySync()
 				form_hand_open(10)
-				While picHand.Top > (shutter(max).y)
+				While picHand.Top > (stopCoord(scanNumber).y)
 					myhand.move_up_amount(1, setKillCycles)
 				End While
 			End If
 		End If
-		x = True
+		finished = True
 		activityEndTime = Now
-		' Finished only once all six items are sorted, with gap at 7.
-		If gap < 7 Then
-			x = False
+		' Finished only once all six items are sorted, with conveyorItem at 7.
+		If conveyorItem < 7 Then
+			finished = False
 		End If
-		If x = True Then GoTo DONE
+		If finished = True Then GoTo DONE
 		GoTo SCAN
 DONE: 
 		activityStatus = "Finished the activity"
