@@ -23,18 +23,18 @@ Partial Public Class Form1
         Dim filename_ptr As Integer
         Dim move_order(2) As Integer
         Dim slot_position(4) As Integer
-        Dim f As hand
+        Dim robotHand As hand
         Dim pic() As graphic
         Dim pic_box() As graphic
         Dim Hand_y As Integer
         Dim pegInfo() As pegInfo
         Dim pegboardInfo() As pegboardInfo
         Dim counter As Integer
-        Dim play_setup As Boolean
+        Dim matchCheck As Boolean
         Dim target_state As Boolean
         Dim shuffle_state As Boolean
         Dim i_end As Boolean
-        Dim play As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         Dim scan As Integer
 
 
@@ -54,7 +54,7 @@ Partial Public Class Form1
 
         shuffle_state = False
         target_state = False
-        play_setup = False
+        matchCheck = False
         i_end = False
 
         counter = 500
@@ -150,19 +150,19 @@ Partial Public Class Form1
         Hand_y = pic_box(1).pb.Top - pic(1).pb.Height - 230  'pics 1 and 3 are the same
         Hand_Filename = "hand"
         Timer_Hand.Interval = 25
-        f = New hand(3, Hand_y, "open", "hand", 75, 180)
+        robotHand = New hand(3, Hand_y, "open", "hand", 75, 180)
 
         For i = 1 To 2
             ' The object's left edge plus its XoffSet, minus the hand's XoffSet, lines up those
             ' two reference points when the hand stops here.
-            scan_stops(i).x = pic(i).pb.Left + pic(i).XoffSet - f.getXOffSet
-            scan_stops(i).y = Hand_y - f.getXOffSet
+            scan_stops(i).x = pic(i).pb.Left + pic(i).XoffSet - robotHand.getXOffSet
+            scan_stops(i).y = Hand_y - robotHand.getXOffSet
         Next i
 
 
         For i = 3 To 4
-            scan_stops(i).x = pic_box(i - 2).pb.Left + pic_box(i - 2).XoffSet - f.getXOffSet
-            scan_stops(i).y = Hand_y - f.getXOffSet
+            scan_stops(i).x = pic_box(i - 2).pb.Left + pic_box(i - 2).XoffSet - robotHand.getXOffSet
+            scan_stops(i).y = Hand_y - robotHand.getXOffSet
         Next i
 
         ' Bringing the pegs to front after the boards keeps the pegs drawn on top.
@@ -194,20 +194,20 @@ Partial Public Class Form1
 
         Application.DoEvents()
 
-        play.SoundLocation = appPath & "announce_colored_pegs.wav"
-        play.Load()
+        player.SoundLocation = appPath & "announce_colored_pegs.wav"
+        player.Load()
         ' The announcement finishes before the hand starts moving to stop 1.
-        play.PlaySync()
+        player.PlaySync()
 
 
-        f.move_right_until(scan_stops(1).x, setKillCycles)
+        robotHand.move_right_until(scan_stops(1).x, setKillCycles)
 
         scan = 1
-        play.SoundLocation = appPath & "aobj_scan_noise.wav"
-        play.Load()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
         ' Play is asynchronous. The next Load/Play on this player replaces it, so this noise only
         ' lasts until the next action.
-        play.Play()
+        player.Play()
 
 
         Do
@@ -224,20 +224,20 @@ Partial Public Class Form1
             ElseIf (pressed_enter) Then 'key of enter pressed
                 'pressed enter
                 activityNumPresses += 1
-                play.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                play.Load()
-                play.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
             Else    'scan over the boxes
                 scan += 1
                 If scan > 4 Then
                     scan = 1
 
-                    play.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    play.Load()
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    player.Load()
                     ' Loops for the whole trip back to stop 1 and is stopped once the hand
                     ' arrives.
-                    play.PlayLooping()
+                    player.PlayLooping()
 
 
                     'move the hand back (check to see if peg in hand...if so, move it)
@@ -246,42 +246,42 @@ Partial Public Class Form1
                         ' follows it. Dividing the delay by 16 makes the trip back faster than
                         ' forward scanning.
                         Do While picHand.Left > scan_stops(scan).x - 3
-                            f.move_left_amount(1, setKillCycles / 16)
+                            robotHand.move_left_amount(1, setKillCycles / 16)
                             move_amount(pic(peggie), "left", 1)
 
                         Loop
 
                     Else        'move it without the peg
                         ' Without a peg the hand moves in one call, at a delay divided by 8.
-                        f.move_left_until(scan_stops(scan).x - 3, setKillCycles / 8)
+                        robotHand.move_left_until(scan_stops(scan).x - 3, setKillCycles / 8)
 
                     End If
 
-                    play.Stop()
+                    player.Stop()
 
                 End If
 
-                play.SoundLocation = appPath & "aobj_hand_next.wav"
-                play.Load()
-                play.Play()
+                player.SoundLocation = appPath & "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
 
                 ' After a wrap, the hand was left 3 pixels short of stop 1. This loop takes those
                 ' pixels back, so the hand always ends exactly on the stop.
                 Do While picHand.Left < scan_stops(scan).x
                     If peggie > 0 Then
-                        f.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
                         move_amount(pic(peggie), "right", 1)
 
                     Else
-                        f.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
 
                     End If
 
                 Loop
 
-                play.SoundLocation = appPath & "aobj_scan_noise.wav"
-                play.Load()
-                play.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 Continue Do
 
@@ -299,17 +299,17 @@ Partial Public Class Form1
 
                         ' Lowers the hand so its Y offset meets the peg's YoffSet, then closes it
                         ' on the peg.
-                        f.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - f.getYOffSet, setKillCycles)
+                        robotHand.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - robotHand.getYOffSet, setKillCycles)
                         form_hand_close(10)
 
 
-                        play.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        play.Load()
-                        play.Play()
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
 
                         'now move the hand upwards
                         Do While picHand.Top > scan_stops(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
                             pegboardInfo(scan).hasPeg = 0
 
@@ -321,25 +321,25 @@ Partial Public Class Form1
                         ' The carried peg is lowered until it touches the peg already there, then
                         ' lifted again still in hand. pegboardInfo is left unchanged.
                         Do While pic(peggie).pb.Top + pic(peggie).pb.Height < pic(pegboardInfo(scan).hasPeg).pb.Top
-                            f.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(pic(peggie), "down", 1)
                         Loop
 
                         'play sounds (possibly 2)
-                        play.SoundLocation = appPath & "aobj_peg_collide.wav"
-                        play.Load()
+                        player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                        player.Load()
                         ' PlaySync blocks, so the collision sound finishes before the speech, and
                         ' both finish before the hand moves again.
-                        play.PlaySync()
+                        player.PlaySync()
 
-                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
 
                         Do While picHand.Top > scan_stops(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
 
                         Loop
@@ -353,23 +353,23 @@ Partial Public Class Form1
 
                         ' A grab at empty air, 200 pixels above where a peg's top would rest on
                         ' the table.
-                        f.move_down_until(picBack1.Top - pic(1).pb.Height - 200, setKillCycles)
+                        robotHand.move_down_until(picBack1.Top - pic(1).pb.Height - 200, setKillCycles)
 
                         'play sounds (possibly 1)
                         form_hand_close(10)
 
-                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
-                        f.move_up_until(scan_stops(scan).y, setKillCycles)
+                        robotHand.move_up_until(scan_stops(scan).y, setKillCycles)
 
                     Else    'holding a peg...can put it in an empty square......OK.....EMPTY BOX
 
                         'if here then the square was empty and we have a peg to place
                         Do While pic(peggie).pb.Top + pic(peggie).pb.Height < picBack1.Top
-                            f.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(pic(peggie), "down", 1)
 
                         Loop
@@ -379,14 +379,14 @@ Partial Public Class Form1
                         pegboardInfo(scan).hasPeg = peggie
                         peggie = 0
 
-                        play.SoundLocation = appPath & "aobj_peg_down_light.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_peg_down_light.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
 
                         Do While picHand.Top > scan_stops(scan).y      'move the hand up if a peg then a box...or if a box then move up.
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
 
                         Loop
 
@@ -409,34 +409,34 @@ Partial Public Class Form1
 
                         'place the peg back into the hole
                         Do While pic(peggie).pb.Top + pic(peggie).pb.Height < pic(pegboardInfo(scan).hasPeg).pb.Top
-                            f.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(pic(peggie), "down", 1)
 
                         Loop
 
-                        play.SoundLocation = appPath & "aobj_peg_collide.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
                         'now move the hand upwards
                         Do While picHand.Top > scan_stops(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
 
                         Loop
 
                     Else    'holding a peg and empty square......
 
-                        play_setup = True
+                        matchCheck = True
 
 
                         'if the colors match then drop them into the hole otherwise # #
-                        If play_setup = True Then
+                        If matchCheck = True Then
                             ' A peg enters a target only when its color matches, so a filled
                             ' target always holds a matching peg. That is why the end check only
                             ' tests that targets 3 and 4 are occupied.
@@ -446,7 +446,7 @@ Partial Public Class Form1
                                     'move down until you are at the top of the target hole)
 
 
-                                    f.move_down_amount(1, setKillCycles)
+                                    robotHand.move_down_amount(1, setKillCycles)
                                     move_amount(pic(peggie), "down", 1)
 
                                 Loop
@@ -464,14 +464,14 @@ Partial Public Class Form1
                                 Loop
 
 
-                                play.SoundLocation = appPath & "aobj_drop_peg.wav"
-                                play.Load()
-                                play.PlaySync()
+                                player.SoundLocation = appPath & "aobj_drop_peg.wav"
+                                player.Load()
+                                player.PlaySync()
 
 
-                                play.SoundLocation = appPath & "aobj_say_good_matching.wav"
-                                play.Load()
-                                play.PlaySync()
+                                player.SoundLocation = appPath & "aobj_say_good_matching.wav"
+                                player.Load()
+                                player.PlaySync()
 
 
                                 pegboardInfo(scan).hasPeg = peggie
@@ -480,7 +480,7 @@ Partial Public Class Form1
                                 'move the hand back to regular level
 
                                 Do While picHand.Top > scan_stops(scan).y
-                                    f.move_up_amount(1, setKillCycles)
+                                    robotHand.move_up_amount(1, setKillCycles)
 
                                 Loop
 
@@ -493,19 +493,19 @@ Partial Public Class Form1
                                 ' 500. The peg goes 40 pixels below the board top and is lifted
                                 ' back out still in hand.
                                 Do While pic(peggie).pb.Top + pic(peggie).pb.Height < pic_box(1).pb.Top + 40
-                                    f.move_down_amount(1, setKillCycles)
+                                    robotHand.move_down_amount(1, setKillCycles)
                                     move_amount(pic(peggie), "down", 1)
 
                                 Loop
 
 
-                                play.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
-                                play.Load()
-                                play.PlaySync()
+                                player.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
+                                player.Load()
+                                player.PlaySync()
 
                                 ' move the hand back up
                                 Do While picHand.Top > scan_stops(scan).y
-                                    f.move_up_amount(1, setKillCycles)
+                                    robotHand.move_up_amount(1, setKillCycles)
                                     move_amount(pic(peggie), "up", 1)
 
                                 Loop
@@ -521,13 +521,13 @@ Partial Public Class Form1
 
                     If pegboardInfo(scan).hasPeg > 0 Then        'look for peg if occupied
                         peggie = pegboardInfo(scan).hasPeg
-                        f.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - f.getYOffSet, setKillCycles)
+                        robotHand.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - robotHand.getYOffSet, setKillCycles)
                         form_hand_close(10)
 
 
 
                         Do While picHand.Top > scan_stops(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
 
                         Loop
@@ -541,22 +541,22 @@ Partial Public Class Form1
 
 
                         'Move down to the useless spots
-                        Do While picHand.Top + f.getheight < pic_box(1).pb.Top    'pic 3 and 4 are same
-                            f.move_down_amount(1, setKillCycles)
+                        Do While picHand.Top + robotHand.getheight < pic_box(1).pb.Top    'pic 3 and 4 are same
+                            robotHand.move_down_amount(1, setKillCycles)
 
                         Loop
 
                         form_hand_close(10)
 
-                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
 
                         'move the hand up
                         Do While picHand.Top > scan_stops(scan).y      'move the hand up if a peg then a box...or if a box then move up.
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
 
                         Loop
 
@@ -613,7 +613,7 @@ Partial Public Class Form1
         Dim filename_ptr As Integer
         Dim move_order(2) As Integer
         Dim slot_position(4) As Integer
-        Dim f As hand   'new hand.  if null, then no hand
+        Dim robotHand As hand   'new hand.  if null, then no hand
         Dim pic() As graphic   '0 is empty..1 is target, 2 is default (green) -color specific
         Dim pic_box() As graphic   '0 for initial , final for color matches
         Dim pegInfo() As pegInfo
@@ -621,11 +621,11 @@ Partial Public Class Form1
         Dim Hand_y As Integer
         Dim counter_pic As Integer
         Dim counter As Integer
-        Dim setup_play As Boolean
+        Dim matchCheck As Boolean
         Dim target_state As Boolean
         Dim shuffle_state As Boolean
         Dim i_end As Boolean
-        Dim play As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         Dim scan As Integer
 
 
@@ -646,7 +646,7 @@ Partial Public Class Form1
 
         shuffle_state = False
         target_state = False
-        setup_play = False
+        matchCheck = False
         i_end = False
 
         counter = 500
@@ -738,7 +738,7 @@ Partial Public Class Form1
         Hand_y = 50
         Hand_Filename = "suction"
         Timer_Hand.Interval = 25
-        f = New hand(3, Hand_y, "open", "suction", 74, 150)
+        robotHand = New hand(3, Hand_y, "open", "suction", 74, 150)
 
 
         'in each box
@@ -752,7 +752,7 @@ Partial Public Class Form1
 
         For i = 2 To 3
             'make the x offset for the actual object
-            scanstop_list(i).x = pic_box(i - 1).pb.Left + pic_box(i - 1).XoffSet - f.getXOffSet 'pic_box linke up with regular pegs
+            scanstop_list(i).x = pic_box(i - 1).pb.Left + pic_box(i - 1).XoffSet - robotHand.getXOffSet 'pic_box linke up with regular pegs
             scanstop_list(i).y = Hand_y
         Next i
 
@@ -773,17 +773,17 @@ Partial Public Class Form1
         Application.DoEvents()
 
 
-        play.SoundLocation = appPath & "announce_shoes.wav"
-        play.Load()
-        play.PlaySync()
+        player.SoundLocation = appPath & "announce_shoes.wav"
+        player.Load()
+        player.PlaySync()
 
 
-        f.move_right_until(scanstop_list(1).x, setKillCycles)
+        robotHand.move_right_until(scanstop_list(1).x, setKillCycles)
 
         scan = 1
-        play.SoundLocation = appPath & "aobj_scan_noise.wav"
-        play.Load()
-        play.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         ' Goes from 0 to 1 so that shoe 1 is the one carried in.
         counter_pic += 1
@@ -793,9 +793,9 @@ Partial Public Class Form1
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
-        play.SoundLocation = appPath & "aobj_conveyer.wav"
-        play.Load()
-        play.PlayLooping()
+        player.SoundLocation = appPath & "aobj_conveyer.wav"
+        player.Load()
+        player.PlayLooping()
 
         ' Moves one pixel per step with DoEvents so each shift is painted. From -86 this takes 243
         ' steps.
@@ -806,7 +806,7 @@ Partial Public Class Form1
         Loop
 
         ' Ends the looping belt sound once the shoe has stopped.
-        play.Stop()
+        player.Stop()
 
         picBack1.Left = 1
         picBack1.Top = 600
@@ -828,9 +828,9 @@ Partial Public Class Form1
             ElseIf (pressed_enter) Then 'key of enter pressed
                 'pressed enter
                 activityNumPresses += 1
-                play.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                play.Load()
-                play.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
             Else    'scan over the boxes
                 scan += 1
@@ -838,47 +838,47 @@ Partial Public Class Form1
                 If scan > 3 Then
                     scan = 1
 
-                    play.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    play.Load()
-                    play.PlayLooping()
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
 
 
                     'move the hand back (check to see if peg in hand...if so, move it)
                     If peggie <> 0 Then
                         Do While picHand.Left > scanstop_list(scan).x - 3
-                            f.move_left_amount(1, setKillCycles / 16)
+                            robotHand.move_left_amount(1, setKillCycles / 16)
                             move_amount(pic(peggie), "left", 1)
 
                         Loop
 
                     Else        'move it without the peg
-                        f.move_left_until(scanstop_list(scan).x - 3, setKillCycles / 8)
+                        robotHand.move_left_until(scanstop_list(scan).x - 3, setKillCycles / 8)
 
                     End If
 
-                    play.Stop()
+                    player.Stop()
 
                 End If
 
-                play.SoundLocation = appPath & "aobj_hand_next.wav"
-                play.Load()
-                play.Play()
+                player.SoundLocation = appPath & "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
 
                 Do While picHand.Left < scanstop_list(scan).x
                     If peggie > 0 Then
-                        f.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
                         move_amount(pic(peggie), "right", 1)
 
                     Else
-                        f.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
 
                     End If
 
                 Loop
 
-                play.SoundLocation = appPath & "aobj_scan_noise.wav"
-                play.Load()
-                play.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 Continue Do
 
@@ -894,16 +894,16 @@ Partial Public Class Form1
                         'hand not holding a peg
                         peggie = counter_pic   'get the color
 
-                        f.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - f.getYOffSet, setKillCycles)
+                        robotHand.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - robotHand.getYOffSet, setKillCycles)
                         form_hand_close(slot_position(peggie))
 
-                        play.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        play.Load()
-                        play.Play()
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
 
                         'now move the hand upwards
                         Do While picHand.Top > scanstop_list(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
                             pegboardInfo(scan).hasPeg = 0
 
@@ -913,22 +913,22 @@ Partial Public Class Form1
                         BADSTAT()
 
                         Do While pic(peggie).pb.Top + pic(peggie).pb.Height < pic(pegboardInfo(scan).hasPeg).pb.Top
-                            f.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(pic(peggie), "down", 1)
                         Loop
 
                         'play sounds (possibly 2)
-                        play.SoundLocation = appPath & "aobj_wafer_collide.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_wafer_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
-                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         Do While picHand.Top > scanstop_list(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
 
                         Loop
@@ -941,22 +941,22 @@ Partial Public Class Form1
                         BADSTAT()
 
                         ' A grab at empty air: 600 minus the shoe height, minus 200 more.
-                        f.move_down_until(picBack1.Top - pic(1).pb.Height - 200, setKillCycles)
+                        robotHand.move_down_until(picBack1.Top - pic(1).pb.Height - 200, setKillCycles)
 
                         form_hand_close(10)
 
-                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
-                        f.move_up_until(scanstop_list(scan).y, setKillCycles)
+                        robotHand.move_up_until(scanstop_list(scan).y, setKillCycles)
 
                     Else    'holding a peg...can put it in an empty square......OK.....EMPTY BOX
 
                         'if here then the square was empty and we have a peg to place
                         Do While pic(peggie).pb.Top + pic(peggie).pb.Height < picBack1.Top      'table top
-                            f.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(pic(peggie), "down", 1)
 
                         Loop
@@ -964,14 +964,14 @@ Partial Public Class Form1
                         pegboardInfo(scan).hasPeg = peggie
                         peggie = 0
 
-                        play.SoundLocation = appPath & "aobj_splat.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_splat.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(slot_position(pegboardInfo(scan).hasPeg))
 
                         Do While picHand.Top > scanstop_list(scan).y      'move the hand up if a peg then a box...or if a box then move up.
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         Loop
 
 
@@ -995,34 +995,34 @@ Partial Public Class Form1
 
                         'place the peg back into the hole
                         Do While pic(peggie).pb.Top + pic(peggie).pb.Height < pic(pegboardInfo(scan).hasPeg).pb.Top
-                            f.move_down_amount(1, setKillCycles)
+                            robotHand.move_down_amount(1, setKillCycles)
                             move_amount(pic(peggie), "down", 1)
 
                         Loop
 
-                        play.SoundLocation = appPath & "aobj_splat.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_splat.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
                         'now move the hand upwards
                         Do While picHand.Top > scanstop_list(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
 
                         Loop
 
                     Else    'holding a peg and empty square......
 
-                        setup_play = True
+                        matchCheck = True
 
 
                         'if the colors match then drop them into the hole otherwise # #
-                        If setup_play = True Then
+                        If matchCheck = True Then
 
                             'if the colors match then after hand is placed at the right height, drop the
                             ' peg otherwise (if wrong color, move peg over and up)
@@ -1034,7 +1034,7 @@ Partial Public Class Form1
                                     'move down until you are at the top of the target hole)
 
 
-                                    f.move_down_amount(1, setKillCycles)
+                                    robotHand.move_down_amount(1, setKillCycles)
                                     move_amount(pic(peggie), "down", 1)
 
                                 Loop
@@ -1052,13 +1052,13 @@ Partial Public Class Form1
                                 Loop
 
 
-                                play.SoundLocation = appPath & "aobj_splat.wav"
-                                play.Load()
-                                play.PlaySync()
+                                player.SoundLocation = appPath & "aobj_splat.wav"
+                                player.Load()
+                                player.PlaySync()
 
-                                play.SoundLocation = appPath & "aobj_say_good_matching.wav"
-                                play.Load()
-                                play.PlaySync()
+                                player.SoundLocation = appPath & "aobj_say_good_matching.wav"
+                                player.Load()
+                                player.PlaySync()
 
 
                                 ' if more then one peg bring in the next one
@@ -1072,9 +1072,9 @@ Partial Public Class Form1
                                     picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                                     picBack1.Visible = True
 
-                                    play.SoundLocation = appPath & "aobj_conveyer.wav"
-                                    play.Load()
-                                    play.PlayLooping()
+                                    player.SoundLocation = appPath & "aobj_conveyer.wav"
+                                    player.Load()
+                                    player.PlayLooping()
 
                                     Do While pic(counter_pic).pb.Left < scanstop_list(1).x + 7
                                         pic(counter_pic).pb.Left = pic(counter_pic).pb.Left + 1
@@ -1082,7 +1082,7 @@ Partial Public Class Form1
                                         Application.DoEvents()
                                     Loop
 
-                                    play.Stop()
+                                    player.Stop()
 
                                     picBack1.Left = 1
                                     picBack1.Top = 600
@@ -1102,7 +1102,7 @@ Partial Public Class Form1
                                 'move the hand back to regular level
 
                                 Do While picHand.Top > scanstop_list(scan).y
-                                    f.move_up_amount(1, setKillCycles)
+                                    robotHand.move_up_amount(1, setKillCycles)
 
                                 Loop
 
@@ -1112,19 +1112,19 @@ Partial Public Class Form1
                                 pic(peggie).pb.BringToFront()
 
                                 Do While pic(peggie).pb.Top + pic(peggie).pb.Height < pic_box(scan - 1).pb.Top - 1
-                                    f.move_down_amount(1, setKillCycles)
+                                    robotHand.move_down_amount(1, setKillCycles)
                                     move_amount(pic(peggie), "down", 1)
 
                                 Loop
 
 
-                                play.SoundLocation = appPath & "aobj_say_shoes_dont_match.wav"
-                                play.Load()
-                                play.PlaySync()
+                                player.SoundLocation = appPath & "aobj_say_shoes_dont_match.wav"
+                                player.Load()
+                                player.PlaySync()
 
                                 ' move the hand back up
                                 Do While picHand.Top > scanstop_list(scan).y
-                                    f.move_up_amount(1, setKillCycles)
+                                    robotHand.move_up_amount(1, setKillCycles)
                                     move_amount(pic(peggie), "up", 1)
 
                                 Loop
@@ -1140,12 +1140,12 @@ Partial Public Class Form1
 
                     If pegboardInfo(scan).hasPeg > 0 Then        'look for peg if occupied
                         peggie = pegboardInfo(scan).hasPeg
-                        f.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - f.getYOffSet, setKillCycles)
+                        robotHand.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - robotHand.getYOffSet, setKillCycles)
                         form_hand_close(slot_position(peggie))
 
 
                         Do While picHand.Top > scanstop_list(scan).y
-                            f.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                             move_amount(pic(peggie), "up", 1)
 
                         Loop
@@ -1158,9 +1158,9 @@ Partial Public Class Form1
                         ' and is spoken.
                         BADSTAT()
 
-                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        play.Load()
-                        play.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                     End If
 

@@ -17,7 +17,7 @@ Partial Public Class Form1
         Dim i             As Integer
         Dim index         As Integer
         ' Index 0 is unused; stops are numbered from 1 to match activeObj.
-        Dim sets(2)       As scanStops
+        Dim scanLocations(2)       As scanStops
         Dim sc(1)         As Integer
 
         Dim y_sc          As Integer
@@ -25,10 +25,10 @@ Partial Public Class Form1
         Dim peg()         As pegInfo
         Dim pegbaord()    As graphic
         Dim pegs()        As graphic
-        Dim pegbaord_name()    As String
+        Dim pegboard_name()    As String
         Dim peg_name()    As String
         ReDim peg_name(1)
-        ReDim pegbaord_name(1)
+        ReDim pegboard_name(1)
         Dim grasp_array(2)    As Integer
 
 
@@ -45,7 +45,7 @@ Partial Public Class Form1
         FrameActivity.Left = (Me.Width - FrameActivity.Width) / 2
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
-        Dim delairaudio As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         LabelActivity.Text = "Put the peg into the slot"
 
         Dim shuffle_pegs As Boolean
@@ -63,8 +63,8 @@ Partial Public Class Form1
 
         'Center the indicator and the hand with the scanning location
         For a = 1 To 2
-            sets(a).x = 0
-            sets(a).y = 0
+            scanLocations(a).x = 0
+            scanLocations(a).y = 0
             ' Grip value for each peg, passed to form_hand_close and form_hand_open.
             grasp_array(a) = 10
         Next a
@@ -83,7 +83,7 @@ Partial Public Class Form1
         ' hasPeg holds the pegs() index of the peg at a stop, or 0 when the stop is empty. Table
         ' spot 1 starts with peg 1.
         pegboard(1).hasPeg = 1
-        pegbaord_name(1) = "pegboard_wood_2.jpg"
+        pegboard_name(1) = "pegboard_wood_2.jpg"
         ' Slot entries come after the table-spot entries, so the single slot is pegboard(2).
         pegboard(2).requiredColor = "wood"
 
@@ -109,7 +109,7 @@ Partial Public Class Form1
         If shuffle_pegboards = True Then
             For i = 1 To 1
                 index = CInt(Int((1 * Rnd()) + 1))
-                Call switchStrings(pegbaord_name(i), pegbaord_name(index))
+                Call switchStrings(pegboard_name(i), pegboard_name(index))
                 ' The +1 maps the shuffle index onto the slot entries, which start after the one
                 ' table spot.
                 Call switchStrings(pegboard(i + 1).requiredColor, pegboard(index + 1).requiredColor)
@@ -118,7 +118,7 @@ Partial Public Class Form1
         End If
 
         set_file(appPath & peg_name(1), 1, pegs(1), 0, 0)
-        set_file(appPath & pegbaord_name(1), 3, pegbaord(1), 90, 60)
+        set_file(appPath & pegboard_name(1), 3, pegbaord(1), 90, 60)
         set_location(200, 430, pegs(1).pb)
 
         set_location(600, 500, pegbaord(1).pb)
@@ -136,15 +136,15 @@ Partial Public Class Form1
         For a = 1 To 1
             ' Subtracting the hand's offset puts the hand's grip over the graphic's grab point
             ' rather than over its left edge.
-            sets(a).x = pegs(a).pb.Left + pegs(a).XoffSet - hand.getXOffSet()
-            sets(a).y = y_sc - hand.getXOffSet()
+            scanLocations(a).x = pegs(a).pb.Left + pegs(a).XoffSet - hand.getXOffSet()
+            scanLocations(a).y = y_sc - hand.getXOffSet()
         Next a
 
         For i = 2 To 2
             ' Slot stop i uses pegboard graphic i - 1, the same mapping used as activeObj - 1
             ' further down.
-            sets(i).x = pegbaord(i - 1).pb.Left + pegbaord(i - 1).XoffSet - hand.getXOffSet()
-            sets(i).y = y_sc - hand.getXOffSet()
+            scanLocations(i).x = pegbaord(i - 1).pb.Left + pegbaord(i - 1).XoffSet - hand.getXOffSet()
+            scanLocations(i).y = y_sc - hand.getXOffSet()
         Next i
 
         'put scene into correct order
@@ -170,18 +170,18 @@ Partial Public Class Form1
         activityStatus = "Did not finish the activity"
         Application.DoEvents()
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        delairaudio.SoundLocation = appPath & "announce_1_wood_peg_in_slot.wav"
-        delairaudio.Load()
+        player.SoundLocation = appPath & "announce_1_wood_peg_in_slot.wav"
+        player.Load()
         ' PlaySync blocks, so the hand does not move until the announcement has ended.
-        delairaudio.PlaySync()
-        hand.move_right_until(sets(1).x, setKillCycles)
+        player.PlaySync()
+        hand.move_right_until(scanLocations(1).x, setKillCycles)
 
 
         activeObj = 1
-        delairaudio.SoundLocation = appPath & "aobj_scan_noise.wav"
-        delairaudio.Load()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
         ' Play returns at once, so the scan sound plays while the activity waits for the switch.
-        delairaudio.Play()
+        player.Play()
 
         Do
             ' DoEvents before and after the wait lets pending input and painting be processed
@@ -198,9 +198,9 @@ Partial Public Class Form1
             If pressed_enter = True Then
 
                 activityNumPresses = activityNumPresses + 1
-                delairaudio.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                delairaudio.Load()
-                delairaudio.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
                 ' A press skips the scan advance, so the hand stays on the same stop. The handler
                 ' falls through both stop-range blocks and then reaches the completion check.
                 GoTo 1001
@@ -209,35 +209,35 @@ Partial Public Class Form1
             If activeObj > 2 Then
 
                 activeObj = 1
-                delairaudio.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                delairaudio.Load()
-                delairaudio.PlayLooping()
+                player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                player.Load()
+                player.PlayLooping()
 
                 ' Past the last stop the hand returns to stop 1 using a fraction of setKillCycles
                 ' per step while the looping sound plays. A held peg is moved with the hand one
                 ' step at a time so it stays in the grip.
                 If graspW = 0 Then
                     ' The hand is empty, so it can travel back to stop 1 without dragging a peg.
-                    hand.move_left_until(sets(activeObj).x - 1, setKillCycles / 8)
+                    hand.move_left_until(scanLocations(activeObj).x - 1, setKillCycles / 8)
                 Else
                     ' This loop ends with the hand at or left of one pixel short of stop 1, so the
                     ' rightward loop below always finishes the approach.
-                    While picHand.Left > sets(activeObj).x - 1
+                    While picHand.Left > scanLocations(activeObj).x - 1
                         hand.move_left_amount(1, setKillCycles / 16)
                         move_amount(pegs(graspW), "left", 1)
                     End While
                 End If
-                delairaudio.Stop()
+                player.Stop()
 
             End If
 
-            delairaudio.SoundLocation = appPath & "aobj_hand_next.wav"
-            delairaudio.Load()
-            delairaudio.Play()
+            player.SoundLocation = appPath & "aobj_hand_next.wav"
+            player.Load()
+            player.Play()
 
             ' Steps only while the hand is left of the stop, so it halts as soon as it reaches the
             ' stop's x.
-            While picHand.Left < sets(activeObj).x
+            While picHand.Left < scanLocations(activeObj).x
 
                 If graspW > 0 Then
                     hand.move_right_amount(1, setKillCycles)
@@ -248,9 +248,9 @@ Partial Public Class Form1
             End While
 
 
-            delairaudio.SoundLocation = appPath & "aobj_scan_noise.wav"
-            delairaudio.Load()
-            delairaudio.Play()
+            player.SoundLocation = appPath & "aobj_scan_noise.wav"
+            player.Load()
+            player.Play()
             ' Without a press the completion check is skipped, so the activity can only finish
             ' right after a press.
             Continue Do
@@ -273,11 +273,11 @@ Partial Public Class Form1
                     hand.move_down_until(pegs(graspW).pb.Top + pegs(graspW).YoffSet - hand.getYOffSet, setKillCycles)
                     form_hand_close(grasp_array(graspW))
 
-                    delairaudio.SoundLocation = appPath & "aobj_grab_peg.wav"
-                    delairaudio.Load()
-                    delairaudio.Play()
+                    player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                    player.Load()
+                    player.Play()
                     ' The hand rises to scan height carrying the peg with it step by step.
-                    While picHand.Top > sets(activeObj).y
+                    While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
                         move_amount(pegs(graspW), "up", 1)
                         ' The spot is marked empty as soon as the peg starts rising.
@@ -291,13 +291,13 @@ Partial Public Class Form1
                         move_amount(pegs(graspW), "down", 1)
                     End While
 
-                    delairaudio.SoundLocation = appPath & "aobj_peg_collide.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
-                    delairaudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
-                    While picHand.Top > sets(activeObj).y
+                    player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                    player.Load()
+                    player.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                    player.Load()
+                    player.PlaySync()
+                    While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
                         move_amount(pegs(graspW), "up", 1)
                     End While
@@ -313,11 +313,11 @@ Partial Public Class Form1
                     ' sees and hears the error.
                     hand.move_down_until(picBack1.Top - pegs(1).pb.Height - 200, setKillCycles)
                     form_hand_close(10)
-                    delairaudio.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
-                    hand.move_up_until(sets(activeObj).y, setKillCycles)
+                    hand.move_up_until(scanLocations(activeObj).y, setKillCycles)
                     GoTo 5010
 
 5011:               While pegs(graspW).pb.Top + pegs(graspW).pb.Height < picBack1.Top
@@ -331,12 +331,12 @@ Partial Public Class Form1
                     ' index back through hasPeg, because graspW is already 0 at that point.
                     pegboard(activeObj).hasPeg = graspW
                     graspW = 0
-                    delairaudio.SoundLocation = appPath & "aobj_peg_down_light.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_peg_down_light.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(grasp_array(pegboard(activeObj).hasPeg))
 
-                    While picHand.Top > sets(activeObj).y
+                    While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
                     End While
 
@@ -358,13 +358,13 @@ Partial Public Class Form1
                             move_amount(pegs(graspW), "down", 1)
                         End While
 
-                        delairaudio.SoundLocation = appPath & "aobj_peg_collide.wav"
-                        delairaudio.Load()
-                        delairaudio.PlaySync()
-                        delairaudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        delairaudio.Load()
-                        delairaudio.PlaySync()
-                        While picHand.Top > sets(activeObj).y
+                        player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
+                        While picHand.Top > scanLocations(activeObj).y
                             hand.move_up_amount(1, setKillCycles)
                             move_amount(pegs(graspW), "up", 1)
                         End While
@@ -390,10 +390,10 @@ Partial Public Class Form1
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "down", 1)
                             End While
-                            delairaudio.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
-                            delairaudio.Load()
-                            delairaudio.PlaySync()
-                            While picHand.Top > sets(activeObj).y
+                            player.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
+                            player.Load()
+                            player.PlaySync()
+                            While picHand.Top > scanLocations(activeObj).y
                                 hand.move_up_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "up", 1)
                             End While
@@ -421,19 +421,19 @@ Partial Public Class Form1
                                 kill_time(setKillCycles)
                             End While
 
-                            delairaudio.SoundLocation = appPath & "aobj_drop_peg.wav"
-                            delairaudio.Load()
-                            delairaudio.PlaySync()
+                            player.SoundLocation = appPath & "aobj_drop_peg.wav"
+                            player.Load()
+                            player.PlaySync()
 
-                            delairaudio.SoundLocation = appPath & "aobj_say_very_good.wav"
-                            delairaudio.Load()
-                            delairaudio.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                            player.Load()
+                            player.PlaySync()
 
                             ' The slot records the peg and the hand is emptied only after the
                             ' praise has finished, because PlaySync blocks.
                             pegboard(activeObj).hasPeg = graspW
                             graspW = 0
-                            While picHand.Top > sets(activeObj).y
+                            While picHand.Top > scanLocations(activeObj).y
                                 hand.move_up_amount(1, setKillCycles)
                             End While
 
@@ -452,7 +452,7 @@ Partial Public Class Form1
                     hand.move_down_until(pegs(graspW).pb.Top + pegs(graspW).YoffSet - hand.getYOffSet, setKillCycles)
                     form_hand_close(grasp_array(graspW))
 
-                    While picHand.Top > sets(activeObj).y
+                    While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
 
                         move_amount(pegs(graspW), "up", 1)
@@ -471,11 +471,11 @@ Partial Public Class Form1
                         hand.move_down_amount(1, setKillCycles)
                     End While
                     form_hand_close(10)
-                    delairaudio.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
-                    While picHand.Top > sets(activeObj).y
+                    While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
                     End While
                 End If
@@ -525,10 +525,10 @@ Partial Public Class Form1
         Dim peg()         As pegInfo
         Dim pegbaord()    As graphic
         Dim pegs()        As graphic
-        Dim pegbaord_name()    As String
+        Dim pegboard_name()    As String
         Dim peg_name()    As String
         ReDim peg_name(2)
-        ReDim pegbaord_name(2)
+        ReDim pegboard_name(2)
         Dim grasp_array(4)    As Integer
 
         clearPicBoxes()
@@ -540,7 +540,7 @@ Partial Public Class Form1
         FrameActivity.Left = (Me.Width - FrameActivity.Width) / 2
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
-        Dim delairaudio As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         LabelActivity.Text = "Put the pegs into the slots"
 
         Dim shuffle_pegs As Boolean
@@ -579,10 +579,10 @@ Partial Public Class Form1
         peg_name(2) = "peg_wood.jpg"
         pegs(2).color = "wood"
         pegboard(2).hasPeg = 2
-        pegbaord_name(1) = "pegboard_wood_2.jpg"
+        pegboard_name(1) = "pegboard_wood_2.jpg"
         pegboard(3).requiredColor = "wood"
 
-        pegbaord_name(2) = "pegboard_wood_2.jpg"
+        pegboard_name(2) = "pegboard_wood_2.jpg"
         pegboard(4).requiredColor = "wood"
 
 
@@ -602,7 +602,7 @@ Partial Public Class Form1
         If shuffle_pegboards = True Then
             For i = 1 To 2
                 index = CInt(Int((2 * Rnd()) + 1))
-                Call switchStrings(pegbaord_name(i), pegbaord_name(index))
+                Call switchStrings(pegboard_name(i), pegboard_name(index))
                 ' The +2 skips the two table-spot entries, so each colour follows its pegboard
                 ' image into slots 3-4.
                 Call switchStrings(pegboard(i + 2).requiredColor, pegboard(index + 2).requiredColor)
@@ -615,9 +615,9 @@ Partial Public Class Form1
 
         set_file(appPath & peg_name(1), 1, pegs(1), 0, 0)
         set_file(appPath & peg_name(2), 2, pegs(2), 0, 0)
-        set_file(appPath & pegbaord_name(1), 3, pegbaord(1), 90, 60)
+        set_file(appPath & pegboard_name(1), 3, pegbaord(1), 90, 60)
 
-        set_file(appPath & pegbaord_name(2), 4, pegbaord(2), 90, 60)
+        set_file(appPath & pegboard_name(2), 4, pegbaord(2), 90, 60)
         'Place the graphic on the screen
         set_location(125, 430, pegs(1).pb)
         set_location(300, 430, pegs(2).pb)
@@ -664,16 +664,16 @@ Partial Public Class Form1
         activityStatus = "Did not finish the activity"
         Application.DoEvents()
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-        delairaudio.SoundLocation = appPath & "announce_wood_pegs_in_slots.wav"
-        delairaudio.Load()
-        delairaudio.PlaySync()
+        player.SoundLocation = appPath & "announce_wood_pegs_in_slots.wav"
+        player.Load()
+        player.PlaySync()
         hand.move_right_until(scanLocations(1).x, setKillCycles)
 
 
         activeObj = 1
-        delairaudio.SoundLocation = appPath & "aobj_scan_noise.wav"
-        delairaudio.Load()
-        delairaudio.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do
             Application.DoEvents()
@@ -687,18 +687,18 @@ Partial Public Class Form1
             If pressed_enter = True Then
 
                 activityNumPresses = activityNumPresses + 1
-                delairaudio.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                delairaudio.Load()
-                delairaudio.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
                 GoTo 1001
             End If
             activeObj = activeObj + 1
             If activeObj > 4 Then
 
                 activeObj = 1
-                delairaudio.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                delairaudio.Load()
-                delairaudio.PlayLooping()
+                player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                player.Load()
+                player.PlayLooping()
 
                 If graspW = 0 Then
                     hand.move_left_until(scanLocations(activeObj).x - 3, setKillCycles / 8)
@@ -710,14 +710,14 @@ Partial Public Class Form1
                         move_amount(pegs(graspW), "left", 1)
                     End While
                 End If
-                delairaudio.Stop()
+                player.Stop()
 
 
             End If
 
-            delairaudio.SoundLocation = appPath & "aobj_hand_next.wav"
-            delairaudio.Load()
-            delairaudio.Play()
+            player.SoundLocation = appPath & "aobj_hand_next.wav"
+            player.Load()
+            player.Play()
 
             While picHand.Left < scanLocations(activeObj).x
 
@@ -728,9 +728,9 @@ Partial Public Class Form1
                     hand.move_right_amount(1, setKillCycles)
                 End If
             End While
-            delairaudio.SoundLocation = appPath & "aobj_scan_noise.wav"
-            delairaudio.Load()
-            delairaudio.Play()
+            player.SoundLocation = appPath & "aobj_scan_noise.wav"
+            player.Load()
+            player.Play()
             Continue Do
 
             ''''''' buttons list down the left side ''''''''''
@@ -750,9 +750,9 @@ Partial Public Class Form1
                     hand.move_down_until(pegs(graspW).pb.Top + pegs(graspW).YoffSet - hand.getYOffSet, setKillCycles)
                     form_hand_close(grasp_array(graspW))
 
-                    delairaudio.SoundLocation = appPath & "aobj_grab_peg.wav"
-                    delairaudio.Load()
-                    delairaudio.Play()
+                    player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                    player.Load()
+                    player.Play()
                     While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
                         move_amount(pegs(graspW), "up", 1)
@@ -769,12 +769,12 @@ Partial Public Class Form1
                         move_amount(pegs(graspW), "down", 1)
                     End While
 
-                    delairaudio.SoundLocation = appPath & "aobj_peg_collide.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
-                    delairaudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                    player.Load()
+                    player.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                    player.Load()
+                    player.PlaySync()
                     While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
                         move_amount(pegs(graspW), "up", 1)
@@ -788,9 +788,9 @@ Partial Public Class Form1
                     Call BADSTAT()
                     hand.move_down_until(picBack1.Top - pegs(1).pb.Height - 200, setKillCycles)
                     form_hand_close(10)
-                    delairaudio.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
                     hand.move_up_until(scanLocations(activeObj).y, setKillCycles)
                     GoTo 5003
@@ -803,9 +803,9 @@ Partial Public Class Form1
 
                     pegboard(activeObj).hasPeg = graspW
                     graspW = 0
-                    delairaudio.SoundLocation = appPath & "aobj_peg_down_light.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_peg_down_light.wav"
+                    player.Load()
+                    player.PlaySync()
                     ' Reads the dropped peg's index through hasPeg, since graspW was cleared on
                     ' the line above.
                     form_hand_open(grasp_array(pegboard(activeObj).hasPeg))
@@ -832,12 +832,12 @@ Partial Public Class Form1
                             move_amount(pegs(graspW), "down", 1)
                         End While
 
-                        delairaudio.SoundLocation = appPath & "aobj_peg_collide.wav"
-                        delairaudio.Load()
-                        delairaudio.PlaySync()
-                        delairaudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        delairaudio.Load()
-                        delairaudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
                         While picHand.Top > scanLocations(activeObj).y
                             hand.move_up_amount(1, setKillCycles)
                             move_amount(pegs(graspW), "up", 1)
@@ -858,9 +858,9 @@ Partial Public Class Form1
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "down", 1)
                             End While
-                            delairaudio.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
-                            delairaudio.Load()
-                            delairaudio.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
+                            player.Load()
+                            player.PlaySync()
                             While picHand.Top > scanLocations(activeObj).y
                                 hand.move_up_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "up", 1)
@@ -884,13 +884,13 @@ Partial Public Class Form1
                                 kill_time(setKillCycles)
                             End While
 
-                            delairaudio.SoundLocation = appPath & "aobj_drop_peg.wav"
-                            delairaudio.Load()
-                            delairaudio.PlaySync()
+                            player.SoundLocation = appPath & "aobj_drop_peg.wav"
+                            player.Load()
+                            player.PlaySync()
 
-                            delairaudio.SoundLocation = appPath & "aobj_say_very_good.wav"
-                            delairaudio.Load()
-                            delairaudio.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                            player.Load()
+                            player.PlaySync()
 
                             pegboard(activeObj).hasPeg = graspW
                             graspW = 0
@@ -929,9 +929,9 @@ Partial Public Class Form1
                         hand.move_down_amount(1, setKillCycles)
                     End While
                     form_hand_close(10)
-                    delairaudio.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                    delairaudio.Load()
-                    delairaudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
                     While picHand.Top > scanLocations(activeObj).y
                         hand.move_up_amount(1, setKillCycles)
