@@ -24,7 +24,7 @@ Partial Public Class Form1
         up_pressed = True : pressed_esc = False
         FrameActivity.Visible = False : FrameActivity.Left = (Me.Width - FrameActivity.Width) / 2 : FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2 : FrameActivity.Visible = True
 
-        Dim rbiAudio As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Put the crayons in the crayon box"
 
@@ -61,7 +61,7 @@ Partial Public Class Form1
         ypixel = 25
         Hand_Filename = "hand_narrow"
         Timer_Hand.Interval = 25
-        Dim waves As New hand(3, ypixel, "open", "hand_narrow", 90, 173)
+        Dim robotHand As New hand(3, ypixel, "open", "hand_narrow", 90, 173)
 
         ' A stop is where the hand's grip point goes: the middle of a crayon, or the box's next
         ' free slot. The box stop moves 40 px right after each deposit: 760, 800, 840, 880.
@@ -74,52 +74,52 @@ Partial Public Class Form1
         activityStartTime = Now() : activityNumPresses = 0 : activityNumWrong = 0 : activityStatus = "Did not finish the activity"
         System.Windows.Forms.Application.DoEvents()
 
-        rbiAudio.SoundLocation = appPath & "announce_crayons.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+        player.SoundLocation = appPath & "announce_crayons.wav" : player.Load() : player.PlaySync()
 
-        waves.move_right_until(scanMarker(1).x - waves.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position
-        rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+        robotHand.move_right_until(scanMarker(1).x - robotHand.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position
+        player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
 
         While True
             System.Windows.Forms.Application.DoEvents()
             wait_for_step()
             System.Windows.Forms.Application.DoEvents()
             If pressed_esc Then Settings.activityEndTime = Now() : write_stats() : Exit Sub
-            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : rbiAudio.SoundLocation = appPath & "aobj_enter_pressed.wav" : rbiAudio.Load() : rbiAudio.Play() : GoTo DONEWITHSTEP
+            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : player.SoundLocation = appPath & "aobj_enter_pressed.wav" : player.Load() : player.Play() : GoTo DONEWITHSTEP
             step_num = step_num + 1
             ' After the box the hand goes back to stop 1, carrying any crayon it holds.
             If step_num > 5 Then
-                step_num = 1 : rbiAudio.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : rbiAudio.Load() : rbiAudio.PlayLooping()
-                While picHand.Left > scanMarker(step_num).x - waves.getXOffSet()
-                    waves.move_left_amount(1, setKillCycles / 16)
+                step_num = 1 : player.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : player.Load() : player.PlayLooping()
+                While picHand.Left > scanMarker(step_num).x - robotHand.getXOffSet()
+                    robotHand.move_left_amount(1, setKillCycles / 16)
                     If curPeg > 0 Then move_amount(CRAYONS(curPeg), "left", 1)
                 End While
-                rbiAudio.Stop()
+                player.Stop()
             End If
-            rbiAudio.SoundLocation = appPath & "aobj_hand_next.wav" : rbiAudio.Load() : rbiAudio.Play()
-            While (picHand.Left < scanMarker(step_num).x - waves.getXOffSet())
-                waves.move_right_amount(1, setKillCycles)
+            player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
+            While (picHand.Left < scanMarker(step_num).x - robotHand.getXOffSet())
+                robotHand.move_right_amount(1, setKillCycles)
                 If curPeg > 0 Then move_amount(CRAYONS(curPeg), "right", 1)
             End While
-            rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+            player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
             Continue While
 DONEWITHSTEP:
             If curPeg = 0 And step_num <= 4 And pegBoard(step_num).hasPeg > 0 Then 'Pick up a crayon
                 curPeg = pegBoard(step_num).hasPeg : pegBoard(step_num).hasPeg = 0
-                waves.move_down_until((CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).YoffSet) - waves.getYOffSet(), setKillCycles)
+                robotHand.move_down_until((CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).YoffSet) - robotHand.getYOffSet(), setKillCycles)
                 form_hand_close(10)
-                rbiAudio.SoundLocation = appPath & "aobj_grab_peg.wav" : rbiAudio.Load() : rbiAudio.Play()
+                player.SoundLocation = appPath & "aobj_grab_peg.wav" : player.Load() : player.Play()
                 While picHand.Top > scanMarker(step_num).y
-                    waves.move_up_amount(1, setKillCycles)
+                    robotHand.move_up_amount(1, setKillCycles)
                     move_amount(CRAYONS(curPeg), "up", 1)
                 End While
             ElseIf curPeg = 0 Then
                 BADSTAT()
                 ' No crayon to pick up here: the hand closes on empty air and comes back empty.
-                waves.move_down_until(picBack1.Top - CRAYONS(1).pb.Height - 200, setKillCycles)
+                robotHand.move_down_until(picBack1.Top - CRAYONS(1).pb.Height - 200, setKillCycles)
                 form_hand_close(10)
-                rbiAudio.SoundLocation = appPath & "aobj_say_no_pickup.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                 form_hand_open(10)
-                waves.move_up_until(scanMarker(step_num).y, setKillCycles)
+                robotHand.move_up_until(scanMarker(step_num).y, setKillCycles)
             ElseIf step_num <= 4 Then
                 BADSTAT()
                 ' Only the box takes a crayon. The held crayon is lowered onto what is below, a
@@ -127,18 +127,18 @@ DONEWITHSTEP:
                 floorY = picBack1.Top
                 If pegBoard(step_num).hasPeg > 0 Then floorY = CRAYONS(pegBoard(step_num).hasPeg).pb.Top
                 While CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).pb.Height < floorY
-                    waves.move_down_amount(1, setKillCycles)
+                    robotHand.move_down_amount(1, setKillCycles)
                     move_amount(CRAYONS(curPeg), "down", 1)
                 End While
-                rbiAudio.SoundLocation = appPath & "aobj_garbage_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                rbiAudio.SoundLocation = appPath & "aobj_say_not_belong.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_not_belong.wav" : player.Load() : player.PlaySync()
                 While picHand.Top > scanMarker(step_num).y
-                    waves.move_up_amount(1, setKillCycles)
+                    robotHand.move_up_amount(1, setKillCycles)
                     move_amount(CRAYONS(curPeg), "up", 1)
                 End While
             Else 'Drop the crayon into the box
                 While CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).pb.Height < PEGBOARDGFX(1).pb.Top
-                    waves.move_down_amount(1, setKillCycles)
+                    robotHand.move_down_amount(1, setKillCycles)
                     move_amount(CRAYONS(curPeg), "down", 1)
                 End While
                 form_hand_open(10)
@@ -149,11 +149,11 @@ DONEWITHSTEP:
                     move_amount(CRAYONS(curPeg), "down", 1)
                     kill_time(setKillCycles)
                 End While
-                rbiAudio.SoundLocation = appPath & "aobj_crayon_drop.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                rbiAudio.SoundLocation = appPath & "aobj_say_very_good.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                player.SoundLocation = appPath & "aobj_crayon_drop.wav" : player.Load() : player.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_very_good.wav" : player.Load() : player.PlaySync()
                 curPeg = 0 : numPegs = numPegs + 1
                 While picHand.Top > scanMarker(step_num).y
-                    waves.move_up_amount(1, setKillCycles)
+                    robotHand.move_up_amount(1, setKillCycles)
                 End While
                 scanMarker(5).x = scanMarker(5).x + 40
             End If
@@ -191,7 +191,7 @@ DONEWITHSTEP:
         up_pressed = True : pressed_esc = False
         FrameActivity.Visible = False : FrameActivity.Left = (Me.Width - FrameActivity.Width) / 2 : FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2 : FrameActivity.Visible = True
 
-        Dim rbiAudio As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Stack the blocks to build one big tower"
 
@@ -229,7 +229,7 @@ DONEWITHSTEP:
         ypixel = 50
         Hand_Filename = "hand"
         Timer_Hand.Interval = 25
-        Dim waves As New hand(3, ypixel, "open", "hand", 75, 180)
+        Dim robotHand As New hand(3, ypixel, "open", "hand", 75, 180)
 
         ' A stop is where the hand's grip point goes: the middle of a block, or of the base plate.
         For step_num = 1 To 5 : scanMarker(step_num).x = BLOCKS(step_num).pb.Left + BLOCKS(step_num).pb.Width / 2 : scanMarker(step_num).y = ypixel : Next step_num
@@ -241,85 +241,85 @@ DONEWITHSTEP:
         activityStartTime = Now() : activityNumPresses = 0 : activityNumWrong = 0 : activityStatus = "Did not finish the activity"
         System.Windows.Forms.Application.DoEvents()
 
-        rbiAudio.SoundLocation = appPath & "announce_leggo.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+        player.SoundLocation = appPath & "announce_leggo.wav" : player.Load() : player.PlaySync()
 
-        waves.move_right_until(scanMarker(1).x - waves.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position
-        rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+        robotHand.move_right_until(scanMarker(1).x - robotHand.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position
+        player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
 
         While True
             System.Windows.Forms.Application.DoEvents()
             wait_for_step()
             System.Windows.Forms.Application.DoEvents()
             If pressed_esc Then Settings.activityEndTime = Now() : write_stats() : Exit Sub
-            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : rbiAudio.SoundLocation = appPath & "aobj_enter_pressed.wav" : rbiAudio.Load() : rbiAudio.Play() : GoTo DONEWITHSTEP
+            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : player.SoundLocation = appPath & "aobj_enter_pressed.wav" : player.Load() : player.Play() : GoTo DONEWITHSTEP
             step_num = step_num + 1
             ' After the tower the hand goes back to stop 1, carrying any block it holds.
             If step_num > 6 Then
-                step_num = 1 : rbiAudio.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : rbiAudio.Load() : rbiAudio.PlayLooping()
-                While picHand.Left > scanMarker(step_num).x - waves.getXOffSet()
-                    waves.move_left_amount(1, setKillCycles / 16)
+                step_num = 1 : player.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : player.Load() : player.PlayLooping()
+                While picHand.Left > scanMarker(step_num).x - robotHand.getXOffSet()
+                    robotHand.move_left_amount(1, setKillCycles / 16)
                     If curPeg > 0 Then move_amount(BLOCKS(curPeg), "left", 1)
                 End While
-                rbiAudio.Stop()
+                player.Stop()
             End If
-            rbiAudio.SoundLocation = appPath & "aobj_hand_next.wav" : rbiAudio.Load() : rbiAudio.Play()
-            While (picHand.Left < scanMarker(step_num).x - waves.getXOffSet())
-                waves.move_right_amount(1, setKillCycles)
+            player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
+            While (picHand.Left < scanMarker(step_num).x - robotHand.getXOffSet())
+                robotHand.move_right_amount(1, setKillCycles)
                 If curPeg > 0 Then move_amount(BLOCKS(curPeg), "right", 1)
             End While
-            rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+            player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
             Continue While
 DONEWITHSTEP:
             If curPeg = 0 And step_num <= 5 And pegBoard(step_num).hasPeg > 0 Then 'Pick up a block
                 curPeg = pegBoard(step_num).hasPeg : pegBoard(step_num).hasPeg = 0
-                waves.move_down_until((BLOCKS(curPeg).pb.Top + BLOCKS(curPeg).YoffSet) - waves.getYOffSet(), setKillCycles)
+                robotHand.move_down_until((BLOCKS(curPeg).pb.Top + BLOCKS(curPeg).YoffSet) - robotHand.getYOffSet(), setKillCycles)
                 form_hand_close(10)
-                rbiAudio.SoundLocation = appPath & "aobj_grab_peg.wav" : rbiAudio.Load() : rbiAudio.Play()
+                player.SoundLocation = appPath & "aobj_grab_peg.wav" : player.Load() : player.Play()
                 While picHand.Top > scanMarker(step_num).y
-                    waves.move_up_amount(1, setKillCycles)
+                    robotHand.move_up_amount(1, setKillCycles)
                     move_amount(BLOCKS(curPeg), "up", 1)
                 End While
             ElseIf curPeg = 0 Then
                 BADSTAT()
                 ' No block to pick up here (the tower's blocks stay put): the hand closes on empty
                 ' air above the tallest tower and comes back empty.
-                waves.move_down_until(picBack1.Top - BLOCKS(1).pb.Height - 300, setKillCycles)
+                robotHand.move_down_until(picBack1.Top - BLOCKS(1).pb.Height - 300, setKillCycles)
                 form_hand_close(10)
-                rbiAudio.SoundLocation = appPath & "aobj_say_no_pickup.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                 form_hand_open(10)
-                waves.move_up_until(scanMarker(step_num).y, setKillCycles)
+                robotHand.move_up_until(scanMarker(step_num).y, setKillCycles)
             ElseIf step_num <= 5 And pegBoard(step_num).hasPeg > 0 Then
                 BADSTAT()
                 ' The place is taken: the held block is lowered onto the one there and lifted back.
                 While BLOCKS(curPeg).pb.Top + BLOCKS(curPeg).pb.Height < BLOCKS(pegBoard(step_num).hasPeg).pb.Top
-                    waves.move_down_amount(1, setKillCycles)
+                    robotHand.move_down_amount(1, setKillCycles)
                     move_amount(BLOCKS(curPeg), "down", 1)
                 End While
-                rbiAudio.SoundLocation = appPath & "aobj_peg_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                rbiAudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                player.SoundLocation = appPath & "aobj_peg_collide.wav" : player.Load() : player.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : player.Load() : player.PlaySync()
                 While picHand.Top > scanMarker(step_num).y
-                    waves.move_up_amount(1, setKillCycles)
+                    robotHand.move_up_amount(1, setKillCycles)
                     move_amount(BLOCKS(curPeg), "up", 1)
                 End While
             Else 'Put the block down: back on an empty place of the table, or on top of the tower
                 floorY = picBack1.Top
                 If step_num = 6 Then floorY = towerTop
                 While BLOCKS(curPeg).pb.Top + BLOCKS(curPeg).pb.Height < floorY
-                    waves.move_down_amount(1, setKillCycles)
+                    robotHand.move_down_amount(1, setKillCycles)
                     move_amount(BLOCKS(curPeg), "down", 1)
                 End While
                 form_hand_open(10)
-                rbiAudio.SoundLocation = appPath & "aobj_peg_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                player.SoundLocation = appPath & "aobj_peg_collide.wav" : player.Load() : player.PlaySync()
                 If step_num = 6 Then
                     ' The tower grows by this block's height, so the next block lands on it.
                     towerTop = BLOCKS(curPeg).pb.Top : numPegs = numPegs + 1
-                    rbiAudio.SoundLocation = appPath & "aobj_say_very_good.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_very_good.wav" : player.Load() : player.PlaySync()
                 Else
                     pegBoard(step_num).hasPeg = curPeg
                 End If
                 curPeg = 0
                 While picHand.Top > scanMarker(step_num).y
-                    waves.move_up_amount(1, setKillCycles)
+                    robotHand.move_up_amount(1, setKillCycles)
                 End While
             End If
 

@@ -8,7 +8,7 @@ Partial Public Class Form1
     'Recycling
 
     Sub Recycling()
-        Dim closeVal As Integer
+        Dim handY As Integer
         Dim ItemOnHand As Integer
         Dim i As Integer, j As Integer, r As Integer, c As Integer
         Dim movement As Integer
@@ -20,10 +20,10 @@ Partial Public Class Form1
         ' Only index 1 is used. It is the grip offset passed to form_hand_close and form_hand_open
         ' for a real item.
         Dim itemStartXoffset(1) As Integer
-        Dim wavFile(6) As String
+        Dim itemFile(6) As String
         Dim imgFile(6) As String
         Dim newName As String
-        Dim ident As Integer
+        Dim stopNum As Integer
         Dim hand As hand
 
         clearPicBoxes()
@@ -37,21 +37,21 @@ Partial Public Class Form1
         FrameActivity.Top = (Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim sndPlayer As New System.Media.SoundPlayer()
-        With sndPlayer
+        Dim player As New System.Media.SoundPlayer()
+        With player
             Dim randNum As Integer
             Dim startKillTime As Integer
-            Dim placedBottles As Boolean
-            Dim placedCans As Boolean
-            Dim passedPeices As Boolean
+            Dim shuffleItems As Boolean
+            Dim shuffleBins As Boolean
+            Dim passedPieces As Boolean
             Dim conveyerOffScreenXPos As Integer
 
 
             LabelActivity.Text = "Put the bottles and cans into their proper recycling container"
 
-            placedBottles = False
-            placedCans = False
-            passedPeices = False
+            shuffleItems = False
+            shuffleBins = False
+            passedPieces = False
             endgame = False
 
             startKillTime = 500
@@ -75,27 +75,27 @@ Partial Public Class Form1
             Dim board(8) As pegboardInfo
 
             'Place the peices
-            wavFile(1) = "recycle_can_1.jpg"
+            itemFile(1) = "recycle_can_1.jpg"
             graphics(1).color = "can"
             board(1).hasPeg = 1
 
-            wavFile(2) = "recycle_can_2.jpg"
+            itemFile(2) = "recycle_can_2.jpg"
             graphics(2).color = "can"
             board(2).hasPeg = 2
 
-            wavFile(3) = "recycle_can_3.jpg"
+            itemFile(3) = "recycle_can_3.jpg"
             graphics(3).color = "can"
             board(3).hasPeg = 3
 
-            wavFile(4) = "recycle_bottle_1.jpg"
+            itemFile(4) = "recycle_bottle_1.jpg"
             graphics(4).color = "bottle"
             board(4).hasPeg = 4
 
-            wavFile(5) = "recycle_bottle_2.jpg"
+            itemFile(5) = "recycle_bottle_2.jpg"
             graphics(5).color = "bottle"
             board(5).hasPeg = 5
 
-            wavFile(6) = "recycle_bottle_3.jpg"
+            itemFile(6) = "recycle_bottle_3.jpg"
             graphics(6).color = "bottle"
             board(6).hasPeg = 6
 
@@ -108,17 +108,17 @@ Partial Public Class Form1
 
             'Permute graphis color and audio files
             Randomize()
-            placedBottles = True
-            If placedBottles Then
+            shuffleItems = True
+            If shuffleItems Then
                 For i = 1 To 6
                     randNum = CInt(Int((6 * Rnd()) + 1))
-                    switchStrings(wavFile(i), wavFile(randNum))
+                    switchStrings(itemFile(i), itemFile(randNum))
                     switchStrings(graphics(i).color, graphics(randNum).color)
                 Next
             End If
 
-            placedCans = True
-            If placedCans Then
+            shuffleBins = True
+            If shuffleBins Then
                 For i = 1 To 2
                     ' Bin picture and required color are swapped together in the same way, so a
                     ' bin's image and the color it accepts stay matched.
@@ -128,12 +128,12 @@ Partial Public Class Form1
                 Next
             End If
 
-            set_file(appPath & wavFile(1), 1, graphics(1), 0, 20)
-            set_file(appPath & wavFile(2), 2, graphics(2), 0, 20)
-            set_file(appPath & wavFile(3), 3, graphics(3), 0, 20)
-            set_file(appPath & wavFile(4), 4, graphics(4), 0, 20)
-            set_file(appPath & wavFile(5), 5, graphics(5), 0, 20)
-            set_file(appPath & wavFile(6), 6, graphics(6), 0, 20)
+            set_file(appPath & itemFile(1), 1, graphics(1), 0, 20)
+            set_file(appPath & itemFile(2), 2, graphics(2), 0, 20)
+            set_file(appPath & itemFile(3), 3, graphics(3), 0, 20)
+            set_file(appPath & itemFile(4), 4, graphics(4), 0, 20)
+            set_file(appPath & itemFile(5), 5, graphics(5), 0, 20)
+            set_file(appPath & itemFile(6), 6, graphics(6), 0, 20)
             set_file(appPath & imgFile(1), 7, containers(1), 112, 60)
             set_file(appPath & imgFile(2), 8, containers(2), 112, 60)
 
@@ -159,23 +159,23 @@ Partial Public Class Form1
             set_location(-86, picBack1.Top - graphics(6).pb.Height, graphics(6).pb)
 
             'Where the center hand will start
-            closeVal = 80
+            handY = 80
 
             'set the hand image file
             Hand_Filename = "hand"
             Timer_Hand.Interval = 25
 
             hand = _
-                  New hand(3, closeVal, "open", "hand", 74, 191)
+                  New hand(3, handY, "open", "hand", 74, 191)
 
             scans(1).x = 170
-            scans(1).y = closeVal
+            scans(1).y = handY
             ' The hand's X offset is already taken off scans(2).x and scans(3).x. That is why the
             ' scan loop compares those stops with picHand.Left directly.
             scans(2).x = (containers(1).pb.Left + containers(1).XoffSet) - hand.getXOffSet - 40
-            scans(2).y = closeVal
+            scans(2).y = handY
             scans(3).x = (containers(2).pb.Left + containers(1).XoffSet) - hand.getXOffSet - 40
-            scans(3).y = closeVal
+            scans(3).y = handY
 
 
             'Show graphics
@@ -202,10 +202,10 @@ Partial Public Class Form1
             ' Parks the hand at stop 1 before the first item arrives.
             hand.move_right_until(scans(1).x - hand.getXOffSet, setKillCycles)
             'Start the scan
-            ident = 1
-            sndPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-            sndPlayer.Load()
-            sndPlayer.Play()
+            stopNum = 1
+            player.SoundLocation = appPath & "aobj_scan_noise.wav"
+            player.Load()
+            player.Play()
             ' c is the index of the current item, from 1 to 6. It reaches 7 once all six are
             ' binned.
             c = 0
@@ -263,19 +263,19 @@ Partial Public Class Form1
                 Else
                     ' Stop 3 wraps to stop 1. On the way back the hand carries any held item (r >
                     ' 0), moving it 1 px with each hand step.
-                    ident = ident + 1
-                    If ident > 3 Then
-                        ident = 1
+                    stopNum = stopNum + 1
+                    If stopNum > 3 Then
+                        stopNum = 1
                         .SoundLocation = appPath & "aobj_scan_to_beginning.wav"
                         .Load()
                         .PlayLooping()
                         If r = 0 Then
                             ' setKillCycles / 8 here and / 16 below shorten the per-step delay
                             ' compared with normal moves, so the return sweep runs faster.
-                            hand.move_left_until(scans(ident).x - hand.getXOffSet, _
+                            hand.move_left_until(scans(stopNum).x - hand.getXOffSet, _
                               setKillCycles / 8)
                         Else
-                            While picHand.Left > (scans(ident).x - hand.getXOffSet)
+                            While picHand.Left > (scans(stopNum).x - hand.getXOffSet)
                                 hand.move_left_amount(1, setKillCycles / 16)
                                 move_amount(graphics(r), "left", 1)
                             End While
@@ -283,13 +283,13 @@ Partial Public Class Form1
                         .Stop()
                     End If
 
-                    If ident = 1 Then
+                    If stopNum = 1 Then
                         .SoundLocation = appPath & "aobj_hand_next.wav"
                         .Load()
                         .Play()
                         ' For stop 1 the hand offset is taken off here, because scans(1).x is
                         ' stored without it.
-                        While picHand.Left < (scans(ident).x - hand.getXOffSet)
+                        While picHand.Left < (scans(stopNum).x - hand.getXOffSet)
                             If r > 0 Then
                                 hand.move_right_amount(1, setKillCycles)
                                 move_amount(graphics(r), "right", 1)
@@ -301,7 +301,7 @@ Partial Public Class Form1
                         .SoundLocation = appPath & "aobj_hand_next.wav"
                         .Load()
                         .Play()
-                        While picHand.Left < scans(ident).x
+                        While picHand.Left < scans(stopNum).x
                             If r > 0 Then
                                 hand.move_right_amount(1, setKillCycles)
                                 move_amount(graphics(r), "right", 1)
@@ -319,16 +319,16 @@ Partial Public Class Form1
 
                 'Treat arrow up as activate 
                 'Hand has same x coordinates as first peg
-                If ident >= 1 And ident <= 1 Then
+                If stopNum >= 1 And stopNum <= 1 Then
                     ' hasPeg > 0 means an item is waiting on the conveyer. Its value is that
                     ' item's graphics index.
-                    If board(ident).hasPeg > 0 Then
+                    If board(stopNum).hasPeg > 0 Then
 
                         If r = 0 Then
 
                             ' r is the graphics index of the item in the hand. 0 means the hand is
                             ' empty.
-                            r = board(ident).hasPeg
+                            r = board(stopNum).hasPeg
                             hand.move_down_until(graphics(r).pb.Top + _
                               graphics(r).YoffSet - hand.getYOffSet, setKillCycles)
                             form_hand_close(itemStartXoffset(1))
@@ -337,12 +337,12 @@ Partial Public Class Form1
                             .SoundLocation = appPath & "aobj_grab_peg.wav"
                             .Load()
                             .Play()
-                            While picHand.Top > scans(ident).y
+                            While picHand.Top > scans(stopNum).y
                                 hand.move_up_amount(1, setKillCycles)
                                 move_amount(graphics(r), "up", 1)
                                 ' Clearing the slot means a later press at stop 1, while still
                                 ' holding the item, goes to the drop-on-conveyer branch.
-                                board(ident).hasPeg = 0
+                                board(stopNum).hasPeg = 0
                             End While
                         Else
                             ' The hand already holds an item and another waits below. The held
@@ -353,7 +353,7 @@ Partial Public Class Form1
                             'Drop the peg if the hand has a peg
                             'Stop the hand if there is another peg below
                             While (graphics(r).pb.Top + graphics(r).pb.Height) < _
-                                  graphics(board(ident).hasPeg).pb.Top
+                                  graphics(board(stopNum).hasPeg).pb.Top
 
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(graphics(r), "down", 1)
@@ -394,7 +394,7 @@ Partial Public Class Form1
                             .PlaySync()
 
                             form_hand_open(10)
-                            hand.move_up_until(scans(ident).y, setKillCycles)
+                            hand.move_up_until(scans(stopNum).y, setKillCycles)
                         Else
                             'Drop the peg if the hand has a peg
                             'Stop the hand if there is another peg below
@@ -403,7 +403,7 @@ Partial Public Class Form1
                                 move_amount(graphics(r), "down", 1)
                             End While
 
-                            board(ident).hasPeg = r
+                            board(stopNum).hasPeg = r
                             r = 0
 
                             .SoundLocation = appPath & "aobj_garbage_collide.wav"
@@ -411,7 +411,7 @@ Partial Public Class Form1
                             .PlaySync()
 
                             form_hand_open(itemStartXoffset(1))
-                            While picHand.Top > scans(ident).y
+                            While picHand.Top > scans(stopNum).y
                                 hand.move_up_amount(1, setKillCycles)
                             End While
                         End If
@@ -419,11 +419,11 @@ Partial Public Class Form1
                 End If
 
 
-                If ident >= 2 And ident <= 3 Then
+                If stopNum >= 2 And stopNum <= 3 Then
                     If r > 0 Then
                         ' For stop 2 this reads board(7), the color of containers(1). For stop 3
                         ' it reads board(8), the color of containers(2).
-                        If graphics(r).color <> board(ident + 5).requiredColor Then
+                        If graphics(r).color <> board(stopNum + 5).requiredColor Then
                             BADSTAT()
                             ' BringToFront on the item first and then on both bins leaves the bins
                             ' drawn over it, so the item appears to go inside.
@@ -444,7 +444,7 @@ Partial Public Class Form1
                             .Load()
                             .PlaySync()
 
-                            While picHand.Top > scans(ident).y
+                            While picHand.Top > scans(stopNum).y
                                 hand.move_up_amount(1, setKillCycles)
                                 move_amount(graphics(r), "up", 1)
                                 Application.DoEvents()
@@ -484,7 +484,7 @@ Partial Public Class Form1
                             .Load()
                             .PlaySync()
 
-                            While picHand.Top > scans(ident).y
+                            While picHand.Top > scans(stopNum).y
                                 hand.move_up_amount(1, setKillCycles / 2)
                                 Application.DoEvents()
                             End While
@@ -546,7 +546,7 @@ Partial Public Class Form1
 
                         form_hand_open(10)
 
-                        While picHand.Top > scans(ident).y
+                        While picHand.Top > scans(stopNum).y
                             hand.move_up_amount(1, setKillCycles)
                         End While
                     End If

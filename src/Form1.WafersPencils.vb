@@ -16,24 +16,24 @@ Partial Public Class Form1
         Dim step_num As Integer
         Dim sayToScan As Boolean
         Dim scanExpireCount As Integer
-        Dim COLORS() As Form1.graphic
+        Dim WAFERS() As Form1.graphic
         Dim PEGBOARDGFX() As Form1.graphic
         Dim peg() As pegInfo
         Dim pegBoard() As pegboardInfo
         Dim pegBoardFiles(6) As String
         Dim pegBoardBoxFiles(1) As String
         Dim numPegs As Integer, requireReset As Boolean
-        Dim changeAudio As Boolean
+        Dim shufflePieces As Boolean
         Dim currentGFX As Integer
 
         numPegs = 0 : clearPicBoxes()
         up_pressed = True : pressed_esc = False
         FrameActivity.Visible = False : FrameActivity.Left = (Me.Width - FrameActivity.Width) / 2 : FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2 : FrameActivity.Visible = True
 
-        Dim rbiAudio As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Put the wafers into the box"
-        changeAudio = False
+        shufflePieces = False
         sayToScan = False
         frozen = False
         requireReset = False
@@ -46,13 +46,13 @@ Partial Public Class Form1
         Next step_num
 
         Me.Show() : System.Windows.Forms.Application.DoEvents()
-        ' COLORS(6) gives slots 0 to 6 for six wafers. pegBoard(7) gives one entry per stop.
-        ReDim COLORS(6) : ReDim PEGBOARDGFX(1) : ReDim peg(6) : ReDim pegBoard(7)
+        ' WAFERS(6) gives slots 0 to 6 for six wafers. pegBoard(7) gives one entry per stop.
+        ReDim WAFERS(6) : ReDim PEGBOARDGFX(1) : ReDim peg(6) : ReDim pegBoard(7)
 
         '**WAFERS**
-        pegBoardFiles(1) = "wafer_vanilla.jpg" : COLORS(1).color = "wafer" : pegBoardFiles(2) = "wafer_chocolate.jpg" : COLORS(2).color = "wafer"
-        pegBoardFiles(3) = "wafer_strawberry.jpg" : COLORS(3).color = "wafer" : pegBoardFiles(4) = "wafer_vanilla.jpg" : COLORS(4).color = "wafer"
-        pegBoardFiles(5) = "wafer_chocolate.jpg" : COLORS(5).color = "wafer" : pegBoardFiles(6) = "wafer_strawberry.jpg" : COLORS(6).color = "wafer"
+        pegBoardFiles(1) = "wafer_vanilla.jpg" : WAFERS(1).color = "wafer" : pegBoardFiles(2) = "wafer_chocolate.jpg" : WAFERS(2).color = "wafer"
+        pegBoardFiles(3) = "wafer_strawberry.jpg" : WAFERS(3).color = "wafer" : pegBoardFiles(4) = "wafer_vanilla.jpg" : WAFERS(4).color = "wafer"
+        pegBoardFiles(5) = "wafer_chocolate.jpg" : WAFERS(5).color = "wafer" : pegBoardFiles(6) = "wafer_strawberry.jpg" : WAFERS(6).color = "wafer"
         pegBoard(1).hasPeg = 0 : pegBoardBoxFiles(1) = "wafer_box_bottom.jpg" : pegBoard(1).requiredColor = "wafer"
 
         Randomize()
@@ -62,8 +62,8 @@ Partial Public Class Form1
 
         'Safe randomization of wafers.
 
-        changeAudio = True
-        If changeAudio Then ' Move the order of the pegboard pieces for change.
+        shufflePieces = True
+        If shufflePieces Then ' Move the order of the pegboard pieces for change.
             ' Int((6 * Rnd()) + 1) is always 1 to 6 because Rnd is below 1. For example, Rnd =
             ' 0.99 gives Int(6.94) = 6.
             For x = 1 To 6
@@ -71,15 +71,15 @@ Partial Public Class Form1
                 y = Int((6 * Rnd()) + 1)
                 ' Both swaps use the same y, so each file name stays paired with its color entry.
                 switchStrings(pegBoardFiles(x), pegBoardFiles(y))
-                switchStrings(COLORS(x).color, COLORS(y).color)
+                switchStrings(WAFERS(x).color, WAFERS(y).color)
             Next x
         End If
 
         For x = 1 To 6
-            set_file(appPath & pegBoardFiles(x), x, COLORS(x), 0, 0)
+            set_file(appPath & pegBoardFiles(x), x, WAFERS(x), 0, 0)
             ' Each wafer starts at Left -86, at the left edge, with its bottom edge 1 pixel above
             ' the belt top: 600 - height - 1.
-            set_location(-86, picBack1.Top - COLORS(x).pb.Height - 1, COLORS(x).pb)
+            set_location(-86, picBack1.Top - WAFERS(x).pb.Height - 1, WAFERS(x).pb)
         Next x
 
         set_file(appPath & pegBoardBoxFiles(1), 7, PEGBOARDGFX(1), 205, 60)
@@ -93,7 +93,7 @@ Partial Public Class Form1
         ypixel = 50
         Hand_Filename = "hand"
         Timer_Hand.Interval = 25
-        Dim waves As New hand(3, ypixel, "open", "hand", 75, 180)
+        Dim robotHand As New hand(3, ypixel, "open", "hand", 75, 180)
 
         For step_num = 1 To 1
             scanMarker(step_num).x = 150 : scanMarker(step_num).y = ypixel
@@ -102,7 +102,7 @@ Partial Public Class Form1
         ' is at 505 and stop 7 is at 730.
         For step_num = 2 To 7 : scanMarker(step_num).x = PEGBOARDGFX(1).pb.Left - 85 + (step_num * 45) : scanMarker(step_num).y = ypixel : pegBoard(step_num).hasPeg = 0 : Next step_num
 
-        For currentGFX = 1 To 6 : showGraphic(COLORS(currentGFX)) : Next currentGFX : showGraphic(PEGBOARDGFX(1))
+        For currentGFX = 1 To 6 : showGraphic(WAFERS(currentGFX)) : Next currentGFX : showGraphic(PEGBOARDGFX(1))
 
         activityName = currentActivity
         ' The status starts as unfinished, so an Esc exit records that. Only completion overwrites
@@ -111,12 +111,12 @@ Partial Public Class Form1
         System.Windows.Forms.Application.DoEvents()
 
         'Change announcement Wafers
-        rbiAudio.SoundLocation = appPath & "announce_wafers.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+        player.SoundLocation = appPath & "announce_wafers.wav" : player.Load() : player.PlaySync()
 
         ' The hand's X offset is subtracted so its grip point, not its left edge, lines up with
         ' the stop.
-        waves.move_right_until(scanMarker(1).x - waves.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position; fix the offset)
-        rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+        robotHand.move_right_until(scanMarker(1).x - robotHand.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position; fix the offset)
+        player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
         'Start conveyer
         numPegs = numPegs + 1
         picBack1.Left = 1 : picBack1.Top = 600
@@ -124,21 +124,21 @@ Partial Public Class Form1
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
-        rbiAudio.SoundLocation = appPath & "aobj_conveyer.wav" : rbiAudio.Load() : rbiAudio.PlayLooping()
+        player.SoundLocation = appPath & "aobj_conveyer.wav" : player.Load() : player.PlayLooping()
 
         ' The wafer moves 1 pixel per kill_time. From -86 to stop 1 at 150, that is 236 steps.
-        While (COLORS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
-            COLORS(numPegs).pb.Left = COLORS(numPegs).pb.Left + 1
+        While (WAFERS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
+            WAFERS(numPegs).pb.Left = WAFERS(numPegs).pb.Left + 1
             kill_time(setKillCycles)
             System.Windows.Forms.Application.DoEvents()
         End While
-        rbiAudio.Stop()
+        player.Stop()
         picBack1.Left = 1 : picBack1.Top = 600
         If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
         picBack1.Visible = True
 
-        ' pegBoard(n).hasPeg holds the COLORS index of the wafer at stop n. 0 means the stop is
+        ' pegBoard(n).hasPeg holds the WAFERS index of the wafer at stop n. 0 means the stop is
         ' empty.
         pegBoard(1).hasPeg = numPegs                 'There is a piege sitting on a scan stop and can be picked up.
 
@@ -150,57 +150,57 @@ Partial Public Class Form1
             If pressed_esc Then Settings.activityEndTime = Now() : write_stats() : Exit Sub
             ' Enter acts on the current stop. The jump skips the advance below, so the hand stays
             ' where it is.
-            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : rbiAudio.SoundLocation = appPath & "aobj_enter_pressed.wav" : rbiAudio.Load() : rbiAudio.Play() : GoTo DONEWITHSTEP
+            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : player.SoundLocation = appPath & "aobj_enter_pressed.wav" : player.Load() : player.Play() : GoTo DONEWITHSTEP
             step_num = step_num + 1
             ' After stop 7 the hand goes back to stop 1. A held wafer is moved with it pixel by
             ' pixel so it stays in the grip.
             If step_num > 7 Then
-                step_num = 1 : rbiAudio.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : rbiAudio.Load() : rbiAudio.PlayLooping()
+                step_num = 1 : player.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : player.Load() : player.PlayLooping()
                 If curPeg = 0 Then
-                    waves.move_left_until(scanMarker(step_num).x - waves.getXOffSet(), setKillCycles / 8)
+                    robotHand.move_left_until(scanMarker(step_num).x - robotHand.getXOffSet(), setKillCycles / 8)
                 Else
-                    While picHand.Left > scanMarker(step_num).x - waves.getXOffSet()
-                        waves.move_left_amount(1, setKillCycles / 16)
-                        move_amount(COLORS(curPeg), "left", 1)
+                    While picHand.Left > scanMarker(step_num).x - robotHand.getXOffSet()
+                        robotHand.move_left_amount(1, setKillCycles / 16)
+                        move_amount(WAFERS(curPeg), "left", 1)
                     End While
                 End If
-                rbiAudio.Stop()
+                player.Stop()
             End If
-            rbiAudio.SoundLocation = appPath & "aobj_hand_next.wav" : rbiAudio.Load() : rbiAudio.Play()
+            player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
             ' The hand only moves right here; the wrap above has already brought it back left.
-            While (picHand.Left < scanMarker(step_num).x - waves.getXOffSet())
-                If curPeg > 0 Then waves.move_right_amount(1, setKillCycles) : move_amount(COLORS(curPeg), "right", 1) Else waves.move_right_amount(1, setKillCycles)
+            While (picHand.Left < scanMarker(step_num).x - robotHand.getXOffSet())
+                If curPeg > 0 Then robotHand.move_right_amount(1, setKillCycles) : move_amount(WAFERS(curPeg), "right", 1) Else robotHand.move_right_amount(1, setKillCycles)
             End While
-            rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+            player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
             Continue While
 DONEWITHSTEP:
             If step_num >= 1 And step_num <= 1 Then
                 If pegBoard(step_num).hasPeg > 0 Then
                     If curPeg = 0 Then  'Pick up a peg
-                        ' Only COLORS(numPegs) can be on the belt, so that index is the one picked
+                        ' Only WAFERS(numPegs) can be on the belt, so that index is the one picked
                         ' up.
                         curPeg = numPegs
-                        waves.move_down_until((COLORS(curPeg).pb.Top + COLORS(curPeg).YoffSet) - waves.getYOffSet(), setKillCycles)
+                        robotHand.move_down_until((WAFERS(curPeg).pb.Top + WAFERS(curPeg).YoffSet) - robotHand.getYOffSet(), setKillCycles)
                         form_hand_close(10)
-                        rbiAudio.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        rbiAudio.Load() : rbiAudio.Play()
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        player.Load() : player.Play()
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
-                            move_amount(COLORS(curPeg), "up", 1) : pegBoard(step_num).hasPeg = 0
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(WAFERS(curPeg), "up", 1) : pegBoard(step_num).hasPeg = 0
                         End While
                     Else    'Move the peg out of the way
                         BADSTAT()
                         ' The hand lowers until the held wafer's bottom touches the top of the
                         ' wafer on the belt, then lifts back. Neither wafer changes place.
-                        While (COLORS(curPeg).pb.Top + COLORS(curPeg).pb.Height < COLORS(pegBoard(step_num).hasPeg).pb.Top)
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(COLORS(curPeg), "down", 1)
+                        While (WAFERS(curPeg).pb.Top + WAFERS(curPeg).pb.Height < WAFERS(pegBoard(step_num).hasPeg).pb.Top)
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(WAFERS(curPeg), "down", 1)
                         End While
-                        rbiAudio.SoundLocation = appPath & "aobj_wafer_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                        rbiAudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_wafer_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : player.Load() : player.PlaySync()
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
-                            move_amount(COLORS(curPeg), "up", 1)
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(WAFERS(curPeg), "up", 1)
                         End While
                     End If
                 Else
@@ -208,23 +208,23 @@ DONEWITHSTEP:
                         BADSTAT()
                         ' Empty hand over an empty belt: the hand mimes a grab that stays 200 px
                         ' above the belt and comes back empty.
-                        waves.move_down_until(picBack1.Top - COLORS(1).pb.Height - 200, setKillCycles)
+                        robotHand.move_down_until(picBack1.Top - WAFERS(1).pb.Height - 200, setKillCycles)
                         form_hand_close(10)
-                        rbiAudio.SoundLocation = appPath & "aobj_say_no_pickup.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                         Form_Hand_Open(10)
-                        waves.move_up_until(scanMarker(step_num).y, setKillCycles)
+                        robotHand.move_up_until(scanMarker(step_num).y, setKillCycles)
                     Else
                         ' The held wafer goes back onto the belt and becomes pegBoard(1) again.
                         ' numPegs is unchanged, so the next pick-up takes the same wafer.
-                        While (COLORS(curPeg).pb.Top + COLORS(curPeg).pb.Height < picBack1.Top)
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(COLORS(curPeg), "down", 1)
+                        While (WAFERS(curPeg).pb.Top + WAFERS(curPeg).pb.Height < picBack1.Top)
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(WAFERS(curPeg), "down", 1)
                         End While
                         pegBoard(step_num).hasPeg = curPeg : curPeg = 0
-                        rbiAudio.SoundLocation = appPath & "aobj_wafer_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_wafer_collide.wav" : player.Load() : player.PlaySync()
                         form_hand_open(10)
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         End While
                     End If
                 End If
@@ -235,15 +235,15 @@ DONEWITHSTEP:
                         BADSTAT()
                         ' The slot is taken: the held wafer is lowered onto the one already there
                         ' and then lifted back.
-                        While (COLORS(curPeg).pb.Top + COLORS(curPeg).pb.Height < COLORS(pegBoard(step_num).hasPeg).pb.Top)
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(COLORS(curPeg), "down", 1)
+                        While (WAFERS(curPeg).pb.Top + WAFERS(curPeg).pb.Height < WAFERS(pegBoard(step_num).hasPeg).pb.Top)
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(WAFERS(curPeg), "down", 1)
                         End While
-                        rbiAudio.SoundLocation = appPath & "aobj_wafer_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                        rbiAudio.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_wafer_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav" : player.Load() : player.PlaySync()
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
-                            move_amount(COLORS(curPeg), "up", 1)
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(WAFERS(curPeg), "up", 1)
                         End While
                     Else
                         'Drop the peg into the appropriate place
@@ -251,38 +251,38 @@ DONEWITHSTEP:
                         If frozen Then
                             ' The lid goes behind so the wafer is drawn over it while lowering.
                             picBack2.SendToBack()
-                            While COLORS(curPeg).pb.Top < PEGBOARDGFX(1).pb.Top - COLORS(curPeg).pb.Height
-                                waves.move_down_amount(1, setKillCycles)
-                                move_amount(COLORS(curPeg), "down", 1)
+                            While WAFERS(curPeg).pb.Top < PEGBOARDGFX(1).pb.Top - WAFERS(curPeg).pb.Height
+                                robotHand.move_down_amount(1, setKillCycles)
+                                move_amount(WAFERS(curPeg), "down", 1)
                             End While
                             Form_Hand_Open(10)
                             ' The order matters. The box bottom is brought to front after the
                             ' wafer, so the box covers the wafer as it falls in.
-                            COLORS(curPeg).pb.BringToFront() : PEGBOARDGFX(1).pb.BringToFront()
+                            WAFERS(curPeg).pb.BringToFront() : PEGBOARDGFX(1).pb.BringToFront()
                             ' The hand is already open, so only the wafer falls. It stops with its
                             ' bottom 60 px above the box's bottom edge.
-                            While (COLORS(curPeg).pb.Top + COLORS(curPeg).pb.Height < PEGBOARDGFX(1).pb.Top + PEGBOARDGFX(1).pb.Height - 60)
-                                move_amount(COLORS(curPeg), "down", 1)
+                            While (WAFERS(curPeg).pb.Top + WAFERS(curPeg).pb.Height < PEGBOARDGFX(1).pb.Top + PEGBOARDGFX(1).pb.Height - 60)
+                                move_amount(WAFERS(curPeg), "down", 1)
                                 kill_time(setKillCycles)
                             End While
-                            rbiAudio.SoundLocation = appPath & "aobj_crayon_drop.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                            rbiAudio.SoundLocation = appPath & "aobj_say_very_good.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                            player.SoundLocation = appPath & "aobj_crayon_drop.wav" : player.Load() : player.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_very_good.wav" : player.Load() : player.PlaySync()
                             pegBoard(step_num).hasPeg = curPeg : numPegs = numPegs + 1
 
-                            ' COLORS only has wafers 1 to 6. After the sixth one is placed,
+                            ' WAFERS only has wafers 1 to 6. After the sixth one is placed,
                             ' numPegs is 7 and no new wafer is fed.
                             If numPegs < 7 Then
                                 picBack1.Left = 1 : picBack1.Top = 600
                                 picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                                 picBack1.Visible = True
-                                rbiAudio.SoundLocation = appPath & "aobj_conveyer.wav" : rbiAudio.Load() : rbiAudio.PlayLooping()
+                                player.SoundLocation = appPath & "aobj_conveyer.wav" : player.Load() : player.PlayLooping()
                                 ' **Speed of peg on conveyer: 1 pixel per cycle
-                                While (COLORS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
-                                    COLORS(numPegs).pb.Left = COLORS(numPegs).pb.Left + 1
+                                While (WAFERS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
+                                    WAFERS(numPegs).pb.Left = WAFERS(numPegs).pb.Left + 1
                                     kill_time(setKillCycles)
                                     System.Windows.Forms.Application.DoEvents()
                                 End While
-                                rbiAudio.Stop()
+                                player.Stop()
                                 picBack1.Left = 1 : picBack1.Top = 600
                                 picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                                 picBack1.Visible = True
@@ -291,15 +291,15 @@ DONEWITHSTEP:
 
                             curPeg = 0
                             While picHand.Top > scanMarker(step_num).y
-                                waves.move_up_amount(1, setKillCycles)
+                                robotHand.move_up_amount(1, setKillCycles)
                             End While
                         End If
                     End If
                 Else
                     If pegBoard(step_num).hasPeg > 0 Then
-                        rbiAudio.SoundLocation = appPath & "aobj_say_cant_pickup_wafer.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_cant_pickup_wafer.wav" : player.Load() : player.PlaySync()
                     Else
-                        rbiAudio.SoundLocation = appPath & "aobj_say_no_pickup.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                     End If
                 End If
             End If
@@ -334,24 +334,24 @@ DONEWITHSTEP:
         Dim step_num As Integer
         Dim sayToScan As Boolean
         Dim scanExpireCount As Integer
-        Dim CRAYONS() As Form1.graphic
+        Dim PENCILS() As Form1.graphic
         Dim PEGBOARDGFX() As Form1.graphic
         Dim peg() As pegInfo
         Dim pegBoard() As pegboardInfo
         Dim pegBoardFiles(6) As String
         Dim pegBoardBoxFiles(1) As String
         Dim numPegs As Integer, requireReset As Boolean
-        Dim changeAudio, sharpened As Boolean
+        Dim shufflePieces, sharpened As Boolean
         Dim currentGFX As Integer
 
         numPegs = 0 : clearPicBoxes()
         up_pressed = True : pressed_esc = False
         FrameActivity.Visible = False : FrameActivity.Left = (Me.Width - FrameActivity.Width) / 2 : FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2 : FrameActivity.Visible = True
 
-        Dim rbiAudio As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Sharpen the pencils and put them into the pencil holder"
-        changeAudio = False
+        shufflePieces = False
         sayToScan = False
         frozen = False
         requireReset = False
@@ -362,12 +362,12 @@ DONEWITHSTEP:
         Next step_num
 
         Me.Show() : System.Windows.Forms.Application.DoEvents()
-        ' CRAYONS and pegBoard are used from index 1: four pencils and three stops.
-        ReDim CRAYONS(4) : ReDim PEGBOARDGFX(1) : ReDim peg(4) : ReDim pegBoard(3)
+        ' PENCILS and pegBoard are used from index 1: four pencils and three stops.
+        ReDim PENCILS(4) : ReDim PEGBOARDGFX(1) : ReDim peg(4) : ReDim pegBoard(3)
 
         '**PENCILS**
-        pegBoardFiles(1) = "pencil_blue_before.jpg" : CRAYONS(1).color = "blue" : pegBoardFiles(2) = "pencil_red_before.jpg" : CRAYONS(2).color = "red"
-        pegBoardFiles(3) = "pencil_purple_before.jpg" : CRAYONS(3).color = "purple" : pegBoardFiles(4) = "pencil_green_before.jpg" : CRAYONS(4).color = "green"
+        pegBoardFiles(1) = "pencil_blue_before.jpg" : PENCILS(1).color = "blue" : pegBoardFiles(2) = "pencil_red_before.jpg" : PENCILS(2).color = "red"
+        pegBoardFiles(3) = "pencil_purple_before.jpg" : PENCILS(3).color = "purple" : pegBoardFiles(4) = "pencil_green_before.jpg" : PENCILS(4).color = "green"
         pegBoard(1).hasPeg = 0 : pegBoardBoxFiles(1) = "pencil_sharpener.jpg" : pegBoard(1).requiredColor = "sharpener"
 
         Randomize()
@@ -377,21 +377,21 @@ DONEWITHSTEP:
 
         'Safe randomization of pencils.
 
-        changeAudio = True
-        If changeAudio Then ' Move the order of the pegboard pieces for change.
+        shufflePieces = True
+        If shufflePieces Then ' Move the order of the pegboard pieces for change.
             For x = 1 To 4
                 Dim y As Integer
                 ' Int((4 * Rnd()) + 1) is always 1 to 4. For example, Rnd = 0.5 gives 3.
                 y = Int((4 * Rnd()) + 1)
                 switchStrings(pegBoardFiles(x), pegBoardFiles(y))
-                switchStrings(CRAYONS(x).color, CRAYONS(y).color)
+                switchStrings(PENCILS(x).color, PENCILS(y).color)
             Next x
         End If
 
         For x = 1 To 4
-            set_file(appPath & pegBoardFiles(x), x, CRAYONS(x), 0, 0)
+            set_file(appPath & pegBoardFiles(x), x, PENCILS(x), 0, 0)
             ' Pencils start at Left -32, resting 1 pixel above the belt.
-            set_location(-32, picBack1.Top - CRAYONS(x).pb.Height - 1, CRAYONS(x).pb)
+            set_location(-32, picBack1.Top - PENCILS(x).pb.Height - 1, PENCILS(x).pb)
         Next x
 
         set_file(appPath & pegBoardBoxFiles(1), 5, PEGBOARDGFX(1), 205, 60)
@@ -404,7 +404,7 @@ DONEWITHSTEP:
         ypixel = 25
         Hand_Filename = "hand_narrow"
         Timer_Hand.Interval = 25
-        Dim waves As New hand(3, ypixel, "open", "hand_narrow", 90, 173)
+        Dim robotHand As New hand(3, ypixel, "open", "hand_narrow", 90, 173)
 
         For step_num = 1 To 1
             scanMarker(step_num).x = 150 : scanMarker(step_num).y = ypixel
@@ -415,16 +415,16 @@ DONEWITHSTEP:
         ' each deposit.
         For step_num = 3 To 3 : scanMarker(step_num).x = picBack2.Left + 150 : scanMarker(step_num).y = ypixel : pegBoard(step_num).hasPeg = 0 : Next step_num
 
-        For currentGFX = 1 To 4 : showGraphic(CRAYONS(currentGFX)) : Next currentGFX : showGraphic(PEGBOARDGFX(1))
+        For currentGFX = 1 To 4 : showGraphic(PENCILS(currentGFX)) : Next currentGFX : showGraphic(PEGBOARDGFX(1))
 
         activityName = currentActivity
         activityStartTime = Now() : activityNumPresses = 0 : activityNumWrong = 0 : activityStatus = "Did not finish the activity"
         System.Windows.Forms.Application.DoEvents()
 
-        rbiAudio.SoundLocation = appPath & "announce_pencil.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+        player.SoundLocation = appPath & "announce_pencil.wav" : player.Load() : player.PlaySync()
 
-        waves.move_right_until(scanMarker(1).x - waves.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position; fix the offset)
-        rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+        robotHand.move_right_until(scanMarker(1).x - robotHand.getXOffSet(), setKillCycles) : step_num = 1 'Move to starting position; fix the offset)
+        player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
         'Start conveyer
         numPegs = numPegs + 1
         picBack1.Left = 1 : picBack1.Top = 600
@@ -433,13 +433,13 @@ DONEWITHSTEP:
         picBack1.Visible = True
 
         ' This plays once rather than looping, and it is stopped when the pencil reaches stop 1.
-        rbiAudio.SoundLocation = appPath & "aobj_conveyer.wav" : rbiAudio.Load() : rbiAudio.Play()
-        While (CRAYONS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
-            CRAYONS(numPegs).pb.Left = CRAYONS(numPegs).pb.Left + 1
+        player.SoundLocation = appPath & "aobj_conveyer.wav" : player.Load() : player.Play()
+        While (PENCILS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
+            PENCILS(numPegs).pb.Left = PENCILS(numPegs).pb.Left + 1
             kill_time(setKillCycles)
             System.Windows.Forms.Application.DoEvents()
         End While
-        rbiAudio.Stop()
+        player.Stop()
         picBack1.Left = 1 : picBack1.Top = 600
         If picBack1.Image IsNot Nothing Then picBack1.Image.Dispose()
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
@@ -454,76 +454,76 @@ DONEWITHSTEP:
             wait_for_step()
             System.Windows.Forms.Application.DoEvents()
             If pressed_esc Then Settings.activityEndTime = Now() : write_stats() : Exit Sub
-            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : rbiAudio.SoundLocation = appPath & "aobj_enter_pressed.wav" : rbiAudio.Load() : rbiAudio.Play() : GoTo DONEWITHSTEP
+            If pressed_enter Then activityNumPresses = activityNumPresses + 1 : player.SoundLocation = appPath & "aobj_enter_pressed.wav" : player.Load() : player.Play() : GoTo DONEWITHSTEP
             step_num = step_num + 1
             If step_num > 3 Then
-                step_num = 1 : rbiAudio.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : rbiAudio.Load() : rbiAudio.PlayLooping()
+                step_num = 1 : player.SoundLocation = appPath & "aobj_scan_to_beginning.wav" : player.Load() : player.PlayLooping()
                 If curPeg = 0 Then
-                    waves.move_left_until(scanMarker(step_num).x - waves.getXOffSet(), setKillCycles / 8)
+                    robotHand.move_left_until(scanMarker(step_num).x - robotHand.getXOffSet(), setKillCycles / 8)
                 Else
-                    While picHand.Left > scanMarker(step_num).x - waves.getXOffSet()
-                        waves.move_left_amount(1, setKillCycles / 16)
-                        move_amount(CRAYONS(curPeg), "left", 1)
+                    While picHand.Left > scanMarker(step_num).x - robotHand.getXOffSet()
+                        robotHand.move_left_amount(1, setKillCycles / 16)
+                        move_amount(PENCILS(curPeg), "left", 1)
                     End While
                 End If
-                rbiAudio.Stop()
+                player.Stop()
             End If
-            rbiAudio.SoundLocation = appPath & "aobj_hand_next.wav" : rbiAudio.Load() : rbiAudio.Play()
-            While (picHand.Left < scanMarker(step_num).x - waves.getXOffSet())
-                If curPeg > 0 Then waves.move_right_amount(1, setKillCycles) : move_amount(CRAYONS(curPeg), "right", 1) Else waves.move_right_amount(1, setKillCycles)
+            player.SoundLocation = appPath & "aobj_hand_next.wav" : player.Load() : player.Play()
+            While (picHand.Left < scanMarker(step_num).x - robotHand.getXOffSet())
+                If curPeg > 0 Then robotHand.move_right_amount(1, setKillCycles) : move_amount(PENCILS(curPeg), "right", 1) Else robotHand.move_right_amount(1, setKillCycles)
             End While
-            rbiAudio.SoundLocation = appPath & "aobj_scan_noise.wav" : rbiAudio.Load() : rbiAudio.Play()
+            player.SoundLocation = appPath & "aobj_scan_noise.wav" : player.Load() : player.Play()
             Continue While
 DONEWITHSTEP:
             If step_num >= 1 And step_num <= 1 Then
                 If pegBoard(step_num).hasPeg > 0 Then
                     If curPeg = 0 Then  'Pick up a peg
-                        ' Only CRAYONS(numPegs) can be on the belt, so that index is the one
+                        ' Only PENCILS(numPegs) can be on the belt, so that index is the one
                         ' picked up.
                         curPeg = numPegs
-                        waves.move_down_until((CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).YoffSet) - waves.getYOffSet(), setKillCycles)
+                        robotHand.move_down_until((PENCILS(curPeg).pb.Top + PENCILS(curPeg).YoffSet) - robotHand.getYOffSet(), setKillCycles)
                         form_hand_close(10)
-                        rbiAudio.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        rbiAudio.Load() : rbiAudio.Play()
+                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        player.Load() : player.Play()
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "up", 1) : pegBoard(step_num).hasPeg = 0
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "up", 1) : pegBoard(step_num).hasPeg = 0
                         End While
                     Else    'Move the peg out of the way
                         BADSTAT()
                         ' The hand lowers until the held pencil touches the one on the belt, then
                         ' lifts back. Nothing changes place.
-                        While (CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).pb.Height < CRAYONS(pegBoard(step_num).hasPeg).pb.Top)
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "down", 1)
+                        While (PENCILS(curPeg).pb.Top + PENCILS(curPeg).pb.Height < PENCILS(pegBoard(step_num).hasPeg).pb.Top)
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "down", 1)
                         End While
-                        rbiAudio.SoundLocation = appPath & "aobj_garbage_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                        rbiAudio.SoundLocation = appPath & "aobj_needs_sharpening.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_needs_sharpening.wav" : player.Load() : player.PlaySync()
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "up", 1)
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "up", 1)
                         End While
                     End If
                 Else
                     If curPeg = 0 Then
                         BADSTAT()
-                        waves.move_down_until(picBack1.Top - CRAYONS(1).pb.Height - 200, setKillCycles)
+                        robotHand.move_down_until(picBack1.Top - PENCILS(1).pb.Height - 200, setKillCycles)
                         form_hand_close(10)
-                        rbiAudio.SoundLocation = appPath & "aobj_needs_sharpening.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_needs_sharpening.wav" : player.Load() : player.PlaySync()
                         Form_Hand_Open(10)
-                        waves.move_up_until(scanMarker(step_num).y, setKillCycles)
+                        robotHand.move_up_until(scanMarker(step_num).y, setKillCycles)
                     Else
-                        While (CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).pb.Height < picBack1.Top)
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "down", 1)
+                        While (PENCILS(curPeg).pb.Top + PENCILS(curPeg).pb.Height < picBack1.Top)
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "down", 1)
                         End While
                         ' The held pencil becomes the belt pencil again. numPegs is unchanged, so
                         ' the next pick-up takes the same pencil.
                         pegBoard(step_num).hasPeg = curPeg : curPeg = 0
-                        rbiAudio.SoundLocation = appPath & "aobj_garbage_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
                         Form_Hand_Open(10)
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         End While
                     End If
                 End If
@@ -534,18 +534,18 @@ DONEWITHSTEP:
                         BADSTAT()
                         ' A second sharpening is refused. The jump skips the whole sharpening
                         ' block, and stop 2 does not match the deposit test below.
-                        rbiAudio.SoundLocation = appPath & "aobj_sharpened_already.wav" : rbiAudio.Load() : rbiAudio.PlaySync() : GoTo PEGISSHARPENED
+                        player.SoundLocation = appPath & "aobj_sharpened_already.wav" : player.Load() : player.PlaySync() : GoTo PEGISSHARPENED
                     End If
                     frozen = True
                     If frozen Then
-                        While CRAYONS(curPeg).pb.Top < PEGBOARDGFX(1).pb.Top - CRAYONS(curPeg).pb.Height
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "down", 1) : System.Windows.Forms.Application.DoEvents()
+                        While PENCILS(curPeg).pb.Top < PEGBOARDGFX(1).pb.Top - PENCILS(curPeg).pb.Height
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "down", 1) : System.Windows.Forms.Application.DoEvents()
                         End While
                         ' The sharpener is drawn over the pencil so the pencil appears to go into
                         ' it.
                         PEGBOARDGFX(1).pb.BringToFront() : System.Windows.Forms.Application.DoEvents() 'Sound starting HERE
-                        rbiAudio.SoundLocation = appPath & "pencil_sharpener.wav" : rbiAudio.Load() : rbiAudio.Play()
+                        player.SoundLocation = appPath & "pencil_sharpener.wav" : player.Load() : player.Play()
                         ' Each of the 80 passes waits until Show_Next_Frame is True, clears it,
                         ' and lowers the pencil 1 pixel. At 30 ms that is at least about 2.4 s.
                         ' The interval stays at 30 afterwards.
@@ -557,23 +557,23 @@ DONEWITHSTEP:
                             End While
                             Show_Next_Frame = False
                             Timer_Hand.Stop()
-                            waves.move_down_amount(1, 0) : move_amount(CRAYONS(curPeg), "down", 1)
+                            robotHand.move_down_amount(1, 0) : move_amount(PENCILS(curPeg), "down", 1)
                         Next x
-                        rbiAudio.SoundLocation = appPath & "pencil_sharpener_finish.wav" : rbiAudio.Load() : rbiAudio.Play()
+                        player.SoundLocation = appPath & "pencil_sharpener_finish.wav" : player.Load() : player.Play()
                         ' The file name comes from the color. For blue this is
                         ' "pencil_blue_after.jpg". The colors were shuffled together with the
                         ' files, so the picture matches.
-                        CRAYONS(curPeg).pb.Image = System.Drawing.Image.FromFile(appPath & "pencil_" & CRAYONS(curPeg).color & "_after.jpg")
+                        PENCILS(curPeg).pb.Image = System.Drawing.Image.FromFile(appPath & "pencil_" & PENCILS(curPeg).color & "_after.jpg")
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "up", 1)
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "up", 1)
                             System.Windows.Forms.Application.DoEvents()
                         End While
                         sharpened = True
                     End If
                 Else
                     BADSTAT()
-                    rbiAudio.SoundLocation = appPath & "aobj_say_no_pickup.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                 End If
             End If
 PEGISSHARPENED:
@@ -581,9 +581,9 @@ PEGISSHARPENED:
                 If curPeg > 0 Then
                     If Not sharpened Then
                         BADSTAT()
-                        rbiAudio.Stop()
+                        player.Stop()
                         System.Windows.Forms.Application.DoEvents()
-                        rbiAudio.SoundLocation = appPath & "aobj_needs_sharpening.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_needs_sharpening.wav" : player.Load() : player.PlaySync()
                         ' An unsharpened pencil stays in the hand. The jump skips the deposit and
                         ' goes straight to the end-of-pass check.
                         GoTo PEGNEEDSSHARPENING
@@ -592,19 +592,19 @@ PEGISSHARPENED:
                     If frozen Then
                         ' The holder is drawn over the pencil so it looks inside once it drops.
                         picBack2.BringToFront()
-                        While CRAYONS(curPeg).pb.Top < picBack2.Top - CRAYONS(curPeg).pb.Height
-                            waves.move_down_amount(1, setKillCycles)
-                            move_amount(CRAYONS(curPeg), "down", 1)
+                        While PENCILS(curPeg).pb.Top < picBack2.Top - PENCILS(curPeg).pb.Height
+                            robotHand.move_down_amount(1, setKillCycles)
+                            move_amount(PENCILS(curPeg), "down", 1)
                         End While
                         Form_Hand_Open(10)
                         ' The hand is already open. The pencil falls until its bottom is 50 px
                         ' above the holder's bottom edge.
-                        While (CRAYONS(curPeg).pb.Top + CRAYONS(curPeg).pb.Height < picBack2.Top + picBack2.Height - 50)
-                            move_amount(CRAYONS(curPeg), "down", 1)
+                        While (PENCILS(curPeg).pb.Top + PENCILS(curPeg).pb.Height < picBack2.Top + picBack2.Height - 50)
+                            move_amount(PENCILS(curPeg), "down", 1)
                             kill_time(setKillCycles)
                         End While
-                        rbiAudio.SoundLocation = appPath & "aobj_garbage_collide.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
-                        rbiAudio.SoundLocation = appPath & "aobj_say_very_good.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                        player.SoundLocation = appPath & "aobj_garbage_collide.wav" : player.Load() : player.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_very_good.wav" : player.Load() : player.PlaySync()
                         pegBoard(step_num).hasPeg = curPeg : numPegs = numPegs + 1
 
                         ' Only four pencils exist, so the belt stops feeding once numPegs reaches
@@ -613,13 +613,13 @@ PEGISSHARPENED:
                             picBack1.Left = 1 : picBack1.Top = 600
                             picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                             picBack1.Visible = True
-                            rbiAudio.SoundLocation = appPath & "aobj_conveyer.wav" : rbiAudio.Load() : rbiAudio.Play()
-                            While (CRAYONS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
-                                CRAYONS(numPegs).pb.Left = CRAYONS(numPegs).pb.Left + 1
+                            player.SoundLocation = appPath & "aobj_conveyer.wav" : player.Load() : player.Play()
+                            While (PENCILS(numPegs).pb.Left < scanMarker(1).x)            'Move the first peg on the conveyer belt
+                                PENCILS(numPegs).pb.Left = PENCILS(numPegs).pb.Left + 1
                                 kill_time(setKillCycles)
                                 System.Windows.Forms.Application.DoEvents()
                             End While
-                            rbiAudio.Stop()
+                            player.Stop()
                             picBack1.Left = 1 : picBack1.Top = 600
                             picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_inactive.jpg")
                             picBack1.Visible = True
@@ -628,7 +628,7 @@ PEGISSHARPENED:
 
                         curPeg = 0
                         While picHand.Top > scanMarker(step_num).y
-                            waves.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         End While
                         ' Each deposit lands 38 px left of the last, so pencils stand side by
                         ' side: 830, 792, 754, 716.
@@ -636,7 +636,7 @@ PEGISSHARPENED:
                         sharpened = False
                     End If
                 Else
-                    rbiAudio.SoundLocation = appPath & "aobj_say_no_pickup.wav" : rbiAudio.Load() : rbiAudio.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_no_pickup.wav" : player.Load() : player.PlaySync()
                 End If
             End If
 PEGNEEDSSHARPENING:
