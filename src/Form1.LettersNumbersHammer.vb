@@ -13,7 +13,6 @@ Partial Public Class Form1
         ' Arrays are sized 0 to 5, but only indices 1 to 5 are used.
         Dim allPegboards(5) As scanStops
         Dim pegDone(5) As Integer
-        Dim pegColor(5) As Integer
         Dim graphicFN(5) As String
         Dim pegColorImg(5) As graphic
         Dim theHand As hand
@@ -22,7 +21,7 @@ Partial Public Class Form1
         Dim Temp As Integer, donePicking As Boolean
         Dim tempPegboardDisplayOrder(5) As Integer
         Dim doneColor As Integer
-        Dim determineRandomOrder, doPickingOrder As Boolean
+        Dim doPickingOrder As Boolean
         Dim handY As Integer
         Dim currentPic As Integer
 
@@ -59,11 +58,10 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim wavPlayer As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Pick the letters in alphabetical order starting with A"
 
-        determineRandomOrder = False
         donePicking = False
 
         For i = 1 To 5
@@ -77,7 +75,6 @@ Partial Public Class Form1
             graphicFN(i) = "nl_letter_inactive_" & LTrim(RTrim(Str(tempPegboardDisplayOrder(i)))) & ".jpg"
             allPegInfo(i).requiredColor = Str(tempPegboardDisplayOrder(i))
             set_file(appPath & graphicFN(i), i, pegColorImg(i), 0, 0)
-            pegColor(i) = 10
             pegDone(i) = 0
         Next i
 
@@ -114,19 +111,19 @@ Partial Public Class Form1
 
         Application.DoEvents()
 
-        wavPlayer.SoundLocation = appPath & "announce_letters.wav"
-        wavPlayer.Load()
+        player.SoundLocation = appPath & "announce_letters.wav"
+        player.Load()
         ' PlaySync blocks until the announcement ends, so the hand does not start moving during
         ' it.
-        wavPlayer.PlaySync()
+        player.PlaySync()
 
         theHand.move_right_until(allPegboards(1).x, setKillCycles)
 
         currentPic = 1
-        wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-        wavPlayer.Load()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
         ' Play is asynchronous. The next Load and Play replaces this sound.
-        wavPlayer.Play()
+        player.Play()
 
         Do
             Application.DoEvents()
@@ -144,34 +141,34 @@ Partial Public Class Form1
             Else
                 If pressed_enter = True Then
                     activityNumPresses += 1
-                    wavPlayer.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    player.Load()
+                    player.Play()
                 Else
                     ' A press without Enter advances the hand. Past the fifth picture it wraps
                     ' back to the first, playing a looping sound during the return.
                     currentPic += 1
                     If currentPic > 5 Then
                         currentPic = 1
-                        wavPlayer.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        wavPlayer.Load()
-                        wavPlayer.PlayLooping()
+                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        player.Load()
+                        player.PlayLooping()
                         ' The target is 5 pixels left of the first stop. The loop below then steps
                         ' right one pixel at a time until it reaches the stop. Dividing
                         ' setKillCycles by 8 makes the return trip faster than normal stepping.
                         theHand.move_left_until(allPegboards(currentPic).x - 5, setKillCycles / 8)
-                        wavPlayer.Stop()
+                        player.Stop()
                     End If
-                    wavPlayer.SoundLocation = appPath & "aobj_hand_next.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_hand_next.wav"
+                    player.Load()
+                    player.Play()
                     Do While (picHand.Left < allPegboards(currentPic).x)
                         theHand.move_right_amount(1, setKillCycles)
                     Loop
 
-                    wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    player.Load()
+                    player.Play()
 
                     Continue Do
 
@@ -184,11 +181,11 @@ Partial Public Class Form1
                 BADSTAT()
                 form_hand_close(10)
                 Application.DoEvents()
-                wavPlayer.Stop()
+                player.Stop()
                 Application.DoEvents()
-                wavPlayer.SoundLocation = appPath & "aobj_say_letter_already_picked.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_letter_already_picked.wav"
+                player.Load()
+                player.PlaySync()
                 form_hand_open(10)
                 GoTo skipperA
             End If
@@ -201,18 +198,18 @@ Partial Public Class Form1
                 If allPegInfo(currentPic).hasPeg <> (doneColor + 1) Then
                     BADSTAT()
                     form_hand_close(10)
-                    wavPlayer.Stop()
+                    player.Stop()
                     Application.DoEvents()
-                    wavPlayer.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
-                    wavPlayer.Load()
-                    wavPlayer.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
+                    player.Load()
+                    player.PlaySync()
                     If doneColor = 0 Then
-                        wavPlayer.SoundLocation = appPath & "aobj_say_not_first_letter.wav"
+                        player.SoundLocation = appPath & "aobj_say_not_first_letter.wav"
                     Else
-                        wavPlayer.SoundLocation = appPath & "aobj_say_not_next_letter.wav"
+                        player.SoundLocation = appPath & "aobj_say_not_next_letter.wav"
                     End If
-                    wavPlayer.Load()
-                    wavPlayer.PlaySync()
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
                     GoTo skipperA
                 End If
@@ -230,13 +227,13 @@ Partial Public Class Form1
                 pegColorImg(currentPic).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_active_" & LTrim(RTrim(allPegInfo(currentPic).hasPeg)) & ".jpg")
                 Application.DoEvents()
 
-                wavPlayer.SoundLocation = appPath & "aobj_ding.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_ding.wav"
+                player.Load()
+                player.PlaySync()
 
-                wavPlayer.SoundLocation = appPath & "aobj_say_very_good.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                player.Load()
+                player.PlaySync()
 
                 form_hand_open(10)
 
@@ -248,7 +245,7 @@ Partial Public Class Form1
 
                 Loop
 
-                wavPlayer.Stop()
+                player.Stop()
 
                 ' doneColor counts correct picks, which is also the last value placed. The check
                 ' at 243 ends the activity when it reaches 5.
@@ -279,9 +276,9 @@ skipperA:
             ' shows the letters in alphabetical order from left to right.
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            wavPlayer.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
-            wavPlayer.Load()
-            wavPlayer.PlaySync()
+            player.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
+            player.Load()
+            player.PlaySync()
         Next i
 
         ' Each box lights in turn while "this is" and the letter's name play, then goes back to
@@ -289,13 +286,13 @@ skipperA:
         For i = 1 To 5
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_active_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            wavPlayer.Stop()
-            wavPlayer.SoundLocation = appPath & "aobj_say_this_is.wav"
-            wavPlayer.Load()
-            wavPlayer.PlaySync()
-            wavPlayer.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(i))) & ".wav"
-            wavPlayer.Load()
-            wavPlayer.PlaySync()
+            player.Stop()
+            player.SoundLocation = appPath & "aobj_say_this_is.wav"
+            player.Load()
+            player.PlaySync()
+            player.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(i))) & ".wav"
+            player.Load()
+            player.PlaySync()
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
 
@@ -311,7 +308,6 @@ skipperA:
         ' 5.
         Dim allPegboards(5) As scanStops
         Dim pegDone(5) As Integer
-        Dim pegColor(5) As Integer
         Dim graphicFN(5) As String
         Dim pegColorImg(5) As graphic
         Dim theHand As hand
@@ -320,7 +316,7 @@ skipperA:
         Dim Temp As Integer, donePicking As Boolean
         Dim tempPegboardDisplayOrder(5) As Integer
         Dim doneColor As Integer
-        Dim determineRandomOrder, doPickingOrder As Boolean
+        Dim doPickingOrder As Boolean
         Dim handY As Integer
         Dim currentPic As Integer
 
@@ -354,11 +350,10 @@ skipperA:
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim wavPlayer As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Pick the numbers from lowest to highest starting with 1"
 
-        determineRandomOrder = False
         donePicking = False
 
         For i = 1 To 5
@@ -370,7 +365,6 @@ skipperA:
             graphicFN(i) = "nl_number_inactive_" & LTrim(RTrim(Str(tempPegboardDisplayOrder(i)))) & ".jpg"
             allPegInfo(i).requiredColor = Str(tempPegboardDisplayOrder(i))
             set_file(appPath & graphicFN(i), i, pegColorImg(i), 0, 0)
-            pegColor(i) = 10
             pegDone(i) = 0
         Next i
 
@@ -405,16 +399,16 @@ skipperA:
 
         Application.DoEvents()
 
-        wavPlayer.SoundLocation = appPath & "announce_numbers.wav"
-        wavPlayer.Load()
-        wavPlayer.PlaySync()
+        player.SoundLocation = appPath & "announce_numbers.wav"
+        player.Load()
+        player.PlaySync()
 
         theHand.move_right_until(allPegboards(1).x, setKillCycles)
 
         currentPic = 1
-        wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-        wavPlayer.Load()
-        wavPlayer.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do
             Application.DoEvents()
@@ -430,29 +424,29 @@ skipperA:
             Else
                 If pressed_enter = True Then
                     activityNumPresses += 1
-                    wavPlayer.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    player.Load()
+                    player.Play()
                 Else
                     currentPic += 1
                     If currentPic > 5 Then
                         currentPic = 1
-                        wavPlayer.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        wavPlayer.Load()
-                        wavPlayer.PlayLooping()
+                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        player.Load()
+                        player.PlayLooping()
                         theHand.move_left_until(allPegboards(currentPic).x - 5, setKillCycles / 8)
-                        wavPlayer.Stop()
+                        player.Stop()
                     End If
-                    wavPlayer.SoundLocation = appPath & "aobj_hand_next.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_hand_next.wav"
+                    player.Load()
+                    player.Play()
                     Do While (picHand.Left < allPegboards(currentPic).x)
                         theHand.move_right_amount(1, setKillCycles)
                     Loop
 
-                    wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    player.Load()
+                    player.Play()
 
                     Continue Do
 
@@ -463,11 +457,11 @@ skipperA:
                 BADSTAT()
                 form_hand_close(10)
                 Application.DoEvents()
-                wavPlayer.Stop()
+                player.Stop()
                 Application.DoEvents()
-                wavPlayer.SoundLocation = appPath & "aobj_say_number_already_picked.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_number_already_picked.wav"
+                player.Load()
+                player.PlaySync()
                 form_hand_open(10)
                 GoTo skipperA
             End If
@@ -479,18 +473,18 @@ skipperA:
                 If allPegInfo(currentPic).hasPeg <> (doneColor + 1) Then
                     BADSTAT()
                     form_hand_close(10)
-                    wavPlayer.Stop()
+                    player.Stop()
                     Application.DoEvents()
-                    wavPlayer.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
-                    wavPlayer.Load()
-                    wavPlayer.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
+                    player.Load()
+                    player.PlaySync()
                     If doneColor = 0 Then
-                        wavPlayer.SoundLocation = appPath & "aobj_say_not_first_number.wav"
+                        player.SoundLocation = appPath & "aobj_say_not_first_number.wav"
                     Else
-                        wavPlayer.SoundLocation = appPath & "aobj_say_not_next_number.wav"
+                        player.SoundLocation = appPath & "aobj_say_not_next_number.wav"
                     End If
-                    wavPlayer.Load()
-                    wavPlayer.PlaySync()
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(10)
                     GoTo skipperA
                 End If
@@ -504,16 +498,16 @@ skipperA:
 
                 pegColorImg(currentPic).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_active_" & LTrim(RTrim(allPegInfo(currentPic).hasPeg)) & ".jpg")
                 Application.DoEvents()
-                wavPlayer.Stop()
+                player.Stop()
                 Application.DoEvents()
 
-                wavPlayer.SoundLocation = appPath & "aobj_ding.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_ding.wav"
+                player.Load()
+                player.PlaySync()
 
-                wavPlayer.SoundLocation = appPath & "aobj_say_very_good.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                player.Load()
+                player.PlaySync()
 
                 form_hand_open(10)
 
@@ -523,7 +517,7 @@ skipperA:
 
                 Loop
 
-                wavPlayer.Stop()
+                player.Stop()
 
                 doneColor += 1
                 pegDone(currentPic) = 1
@@ -550,21 +544,21 @@ skipperA:
         For i = 1 To 5
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            wavPlayer.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
-            wavPlayer.Load()
-            wavPlayer.PlaySync()
+            player.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
+            player.Load()
+            player.PlaySync()
         Next i
 
         For i = 1 To 5
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_active_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            wavPlayer.Stop()
-            wavPlayer.SoundLocation = appPath & "aobj_say_this_is.wav"
-            wavPlayer.Load()
-            wavPlayer.PlaySync()
-            wavPlayer.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(i))) & ".wav"
-            wavPlayer.Load()
-            wavPlayer.PlaySync()
+            player.Stop()
+            player.SoundLocation = appPath & "aobj_say_this_is.wav"
+            player.Load()
+            player.PlaySync()
+            player.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(i))) & ".wav"
+            player.Load()
+            player.PlaySync()
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
 
@@ -591,13 +585,11 @@ skipperA:
         Dim allPegboards(6) As scanStops
         Dim numTimesHit(6) As Integer
         Dim i As Integer
-        Dim testHand As hand
+        Dim theHand As hand
         Dim allPegInfo(6) As pegboardInfo
         Dim startY, curY As Integer
-        Dim nailFN(6) As String
-        Dim nailData(6) As Integer
         Dim nailImg(6) As graphic
-        Dim determineRandomOrder, donePicking As Boolean
+        Dim donePicking As Boolean
         Dim currentNail As Integer
 
         clearPicBoxes()
@@ -610,20 +602,17 @@ skipperA:
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim wavPlayer As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Hammer the nails into the wood"
 
-        determineRandomOrder = False
         donePicking = False
 
         For i = 1 To 6
             allPegboards(i).x = 0
             allPegboards(i).y = 0
             allPegInfo(i).hasPeg = 0
-            nailFN(i) = "hammer_nail.jpg"
-            set_file(appPath & nailFN(i), i, nailImg(i), 0, 0)
-            nailData(i) = 10
+            set_file(appPath & "hammer_nail.jpg", i, nailImg(i), 0, 0)
             numTimesHit(i) = 0
         Next
 
@@ -656,7 +645,7 @@ skipperA:
 
         Hand_Filename = "hammer"
         Timer_Hand.Interval = 15
-        testHand = New hand(3, startY, "open", "hammer", 0, 0)
+        theHand = New hand(3, startY, "open", "hammer", 0, 0)
 
 
         For i = 1 To 6
@@ -678,16 +667,16 @@ skipperA:
 
         Application.DoEvents()
 
-        wavPlayer.SoundLocation = appPath & "announce_hammer.wav"
-        wavPlayer.Load()
-        wavPlayer.PlaySync()
+        player.SoundLocation = appPath & "announce_hammer.wav"
+        player.Load()
+        player.PlaySync()
 
-        testHand.move_right_until(allPegboards(1).x, setKillCycles)
+        theHand.move_right_until(allPegboards(1).x, setKillCycles)
 
         currentNail = 1
-        wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-        wavPlayer.Load()
-        wavPlayer.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do
 
@@ -703,9 +692,9 @@ skipperA:
             Else
                 If pressed_enter = True Then
                     activityNumPresses += 1
-                    wavPlayer.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    player.Load()
+                    player.Play()
                 Else
                     currentNail += 1
 
@@ -713,27 +702,27 @@ skipperA:
                     If currentNail > 6 Then
                         currentNail = 1
 
-                        wavPlayer.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        wavPlayer.Load()
-                        wavPlayer.PlayLooping()
+                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        player.Load()
+                        player.PlayLooping()
                         ' As in the other activities, this aims 5 pixels left of the first stop so
                         ' the stepping loop below finishes exactly on it.
-                        testHand.move_left_until(allPegboards(currentNail).x - 5, setKillCycles / 8)
-                        wavPlayer.Stop()
+                        theHand.move_left_until(allPegboards(currentNail).x - 5, setKillCycles / 8)
+                        player.Stop()
 
                     End If
 
-                    wavPlayer.SoundLocation = appPath & "aobj_hand_next.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_hand_next.wav"
+                    player.Load()
+                    player.Play()
 
                     Do While picHand.Left < allPegboards(currentNail).x
-                        testHand.move_right_amount(1, setKillCycles)
+                        theHand.move_right_amount(1, setKillCycles)
                     Loop
 
-                    wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    wavPlayer.Load()
-                    wavPlayer.Play()
+                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    player.Load()
+                    player.Play()
 
                     Continue Do
 
@@ -748,9 +737,9 @@ skipperA:
                 form_hand_close(4)
 
                 Application.DoEvents()
-                wavPlayer.SoundLocation = appPath & "aobj_say_nail_in_wood.wav"
-                wavPlayer.Load()
-                wavPlayer.PlaySync()
+                player.SoundLocation = appPath & "aobj_say_nail_in_wood.wav"
+                player.Load()
+                player.PlaySync()
                 form_hand_open(4)
 
                 GoTo skipperA
@@ -764,9 +753,9 @@ skipperA:
 
                 form_hand_close(10)
 
-                wavPlayer.SoundLocation = appPath & "hammer_hit.wav"
-                wavPlayer.Load()
-                wavPlayer.Play()
+                player.SoundLocation = appPath & "hammer_hit.wav"
+                player.Load()
+                player.Play()
 
                 ' Each step moves the nail 1 pixel, and kill_time sets the pace, so the total drop
                 ' is 65 pixels.
@@ -785,14 +774,14 @@ skipperA:
                 ' is lower after the first hit.
                 Do While picHand.Top < nailImg(currentNail).pb.Top - picHand.Height
 
-                    testHand.move_down_amount(1, setKillCycles)
+                    theHand.move_down_amount(1, setKillCycles)
                 Loop
 
                 form_hand_close(10)
 
-                wavPlayer.SoundLocation = appPath & "hammer_hit.wav"
-                wavPlayer.Load()
-                wavPlayer.Play()
+                player.SoundLocation = appPath & "hammer_hit.wav"
+                player.Load()
+                player.Play()
 
                 ' On the second hit the nail is driven until its top is 15 pixels above the top of
                 ' the wood.
@@ -807,7 +796,7 @@ skipperA:
 
                 Do While picHand.Top > allPegboards(currentNail).y
 
-                    testHand.move_up_amount(1, setKillCycles)
+                    theHand.move_up_amount(1, setKillCycles)
 
                 Loop
 

@@ -76,9 +76,7 @@ Partial Public Class Form1
         ' used, and all loops start at 1.
         Dim scanBoxes(MaxPegboards) As scanStops
 
-        Dim holdVariable(MaxPegs) As Integer
-
-        Dim direction(3) As String
+        Dim pegImageFile(3) As String
         Dim base(3) As String
 
         Dim timer_ticks(MaxPegboards) As Integer
@@ -95,9 +93,9 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim soundPlayer As New System.Media.SoundPlayer()
+        Dim player As New System.Media.SoundPlayer()
 
-        With soundPlayer
+        With player
 
             Dim CurrentPeg As Integer
             Dim scanIndex As Integer
@@ -110,14 +108,11 @@ Partial Public Class Form1
             Dim temp2 As Boolean = False
             Dim PegInPlace As Boolean = False
 
-            Dim Pegboardtofull As Boolean = False
+            Dim PegboardFull As Boolean = False
 
-            Dim j As Integer
             Dim FloorLevel As Integer
 
             'Set all timer ticks = 10
-
-            j = 500
 
             For i = 1 To 6
                 scanBoxes(i).x = 0
@@ -134,22 +129,21 @@ Partial Public Class Form1
             Dim pegFileNames(MaxPegs) As graphic
             Dim pegboardFileNames(MaxPegs) As graphic
 
-            Dim pegParams(MaxPegs) As pegInfo
             Dim pegboardParams(MaxPegboards) As pegboardInfo
 
 
-            direction(1) = "words_peg_blue.jpg"
+            pegImageFile(1) = "words_peg_blue.jpg"
             pegFileNames(1).color = "blue"
             ' Stops 1 to 3 are the table slots and start out holding boxes 1 to 3. Stops 4 to
             ' 6 are the word boxes and start empty, because hasPeg defaults to 0.
             pegboardParams(1).hasPeg = 1
 
 
-            direction(2) = "words_peg_green.jpg"
+            pegImageFile(2) = "words_peg_green.jpg"
             pegFileNames(2).color = "green"
             pegboardParams(2).hasPeg = 2
 
-            direction(3) = "words_peg_red.jpg"
+            pegImageFile(3) = "words_peg_red.jpg"
             pegFileNames(3).color = "red"
             pegboardParams(3).hasPeg = 3
 
@@ -175,7 +169,7 @@ Partial Public Class Form1
                     ' the 1 to 3 range.
                     randPeg = Int(3 * Rnd() + 1)
 
-                    switchStrings(direction(i), direction(randPeg))
+                    switchStrings(pegImageFile(i), pegImageFile(randPeg))
 
                     'Switch Color in Array
                     switchStrings(pegFileNames(i).color, pegFileNames(randPeg).color)
@@ -202,9 +196,9 @@ Partial Public Class Form1
 
 
 
-            set_file(appPath & direction(1), 1, pegFileNames(1), 0, 0)
-            set_file(appPath & direction(2), 2, pegFileNames(2), 0, 0)
-            set_file(appPath & direction(3), 3, pegFileNames(3), 0, 0)
+            set_file(appPath & pegImageFile(1), 1, pegFileNames(1), 0, 0)
+            set_file(appPath & pegImageFile(2), 2, pegFileNames(2), 0, 0)
+            set_file(appPath & pegImageFile(3), 3, pegFileNames(3), 0, 0)
             set_file(appPath & base(1), 4, pegboardFileNames(1), 50, 60)
             set_file(appPath & base(2), 5, pegboardFileNames(2), 50, 60)
             set_file(appPath & base(3), 6, pegboardFileNames(3), 50, 60)
@@ -333,13 +327,13 @@ Partial Public Class Form1
 
                                 ' The hand goes 5 pixels past the first stop. The loop below
                                 ' then brings it right until it reaches the stop.
-                                robotHand.move_left_until(scanBoxes(scanIndex).x - 5, CDbl(setKillCycles / 8.0))
+                                robotHand.move_left_until(scanBoxes(scanIndex).x - 5, setKillCycles / 8.0)
                             Else
 
                                 ' A carried box moves one pixel at a time with the hand so it
                                 ' stays in the grip.
                                 Do Until picHand.Left <= scanBoxes(scanIndex).x - 5
-                                    robotHand.move_left_amount(1, CDbl(setKillCycles) / 16.0)
+                                    robotHand.move_left_amount(1, setKillCycles / 16.0)
                                     move_amount(pegFileNames(CurrentPeg), "left", 1)
 
                                 Loop
@@ -641,18 +635,18 @@ Partial Public Class Form1
                 ' Checked after every action. A box only lands on a word box when its color
                 ' matches, and there are three boxes for three words, so a full row means
                 ' every word is matched.
-                Pegboardtofull = True
+                PegboardFull = True
 
                 ' Set on every pass, so when the loop ends it holds the time of the last
                 ' action.
                 activityEndTime = Now()
                 For i = 4 To 6
                     If pegboardParams(i).hasPeg = 0 Then
-                        Pegboardtofull = False
+                        PegboardFull = False
                     End If
                 Next
 
-                If Pegboardtofull Then
+                If PegboardFull Then
                     Exit Do
                 End If
 
