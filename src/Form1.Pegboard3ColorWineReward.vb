@@ -3,17 +3,16 @@ Partial Public Class Form1
 
     Public Sub pegboard_3_color()
         'peg that the hand is holding (0 = none)
-        Dim plugIn As Integer
+        Dim heldPeg As Integer
         'scanning array of hand stops
         Dim scan(6) As scanStops
-        Dim objX(3) As Integer 'x position of peg
         Dim finished_activity As Boolean
         Dim pegFileName(3) As String
         Dim slotFileName(3) As String
-        Dim xOffSet(6) As Integer
+        Dim closeAmount(6) As Integer
         Dim handTop As Integer
         Dim val As Integer
-        Dim h_new As hand
+        Dim robotHand As hand
 
         'reset pictureboxes
         clearPicBoxes()
@@ -28,22 +27,21 @@ Partial Public Class Form1
         Me.FrameActivity.Top = (Me.Height - Me.FrameActivity.Height) / 2
         Me.FrameActivity.Visible = True
         Dim allOK As Boolean
-        Dim speed, scanCounter As Integer
-        Dim slideDone, plugPull As Boolean
-        Dim app As New System.Media.SoundPlayer
+        Dim scanCounter As Integer
+        Dim shuffleSlots, shufflePegs As Boolean
+        Dim player As New System.Media.SoundPlayer
 
         ' Set text for Activity
         Me.LabelActivity.Text = "Put the colored pegs into the matching colored slots"
-        plugPull = False
-        slideDone = False
+        shufflePegs = False
+        shuffleSlots = False
         allOK = False
         finished_activity = False
-        speed = 500
         'reset stop values
         For val = 1 To 6
             scan(val).x = 0
             scan(val).y = 0
-            xOffSet(val) = 10
+            closeAmount(val) = 10
         Next
         ' Show and paint the form before building the pictures and before the blocking
         ' announcement.
@@ -52,7 +50,6 @@ Partial Public Class Form1
 
         Dim gObj(3) As graphic 'peg pictures
         Dim gSlot(3) As graphic 'board pictures
-        Dim plugs(3) As pegInfo
         Dim slotInfo(6) As pegboardInfo
 
         pegFileName(1) = "peg_blue.jpg"
@@ -73,17 +70,17 @@ Partial Public Class Form1
 
         'shuffle using random number generator
         Randomize()
-        plugPull = True
+        shufflePegs = True
         Dim temp As Integer
-        If plugPull Then
+        If shufflePegs Then
             For val = 1 To 3
                 temp = Int(3 * Rnd() + 1) 'generate 1-3 numbers
                 switchStrings(pegFileName(val), pegFileName(temp)) ' switch pictures files names
                 switchStrings(gObj(val).color, gObj(temp).color) ' switch colors
             Next
         End If
-        slideDone = True
-        If slideDone Then
+        shuffleSlots = True
+        If shuffleSlots Then
             For val = 1 To 3
                 temp = Int(3 * Rnd() + 1) 'generate 1-3 numbers
                 switchStrings(slotFileName(val), slotFileName(temp)) ' switch pictures files names
@@ -111,19 +108,19 @@ Partial Public Class Form1
         handTop = gSlot(1).pb.Top - gObj(1).pb.Height - 230
         Hand_Filename = "hand"
         Timer_Hand.Interval = 25
-        h_new = New hand(3, handTop, "open", Hand_Filename, 75, 180)
+        robotHand = New hand(3, handTop, "open", Hand_Filename, 75, 180)
 
         'scan stops above the pegs
         For val = 1 To 3
             ' Stop x lines up the hand's grip offset with the peg's offset, so the closed hand
             ' lands on the peg.
-            scan(val).x = gObj(val).pb.Left + gObj(val).XoffSet - h_new.getXOffSet()
-            scan(val).y = handTop - h_new.getXOffSet()
+            scan(val).x = gObj(val).pb.Left + gObj(val).XoffSet - robotHand.getXOffSet()
+            scan(val).y = handTop - robotHand.getXOffSet()
         Next
         'scan stops above the slots
         For val = 4 To 6
-            scan(val).x = gSlot(val - 3).pb.Left + gSlot(val - 3).XoffSet - h_new.getXOffSet()
-            scan(val).y = handTop - h_new.getXOffSet()
+            scan(val).x = gSlot(val - 3).pb.Left + gSlot(val - 3).XoffSet - robotHand.getXOffSet()
+            scan(val).y = handTop - robotHand.getXOffSet()
         Next
 
         For val = 1 To 3
@@ -149,17 +146,17 @@ Partial Public Class Form1
         ' appear only after the prompt.
         Application.DoEvents()
 
-        app.SoundLocation = appPath & "announce_colored_pegs.wav"
-        app.Load()
-        app.PlaySync()
+        player.SoundLocation = appPath & "announce_colored_pegs.wav"
+        player.Load()
+        player.PlaySync()
 
         'display hand at first stop
-        h_new.move_right_until(scan(1).x, setKillCycles)
+        robotHand.move_right_until(scan(1).x, setKillCycles)
         scanCounter = 1
-        app.SoundLocation = appPath & "aobj_scan_noise.wav"
-        app.Load()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
         ' Play is asynchronous, so the scan noise runs while the loop waits for a step.
-        app.Play()
+        player.Play()
 
         Do
             Application.DoEvents()
@@ -176,77 +173,77 @@ Partial Public Class Form1
             ' Any step that is not Enter moves the hand to the next stop.
             If pressed_enter Then
                 activityNumPresses = activityNumPresses + 1
-                app.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                app.Load()
-                app.Play()
+                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
                 'pegs on the table
                 If scanCounter >= 1 And scanCounter <= 3 Then
                     ' Table stops 1-3 share their index with slotInfo, whose hasPeg holds the gObj
                     ' index of the peg resting under that stop, with 0 meaning empty.
                     If slotInfo(scanCounter).hasPeg > 0 Then
-                        If plugIn = 0 Then
+                        If heldPeg = 0 Then
                             'pick up the peg (and close the hand)
-                            plugIn = slotInfo(scanCounter).hasPeg
+                            heldPeg = slotInfo(scanCounter).hasPeg
                             ' Lower the open hand to the top of the peg before closing it.
-                            h_new.move_down_until(gObj(plugIn).pb.Top + gObj(plugIn).YoffSet - h_new.getYOffSet(), setKillCycles)
-                            form_hand_close(xOffSet(plugIn))
-                            app.SoundLocation = appPath & "aobj_grab_peg.wav"
-                            app.Load()
-                            app.Play()
+                            robotHand.move_down_until(gObj(heldPeg).pb.Top + gObj(heldPeg).YoffSet - robotHand.getYOffSet(), setKillCycles)
+                            form_hand_close(closeAmount(heldPeg))
+                            player.SoundLocation = appPath & "aobj_grab_peg.wav"
+                            player.Load()
+                            player.Play()
                             Do While picHand.Top > scan(scanCounter).y
-                                h_new.move_up_amount(1, setKillCycles)
-                                move_amount(gObj(plugIn), "up", 1)
+                                robotHand.move_up_amount(1, setKillCycles)
+                                move_amount(gObj(heldPeg), "up", 1)
                                 slotInfo(scanCounter).hasPeg = 0
                             Loop
                         Else
                             'another peg is in the way
                             BADSTAT()
                             ' Lower the carried peg until its bottom touches the top of the
-                            ' blocking peg, then raise it again still held, so plugIn is
+                            ' blocking peg, then raise it again still held, so heldPeg is
                             ' unchanged.
-                            Do While gObj(plugIn).pb.Top + gObj(plugIn).pb.Height < gObj(slotInfo(scanCounter).hasPeg).pb.Top
-                                h_new.move_down_amount(1, setKillCycles)
-                                move_amount(gObj(plugIn), "down", 1)
+                            Do While gObj(heldPeg).pb.Top + gObj(heldPeg).pb.Height < gObj(slotInfo(scanCounter).hasPeg).pb.Top
+                                robotHand.move_down_amount(1, setKillCycles)
+                                move_amount(gObj(heldPeg), "down", 1)
                             Loop
-                            app.SoundLocation = appPath & "aobj_peg_collide.wav"
-                            app.Load()
-                            app.PlaySync()
-                            app.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                            app.Load()
-                            app.PlaySync()
+                            player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                            player.Load()
+                            player.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                            player.Load()
+                            player.PlaySync()
                             Do While picHand.Top > scan(scanCounter).y
-                                h_new.move_up_amount(1, setKillCycles)
-                                move_amount(gObj(plugIn), "up", 1)
+                                robotHand.move_up_amount(1, setKillCycles)
+                                move_amount(gObj(heldPeg), "up", 1)
                             Loop
                         End If
                     Else
-                        If plugIn = 0 Then
+                        If heldPeg = 0 Then
                             'nothing to pick up
                             BADSTAT()
                             ' With nothing under the hand it only lowers part way, closes on air,
                             ' then returns to the stop height.
-                            h_new.move_down_until(picBack1.Top - gObj(1).pb.Height - 200, setKillCycles)
+                            robotHand.move_down_until(picBack1.Top - gObj(1).pb.Height - 200, setKillCycles)
                             form_hand_close(10)
-                            app.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                            app.Load()
-                            app.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                            player.Load()
+                            player.PlaySync()
                             form_hand_open(10)
-                            h_new.move_up_until(scan(scanCounter).y, setKillCycles)
+                            robotHand.move_up_until(scan(scanCounter).y, setKillCycles)
                         Else
                             'put the peg down on the table
-                            Do While gObj(plugIn).pb.Top + gObj(plugIn).pb.Height < picBack1.Top
-                                h_new.move_down_amount(1, setKillCycles)
-                                move_amount(gObj(plugIn), "down", 1)
+                            Do While gObj(heldPeg).pb.Top + gObj(heldPeg).pb.Height < picBack1.Top
+                                robotHand.move_down_amount(1, setKillCycles)
+                                move_amount(gObj(heldPeg), "down", 1)
                             Loop
-                            slotInfo(scanCounter).hasPeg = plugIn
-                            plugIn = 0
-                            app.SoundLocation = appPath & "aobj_peg_down_light.wav"
-                            app.Load()
-                            app.PlaySync()
+                            slotInfo(scanCounter).hasPeg = heldPeg
+                            heldPeg = 0
+                            player.SoundLocation = appPath & "aobj_peg_down_light.wav"
+                            player.Load()
+                            player.PlaySync()
                             form_hand_open(10)
                             Do While picHand.Top > scan(scanCounter).y
-                                h_new.move_up_amount(1, setKillCycles)
+                                robotHand.move_up_amount(1, setKillCycles)
                             Loop
                         End If
                     End If
@@ -254,97 +251,97 @@ Partial Public Class Form1
 
                 'slots on the pegboard
                 If scanCounter >= 4 And scanCounter <= 6 Then
-                    If plugIn > 0 Then
+                    If heldPeg > 0 Then
                         If slotInfo(scanCounter).hasPeg > 0 Then
                             'slot already has a peg
                             BADSTAT()
-                            Do While gObj(plugIn).pb.Top + gObj(plugIn).pb.Height < gObj(slotInfo(scanCounter).hasPeg).pb.Top
-                                h_new.move_down_amount(1, setKillCycles)
-                                move_amount(gObj(plugIn), "down", 1)
+                            Do While gObj(heldPeg).pb.Top + gObj(heldPeg).pb.Height < gObj(slotInfo(scanCounter).hasPeg).pb.Top
+                                robotHand.move_down_amount(1, setKillCycles)
+                                move_amount(gObj(heldPeg), "down", 1)
                             Loop
-                            app.SoundLocation = appPath & "aobj_peg_collide.wav"
-                            app.Load()
-                            app.PlaySync()
-                            app.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                            app.Load()
-                            app.PlaySync()
+                            player.SoundLocation = appPath & "aobj_peg_collide.wav"
+                            player.Load()
+                            player.PlaySync()
+                            player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                            player.Load()
+                            player.PlaySync()
                             Do While picHand.Top > scan(scanCounter).y
-                                h_new.move_up_amount(1, setKillCycles)
-                                move_amount(gObj(plugIn), "up", 1)
+                                robotHand.move_up_amount(1, setKillCycles)
+                                move_amount(gObj(heldPeg), "up", 1)
                             Loop
                         Else
                             allOK = True
                             If allOK Then
                                 ' A peg enters a slot only on this path, so a filled slot always
                                 ' holds a matching peg.
-                                If gObj(plugIn).color = slotInfo(scanCounter).requiredColor Then
+                                If gObj(heldPeg).color = slotInfo(scanCounter).requiredColor Then
                                     ' Place Peg in PinBoard Slot
-                                    Do While gObj(plugIn).pb.Top < gSlot(scanCounter - 3).pb.Top - gObj(plugIn).pb.Height
-                                        h_new.move_down_amount(1, setKillCycles)
-                                        move_amount(gObj(plugIn), "down", 1)
+                                    Do While gObj(heldPeg).pb.Top < gSlot(scanCounter - 3).pb.Top - gObj(heldPeg).pb.Height
+                                        robotHand.move_down_amount(1, setKillCycles)
+                                        move_amount(gObj(heldPeg), "down", 1)
                                     Loop
                                     form_hand_open(10)
-                                    gObj(plugIn).pb.BringToFront()
-                                    Do While gObj(plugIn).pb.Top < gSlot(scanCounter - 3).pb.Top - gSlot(scanCounter - 3).YoffSet
-                                        move_amount(gObj(plugIn), "down", 1)
+                                    gObj(heldPeg).pb.BringToFront()
+                                    Do While gObj(heldPeg).pb.Top < gSlot(scanCounter - 3).pb.Top - gSlot(scanCounter - 3).YoffSet
+                                        move_amount(gObj(heldPeg), "down", 1)
                                         kill_time(setKillCycles)
                                     Loop
-                                    app.SoundLocation = appPath & "aobj_drop_peg.wav"
-                                    app.Load()
-                                    app.PlaySync()
-                                    app.SoundLocation = appPath & "aobj_say_good_matching.wav"
-                                    app.Load()
-                                    app.PlaySync()
-                                    ' Record the slot's peg only after the drop, and clear plugIn
+                                    player.SoundLocation = appPath & "aobj_drop_peg.wav"
+                                    player.Load()
+                                    player.PlaySync()
+                                    player.SoundLocation = appPath & "aobj_say_good_matching.wav"
+                                    player.Load()
+                                    player.PlaySync()
+                                    ' Record the slot's peg only after the drop, and clear heldPeg
                                     ' so the hand is empty for the upward loop.
-                                    slotInfo(scanCounter).hasPeg = plugIn
-                                    plugIn = 0
+                                    slotInfo(scanCounter).hasPeg = heldPeg
+                                    heldPeg = 0
                                     Do While picHand.Top > scan(scanCounter).y
-                                        h_new.move_up_amount(1, setKillCycles)
+                                        robotHand.move_up_amount(1, setKillCycles)
                                     Loop
                                 Else
                                     'colors don't match
                                     BADSTAT()
-                                    gObj(plugIn).pb.BringToFront()
+                                    gObj(heldPeg).pb.BringToFront()
                                     ' The peg goes only 40 px past the slot top, then comes back
                                     ' up still held.
-                                    Do While gObj(plugIn).pb.Top + gObj(plugIn).pb.Height < gSlot(1).pb.Top + 40
-                                        h_new.move_down_amount(1, setKillCycles)
-                                        move_amount(gObj(plugIn), "down", 1)
+                                    Do While gObj(heldPeg).pb.Top + gObj(heldPeg).pb.Height < gSlot(1).pb.Top + 40
+                                        robotHand.move_down_amount(1, setKillCycles)
+                                        move_amount(gObj(heldPeg), "down", 1)
                                     Loop
-                                    app.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
-                                    app.Load()
-                                    app.PlaySync()
+                                    player.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
+                                    player.Load()
+                                    player.PlaySync()
                                     Do While picHand.Top > scan(scanCounter).y
-                                        h_new.move_up_amount(1, setKillCycles)
-                                        move_amount(gObj(plugIn), "up", 1)
+                                        robotHand.move_up_amount(1, setKillCycles)
+                                        move_amount(gObj(heldPeg), "up", 1)
                                     Loop
                                 End If
                             End If
                         End If
                     ElseIf slotInfo(scanCounter).hasPeg > 0 Then
                         'take the peg out of the slot
-                        plugIn = slotInfo(scanCounter).hasPeg
-                        h_new.move_down_until(gObj(plugIn).pb.Top + gObj(plugIn).YoffSet - h_new.getYOffSet(), setKillCycles)
-                        form_hand_close(xOffSet(plugIn))
+                        heldPeg = slotInfo(scanCounter).hasPeg
+                        robotHand.move_down_until(gObj(heldPeg).pb.Top + gObj(heldPeg).YoffSet - robotHand.getYOffSet(), setKillCycles)
+                        form_hand_close(closeAmount(heldPeg))
                         Do While picHand.Top > scan(scanCounter).y
-                            h_new.move_up_amount(1, setKillCycles)
-                            move_amount(gObj(plugIn), "up", 1)
+                            robotHand.move_up_amount(1, setKillCycles)
+                            move_amount(gObj(heldPeg), "up", 1)
                         Loop
                         slotInfo(scanCounter).hasPeg = 0
                     Else
                         'nothing to pick up
                         BADSTAT()
-                        Do While picHand.Top + h_new.getheight() < gSlot(1).pb.Top
-                            h_new.move_down_amount(1, setKillCycles)
+                        Do While picHand.Top + robotHand.getheight() < gSlot(1).pb.Top
+                            robotHand.move_down_amount(1, setKillCycles)
                         Loop
                         form_hand_close(10)
-                        app.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        app.Load()
-                        app.PlaySync()
+                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
                         form_hand_open(10)
                         Do While picHand.Top > scan(scanCounter).y
-                            h_new.move_up_amount(1, setKillCycles)
+                            robotHand.move_up_amount(1, setKillCycles)
                         Loop
                     End If
                 End If
@@ -368,37 +365,37 @@ Partial Public Class Form1
                 ' peg).
                 If scanCounter > 6 Then
                     scanCounter = 1
-                    app.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    app.Load()
-                    app.PlayLooping()
-                    If plugIn = 0 Then
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
+                    If heldPeg = 0 Then
                         ' The hand goes 5 px past stop 1 to the left, so the rightward loop below
                         ' has distance to travel and ends on the stop.
-                        h_new.move_left_until(scan(scanCounter).x - 5, setKillCycles / 8)
+                        robotHand.move_left_until(scan(scanCounter).x - 5, setKillCycles / 8)
                     Else
                         Do While picHand.Left > scan(scanCounter).x - 5
-                            h_new.move_left_amount(1, setKillCycles / 16)
-                            move_amount(gObj(plugIn), "left", 1)
+                            robotHand.move_left_amount(1, setKillCycles / 16)
+                            move_amount(gObj(heldPeg), "left", 1)
                         Loop
                     End If
-                    app.Stop()
+                    player.Stop()
                 End If
-                app.SoundLocation = appPath & "aobj_hand_next.wav"
-                app.Load()
-                app.Play()
+                player.SoundLocation = appPath & "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
                 ' Stops rise left to right, so moving right 1 px at a time until Left reaches the
                 ' stop's x lands the hand on it; a carried peg moves with it.
                 Do While picHand.Left < scan(scanCounter).x
-                    If plugIn > 0 Then
-                        h_new.move_right_amount(1, setKillCycles)
-                        move_amount(gObj(plugIn), "right", 1)
+                    If heldPeg > 0 Then
+                        robotHand.move_right_amount(1, setKillCycles)
+                        move_amount(gObj(heldPeg), "right", 1)
                     Else
-                        h_new.move_right_amount(1, setKillCycles)
+                        robotHand.move_right_amount(1, setKillCycles)
                     End If
                 Loop
-                app.SoundLocation = appPath & "aobj_scan_noise.wav"
-                app.Load()
-                app.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
             End If
         Loop
 
@@ -409,15 +406,13 @@ Partial Public Class Form1
 
     Public Sub wine_6()
         Dim scan(6) As scanStops  'stops 1 through 6
-        Dim cupX(6) As Integer     'x position of cup
         Dim done As Boolean   ' whether task is finished
         Dim cupFileName(6) As String
-        Dim xOffSet(6) As Integer    'cup adjustment
         Dim gCup(6) As graphic   'cup pictures
         Dim cupInfo(6) As pegboardInfo
         Dim handTop As Integer
         Dim val As Integer
-        Dim h_new As hand
+        Dim robotHand As hand
 
         'reset pictureboxes
         clearPicBoxes()
@@ -428,12 +423,10 @@ Partial Public Class Form1
         Me.FrameActivity.Left = (Me.Width - Me.FrameActivity.Width) / 2
         Me.FrameActivity.Top = (Me.Height - Me.FrameActivity.Height) / 2
         Me.FrameActivity.Visible = True
-        Dim allOK As Boolean
         Dim scanCounter As Integer
-        Dim app As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         ' Set text for Activity
         Me.LabelActivity.Text = "Pour the grape juice into the cups"
-        allOK = False
         done = False
         'reset stop values and cups
         For val = 1 To 6
@@ -442,7 +435,6 @@ Partial Public Class Form1
             cupInfo(val).hasPeg = 0
             cupFileName(val) = "cup_0.jpg"
             set_file(appPath & cupFileName(val), val, gCup(val), 0, 0)
-            xOffSet(val) = 10
         Next
         Me.Show()
         Application.DoEvents()
@@ -459,7 +451,7 @@ Partial Public Class Form1
         handTop = gCup(1).pb.Top - 250
         Hand_Filename = "bottle"
         Timer_Hand.Interval = 30
-        h_new = New hand(3, handTop, "open", Hand_Filename, 0, 0)
+        robotHand = New hand(3, handTop, "open", Hand_Filename, 0, 0)
 
         For val = 1 To 6
             ' The bottle stops 5 px right of each cup's left edge.
@@ -477,16 +469,16 @@ Partial Public Class Form1
         activityStatus = "Did not finish the activity"
         Application.DoEvents()
 
-        app.SoundLocation = appPath & "announce_wine.wav"
-        app.Load()
-        app.PlaySync()
+        player.SoundLocation = appPath & "announce_wine.wav"
+        player.Load()
+        player.PlaySync()
 
         'display bottle at first stop
-        h_new.move_right_until(scan(1).x, setKillCycles)
+        robotHand.move_right_until(scan(1).x, setKillCycles)
         scanCounter = 1
-        app.SoundLocation = appPath & "aobj_scan_noise.wav"
-        app.Load()
-        app.Play()
+        player.SoundLocation = appPath & "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do
             Application.DoEvents()
@@ -507,16 +499,16 @@ Partial Public Class Form1
                     BADSTAT()
                     form_hand_close(4)
                     Application.DoEvents()
-                    app.SoundLocation = appPath & "aobj_say_glass_full.wav"
-                    app.Load()
-                    app.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_glass_full.wav"
+                    player.Load()
+                    player.PlaySync()
                     form_hand_open(4)
                 Else
                     ' Pour the grape juice
                     form_hand_close(10)
-                    app.SoundLocation = appPath & "aobj_pouring.wav"
-                    app.Load()
-                    app.Play()
+                    player.SoundLocation = appPath & "aobj_pouring.wav"
+                    player.Load()
+                    player.Play()
                     ' Show_Next_Frame is cleared before each frame, and this method never sets it
                     ' True, so every frame waits in the DoEvents loop until it is set while
                     ' Timer_Hand runs.
@@ -534,11 +526,11 @@ Partial Public Class Form1
                         Show_Next_Frame = False
                         Timer_Hand.Stop()
                     Next
-                    app.Stop()
+                    player.Stop()
                     form_hand_open(10)
-                    app.SoundLocation = appPath & "aobj_say_very_good.wav"
-                    app.Load()
-                    app.PlaySync()
+                    player.SoundLocation = appPath & "aobj_say_very_good.wav"
+                    player.Load()
+                    player.PlaySync()
                     cupInfo(scanCounter).hasPeg = 1
                 End If
 
@@ -558,23 +550,23 @@ Partial Public Class Form1
                 scanCounter = scanCounter + 1
                 If scanCounter > 6 Then
                     scanCounter = 1
-                    app.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    app.Load()
-                    app.PlayLooping()
+                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
                     ' As in the pegboard, the bottle goes 5 px past stop 1 so the step below moves
                     ' it back onto the stop.
-                    h_new.move_left_until(scan(scanCounter).x - 5, setKillCycles / 8)
-                    app.Stop()
+                    robotHand.move_left_until(scan(scanCounter).x - 5, setKillCycles / 8)
+                    player.Stop()
                 End If
-                app.SoundLocation = appPath & "aobj_hand_next.wav"
-                app.Load()
-                app.Play()
+                player.SoundLocation = appPath & "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
                 Do While picHand.Left < scan(scanCounter).x
-                    h_new.move_right_amount(1, setKillCycles)
+                    robotHand.move_right_amount(1, setKillCycles)
                 Loop
-                app.SoundLocation = appPath & "aobj_scan_noise.wav"
-                app.Load()
-                app.Play()
+                player.SoundLocation = appPath & "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
             End If
         Loop
 
@@ -586,7 +578,7 @@ Partial Public Class Form1
     ' Closing activity
     Public Sub Reward_Screen()
         Dim rew_num As String
-        Dim app As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
 
         'next reward picture
         Reward_JPG_Number = Reward_JPG_Number + 1
@@ -606,10 +598,10 @@ Partial Public Class Form1
         PicReward.Visible = True
         Application.DoEvents()
 
-        app.SoundLocation = appPath & "reward_fanfare.wav"
-        app.Load()
+        player.SoundLocation = appPath & "reward_fanfare.wav"
+        player.Load()
         ' PlaySync keeps the picture on screen until the fanfare and the voice have both finished.
-        app.PlaySync()
+        player.PlaySync()
 
         'next reward voice
         Reward_WAVE_Number = Reward_WAVE_Number + 1
@@ -617,9 +609,9 @@ Partial Public Class Form1
             Reward_WAVE_Number = 1
         End If
         rew_num = LTrim(RTrim(Str(Reward_WAVE_Number)))
-        app.SoundLocation = appPath & "aobj_say_reward_" & rew_num & ".wav"
-        app.Load()
-        app.PlaySync()
+        player.SoundLocation = appPath & "aobj_say_reward_" & rew_num & ".wav"
+        player.Load()
+        player.PlaySync()
         PicReward.Visible = False
     End Sub
 End Class

@@ -4,37 +4,29 @@ Partial Public Class Form1
     ''' <summary>
     ''' Runs the printer activity. Stops 1 to 3 are the three sheets on the table and stop 4 is the
     ''' printer. The arrays are used from index 1; index 0 is never read. pegboard_info(n).hasPeg
-    ''' holds the sheet at stop n, or 0 for none. end_collect_peg holds the sheet in the hand, or 0
+    ''' holds the sheet at stop n, or 0 for none. held_peg holds the sheet in the hand, or 0
     ''' for an empty hand.
     ''' </summary>
     Public Sub Printer_3()
         'in this activity, the user needs to put 3 sheets of paper into the printer
 
         Dim scan_stops(4) As scanStops 'will hold where to stop the scan
-        Dim tempColor As String
+        Dim picture_number As String
 
         'these are needed to keep track of which pegs to move, and their colors
-        Dim hole_location(6) As Integer
-        Dim temp_color(4) As String
-        Dim hole_filename(3) As String
-        Dim peg_location(6) As Integer
+        Dim printer_filename(4) As String
+        Dim paper_filename(3) As String
+        Dim close_amount(6) As Integer
 
-        Dim end_collect_peg, vert_location, x_hand_location, slot_collect_peg, first_time_through, num_collected_pegs As Integer
+        Dim held_peg, vert_location, scan_position As Integer
         Dim number_complete As Integer = 0
         Dim printed_offset As Integer = 20
         Dim movedSomeAmount As Integer
 
-        Dim end_collect_string As String
-
-        Dim user_collected_enough, did_open, fits_in_hole, drop_into_slot, still_moving As Boolean
-
         'arrays to hold the pegboard/peg pictures
         Dim pegboard() As graphic
         Dim peg() As graphic
-        Dim peg_info() As pegInfo
         Dim pegboard_info() As pegboardInfo
-
-        Dim tmp As Integer
 
         clearPicBoxes()
 
@@ -49,24 +41,21 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim s As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         Me.LabelActivity.Text = "Put the paper into the printer"
 
         'if it finishes these tasks, it will give a status of 'finished' later
         'for now, is just in beginning stage
         Dim done As Boolean = False
-        drop_into_slot = False
-        fits_in_hole = False
-        user_collected_enough = False
 
-        Dim collect_number As Integer = 375
+        Dim sheet_row_top As Integer = 375
 
 
         'define the location of the pegs on the work surface
         For i = 1 To 4
             scan_stops(i).x = 0
             scan_stops(i).y = 0
-            peg_location(i) = 10 'want to close the hand somewhat for grabbing the pegboard
+            close_amount(i) = 10 'want to close the hand somewhat for grabbing the pegboard
         Next
 
         'want initial display to be on different background; loads much more quickly
@@ -79,23 +68,22 @@ Partial Public Class Form1
         'this will hold the printer
         ReDim peg(4)
 
-        ReDim peg_info(4)
         ReDim pegboard_info(4)
 
         'probably want this first thing
-        hole_filename(1) = "paper_white_blank.jpg"
+        paper_filename(1) = "paper_white_blank.jpg"
         pegboard(1).color = "white"
         pegboard_info(1).hasPeg = 1
 
-        hole_filename(2) = "paper_yellow_blank.jpg"
+        paper_filename(2) = "paper_yellow_blank.jpg"
         pegboard(2).color = "yellow"
         pegboard_info(2).hasPeg = 2
 
-        hole_filename(3) = "paper_blue_blank.jpg"
+        paper_filename(3) = "paper_blue_blank.jpg"
         pegboard(3).color = "blue"
         pegboard_info(3).hasPeg = 3
 
-        temp_color(1) = "printer_front.jpg"
+        printer_filename(1) = "printer_front.jpg"
         pegboard_info(4).requiredColor = "paper"
 
         'mix up the order of the paper...
@@ -110,24 +98,24 @@ Partial Public Class Form1
         If mix_up = True Then
             For i = 1 To 3
                 random_location = Int((3 * Rnd()) + 1)
-                switchStrings(hole_filename(i), hole_filename(random_location))
+                switchStrings(paper_filename(i), paper_filename(random_location))
                 switchStrings(pegboard(i).color, pegboard(random_location).color)
             Next
         End If
 
         'get the 3 sheets of paper to print
-        set_file(appPath + hole_filename(1), 1, pegboard(1), 0, 0)
-        set_file(appPath + hole_filename(2), 2, pegboard(2), 0, 0)
-        set_file(appPath + hole_filename(3), 3, pegboard(3), 0, 0)
+        set_file(appPath + paper_filename(1), 1, pegboard(1), 0, 0)
+        set_file(appPath + paper_filename(2), 2, pegboard(2), 0, 0)
+        set_file(appPath + paper_filename(3), 3, pegboard(3), 0, 0)
 
         'get the printer image
-        set_file(appPath + temp_color(1), 4, peg(1), 112, 60)
+        set_file(appPath + printer_filename(1), 4, peg(1), 112, 60)
 
-        ' The sheets sit on the row collect_number (375). Putting a sheet down lowers it back to
+        ' The sheets sit on the row sheet_row_top (375). Putting a sheet down lowers it back to
         ' exactly this row.
-        set_location(75, collect_number, pegboard(1).pb)
-        set_location(230, collect_number, pegboard(2).pb)
-        set_location(385, collect_number, pegboard(3).pb)
+        set_location(75, sheet_row_top, pegboard(1).pb)
+        set_location(230, sheet_row_top, pegboard(2).pb)
+        set_location(385, sheet_row_top, pegboard(3).pb)
 
         set_location(720, 352, peg(1).pb)
 
@@ -173,22 +161,22 @@ Partial Public Class Form1
         Application.DoEvents()
 
         'can announce the activity
-        s.SoundLocation = appPath + "announce_paper_in_printer.wav"
-        s.Load()
+        player.SoundLocation = appPath + "announce_paper_in_printer.wav"
+        player.Load()
         ' PlaySync blocks, so the announcement finishes before the hand moves and the scan sound
         ' starts.
-        s.PlaySync()
+        player.PlaySync()
 
         'put the hand in first scan stop position
         hand_holder.move_right_until(scan_stops(1).x, Settings.setKillCycles)
 
         'start at holder 1, though will be overwritten when scanning
-        num_collected_pegs = 1
+        scan_position = 1
 
         'start the scan sound
-        s.SoundLocation = appPath + "aobj_scan_noise.wav"
-        s.Load()
-        s.Play()
+        player.SoundLocation = appPath + "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do
 
@@ -216,38 +204,38 @@ Partial Public Class Form1
                 Settings.activityNumPresses = Settings.activityNumPresses + 1
 
                 'play the enter sound
-                s.SoundLocation = appPath + "aobj_enter_pressed.wav"
-                s.Load()
-                s.Play()
+                player.SoundLocation = appPath + "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
             Else
 
                 ' The stop index wraps from 4 back to 1, so the hand never goes right of the
                 ' printer.
-                num_collected_pegs = num_collected_pegs + 1
+                scan_position = scan_position + 1
 
                 'can have 's' scan go back to the beginning too
-                If num_collected_pegs > 4 Then
+                If scan_position > 4 Then
                     'reset the scan to the beginning, and have 'tick' noise go while is doing it
-                    num_collected_pegs = 1
+                    scan_position = 1
 
                     'play the "rewinding" sound
-                    s.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
-                    s.Load()
-                    s.PlayLooping()
+                    player.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
 
                     'take 8 seconds for it to go back
-                    If end_collect_peg = 0 Then
+                    If held_peg = 0 Then
 
                         ' The hand goes 4 px past stop 1 to the left. The move-right loop below
                         ' then takes it back onto the stop while the "next" sound plays. The delay
                         ' per pixel is an eighth of normal, so the rewind is quick.
-                        hand_holder.move_left_until(scan_stops(num_collected_pegs).x - 4, Settings.setKillCycles / 8)
+                        hand_holder.move_left_until(scan_stops(scan_position).x - 4, Settings.setKillCycles / 8)
 
                     Else
 
                         'move the hand with what it is carrying
-                        While picHand.Left > scan_stops(num_collected_pegs).x - 4
+                        While picHand.Left > scan_stops(scan_position).x - 4
 
                             ' When carrying, the hand and the sheet move together one pixel at a
                             ' time at a sixteenth of the normal delay. This keeps the sheet fixed
@@ -255,26 +243,26 @@ Partial Public Class Form1
                             hand_holder.move_left_amount(1, Settings.setKillCycles / 16)
 
                             'move the pegboard too
-                            move_amount(pegboard(end_collect_peg), "left", 1)
+                            move_amount(pegboard(held_peg), "left", 1)
 
                         End While
                     End If
 
-                    s.Stop()
+                    player.Stop()
 
                 End If
 
-                s.SoundLocation = appPath + "aobj_hand_next.wav"
-                s.Load()
-                s.Play()
+                player.SoundLocation = appPath + "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
 
-                While picHand.Left < scan_stops(num_collected_pegs).x
-                    If end_collect_peg > 0 Then
+                While picHand.Left < scan_stops(scan_position).x
+                    If held_peg > 0 Then
 
                         hand_holder.move_right_amount(1, Settings.setKillCycles)
 
                         'move the pegboard too
-                        move_amount(pegboard(end_collect_peg), "right", 1)
+                        move_amount(pegboard(held_peg), "right", 1)
 
                     Else
                         'just move the hand by itself
@@ -286,9 +274,9 @@ Partial Public Class Form1
                 End While
 
                 'start the scan sound
-                s.SoundLocation = appPath + "aobj_scan_noise.wav"
-                s.Load()
-                s.Play()
+                player.SoundLocation = appPath + "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 ' This skips the action logic, so moving to a stop never picks up or places
                 ' anything by itself.
@@ -298,33 +286,33 @@ Partial Public Class Form1
 
 
             'want to do stuff only if it's at a pegboard, not a printer location
-            If num_collected_pegs >= 1 And num_collected_pegs <= 3 Then
+            If scan_position >= 1 And scan_position <= 3 Then
 
 
                 'they are picking something up
-                If pegboard_info(num_collected_pegs).hasPeg > 0 Then
+                If pegboard_info(scan_position).hasPeg > 0 Then
 
                     'if they're not carrying something, they pick it up
-                    If end_collect_peg = 0 Then
+                    If held_peg = 0 Then
 
                         ' The carried sheet is the one recorded at this stop, which need not match
                         ' the stop number after earlier put-downs.
-                        end_collect_peg = pegboard_info(num_collected_pegs).hasPeg
+                        held_peg = pegboard_info(scan_position).hasPeg
                         'want the pegs to fit into the hand a certain way
-                        hand_holder.move_down_until(pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).YoffSet - hand_holder.getYOffSet, Settings.setKillCycles)
-                        form_hand_close(peg_location(end_collect_peg))
+                        hand_holder.move_down_until(pegboard(held_peg).pb.Top + pegboard(held_peg).YoffSet - hand_holder.getYOffSet, Settings.setKillCycles)
+                        form_hand_close(close_amount(held_peg))
 
-                        s.SoundLocation = appPath + "aobj_grab_peg.wav"
-                        s.Load()
-                        s.Play()
+                        player.SoundLocation = appPath + "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
 
                         'return the hand to the top of the table
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
 
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "up", 1)
+                            move_amount(pegboard(held_peg), "up", 1)
                             'no longer collecting from this location
-                            pegboard_info(num_collected_pegs).hasPeg = 0
+                            pegboard_info(scan_position).hasPeg = 0
                         End While
                     Else
 
@@ -336,22 +324,22 @@ Partial Public Class Form1
                         'it is already carrying a peg; can't pick up 2 at a time!
                         movedSomeAmount = 0
 
-                        While pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).pb.Height < pegboard(pegboard_info(num_collected_pegs).hasPeg).pb.Top
+                        While pegboard(held_peg).pb.Top + pegboard(held_peg).pb.Height < pegboard(pegboard_info(scan_position).hasPeg).pb.Top
 
                             hand_holder.move_down_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "down", 1)
+                            move_amount(pegboard(held_peg), "down", 1)
 
                             movedSomeAmount = movedSomeAmount + 1
                         End While
 
-                        s.SoundLocation = appPath + "aobj_paper_smoosh.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_paper_smoosh.wav"
+                        player.Load()
+                        player.PlaySync()
 
 
-                        s.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         'move them back
                         For i = 1 To movedSomeAmount
@@ -359,7 +347,7 @@ Partial Public Class Form1
                             ' The hand rises by exactly the number of pixels it went down, so it
                             ' ends at the same height it started from.
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "up", 1)
+                            move_amount(pegboard(held_peg), "up", 1)
 
                         Next
                     End If
@@ -367,7 +355,7 @@ Partial Public Class Form1
                 Else
                     'they are placing something
 
-                    If end_collect_peg = 0 Then
+                    If held_peg = 0 Then
 
                         'they put something down that was not there
                         BADSTAT()
@@ -378,37 +366,37 @@ Partial Public Class Form1
                         ' reopens.
                         form_hand_close(10)
 
-                        s.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
 
-                        hand_holder.move_up_until(scan_stops(num_collected_pegs).y, Settings.setKillCycles)
+                        hand_holder.move_up_until(scan_stops(scan_position).y, Settings.setKillCycles)
 
                     Else
 
                         'put the paper back down at its place on the table
-                        While pegboard(end_collect_peg).pb.Top < collect_number
+                        While pegboard(held_peg).pb.Top < sheet_row_top
 
                             hand_holder.move_down_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "down", 1)
+                            move_amount(pegboard(held_peg), "down", 1)
 
                         End While
 
                         ' The stop now records whichever sheet was put down, so sheets can swap
                         ' places on the table.
-                        pegboard_info(num_collected_pegs).hasPeg = end_collect_peg
+                        pegboard_info(scan_position).hasPeg = held_peg
                         'now have nothing to carry
-                        end_collect_peg = 0
+                        held_peg = 0
 
-                        s.SoundLocation = appPath + "aobj_paper_smoosh.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_paper_smoosh.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        form_hand_open(peg_location(pegboard_info(num_collected_pegs).hasPeg))
+                        form_hand_open(close_amount(pegboard_info(scan_position).hasPeg))
 
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
 
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
 
@@ -423,24 +411,22 @@ Partial Public Class Form1
 
             ' This is the printer stop. Pressing Enter here with an empty hand is always a
             ' mistake, and a printed sheet cannot be picked back up.
-            If num_collected_pegs >= 4 And num_collected_pegs <= 4 Then
+            If scan_position >= 4 And scan_position <= 4 Then
 
                 'they have their hand at the printer
-                If end_collect_peg > 0 Then
+                If held_peg > 0 Then
 
-                    tmp = 40
-
-                    form_hand_open(peg_location(end_collect_peg))
+                    form_hand_open(close_amount(held_peg))
 
                     ' Order matters here. The sheet is raised first and the printer front second,
                     ' so the printer image covers the sheet and it looks like the paper is being
                     ' fed in.
-                    pegboard(end_collect_peg).pb.BringToFront()
+                    pegboard(held_peg).pb.BringToFront()
                     peg(1).pb.BringToFront()
 
-                    s.SoundLocation = appPath + "inkjet.wav"
-                    s.Load()
-                    s.Play()
+                    player.SoundLocation = appPath + "inkjet.wav"
+                    player.Load()
+                    player.Play()
 
                     ' The count goes up before the feed animation. The completion check only runs
                     ' after the whole feed and the hand's return are done.
@@ -452,9 +438,9 @@ Partial Public Class Form1
                     ' Each one-pixel step spins on DoEvents until Show_Next_Frame turns true, then
                     ' clears it and stops the timer. Timer_Hand therefore paces the feed, and the
                     ' UI stays responsive while it waits.
-                    While (pegboard(end_collect_peg).pb.Top < peg(num_collected_pegs - 3).pb.Top)
+                    While (pegboard(held_peg).pb.Top < peg(scan_position - 3).pb.Top)
 
-                        move_amount(pegboard(end_collect_peg), "down", 1)
+                        move_amount(pegboard(held_peg), "down", 1)
 
                         Timer_Hand.Start()
                         While Not Show_Next_Frame
@@ -471,31 +457,31 @@ Partial Public Class Form1
 
                     ' Str puts a leading space before a positive number, so it is trimmed off. For
                     ' example, 2 gives "2", which loads "paper_white_full_2.jpg".
-                    tempColor = LTrim(RTrim(Str(random_number)))
+                    picture_number = LTrim(RTrim(Str(random_number)))
 
                     ' Only "white", "yellow" and "blue" have printed pictures. Any other colour
                     ' keeps the blank image.
-                    If pegboard(end_collect_peg).color = "white" Then
-                        pegboard(end_collect_peg).pb.Image = Drawing.Image.FromFile(appPath + "paper_white_full_" + tempColor + ".jpg")
+                    If pegboard(held_peg).color = "white" Then
+                        pegboard(held_peg).pb.Image = Drawing.Image.FromFile(appPath + "paper_white_full_" + picture_number + ".jpg")
 
                     End If
 
-                    If pegboard(end_collect_peg).color = "yellow" Then
-                        pegboard(end_collect_peg).pb.Image = Drawing.Image.FromFile(appPath + "paper_yellow_full_" + tempColor + ".jpg")
+                    If pegboard(held_peg).color = "yellow" Then
+                        pegboard(held_peg).pb.Image = Drawing.Image.FromFile(appPath + "paper_yellow_full_" + picture_number + ".jpg")
 
                     End If
 
-                    If pegboard(end_collect_peg).color = "blue" Then
-                        pegboard(end_collect_peg).pb.Image = Drawing.Image.FromFile(appPath + "paper_blue_full_" + tempColor + ".jpg")
+                    If pegboard(held_peg).color = "blue" Then
+                        pegboard(held_peg).pb.Image = Drawing.Image.FromFile(appPath + "paper_blue_full_" + picture_number + ".jpg")
 
                     End If
 
                     Application.DoEvents()
 
                     'keep moving down
-                    While (pegboard(end_collect_peg).pb.Top < peg(num_collected_pegs - 3).pb.Top + peg(num_collected_pegs - 3).pb.Height - printed_offset)
+                    While (pegboard(held_peg).pb.Top < peg(scan_position - 3).pb.Top + peg(scan_position - 3).pb.Height - printed_offset)
 
-                        move_amount(pegboard(end_collect_peg), "down", 1)
+                        move_amount(pegboard(held_peg), "down", 1)
 
                         kill_time(Settings.setKillCycles)
 
@@ -505,20 +491,20 @@ Partial Public Class Form1
 
                     ' The inkjet sound was started with Play, which does not block. Stopping it
                     ' here makes the sound last exactly as long as the feed animation.
-                    s.Stop()
+                    player.Stop()
 
                     'done printing
                     'adjust the number so the next paper stacks a little lower
                     printed_offset = printed_offset + 7
 
                     ' This records the last sheet printed at stop 4. The completion test does not
-                    ' read it, and stop 4's logic only looks at end_collect_peg.
-                    pegboard_info(num_collected_pegs).hasPeg = end_collect_peg
+                    ' read it, and stop 4's logic only looks at held_peg.
+                    pegboard_info(scan_position).hasPeg = held_peg
                     'no longer carrying the paper
-                    end_collect_peg = 0
+                    held_peg = 0
 
                     'return the hand to the top of the table
-                    While picHand.Top > scan_stops(num_collected_pegs).y
+                    While picHand.Top > scan_stops(scan_position).y
 
                         hand_holder.move_up_amount(1, Settings.setKillCycles)
 
@@ -531,9 +517,9 @@ Partial Public Class Form1
                     BADSTAT()
 
 
-                    s.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                    s.Load()
-                    s.PlaySync()
+                    player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                    player.Load()
+                    player.PlaySync()
                 End If
 
             End If
@@ -574,23 +560,19 @@ Partial Public Class Form1
     Public Sub pegboard_3_wood()
 
         Dim scan_stops(6) As scanStops 'will hold where to stop the scan
-        Dim tempColor As String
 
         'these are needed to keep track of which pegs to move, and their colors
-        Dim hole_location(3) As Integer
-        Dim temp_color(3) As String
-        Dim hole_filename(3) As String
-        Dim peg_location(6) As Integer
+        Dim slot_filename(3) As String
+        Dim peg_filename(3) As String
+        Dim close_amount(6) As Integer
 
-        Dim end_collect_peg, vert_location, x_hand_location, slot_collect_peg, num_collected_pegs As Integer
-        Dim end_collect_string As String
+        Dim held_peg, vert_location, scan_position As Integer
 
-        Dim user_collected_enough, did_open, fits_in_hole, drop_into_slot, still_moving As Boolean
+        Dim fits_in_hole As Boolean
 
         'arrays to hold the pegboard/peg pictures
         Dim pegboard() As graphic
         Dim peg() As graphic
-        Dim peg_info() As pegInfo
         Dim pegboard_info() As pegboardInfo
 
         clearPicBoxes()
@@ -604,25 +586,20 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim s As New System.Media.SoundPlayer
+        Dim player As New System.Media.SoundPlayer
         Me.LabelActivity.Text = "Put the pegs into the slots"
 
         'if it finishes these tasks, it will give a status of 'finished' later
         'for now, just in beginning stage
         Dim done As Boolean = False
-        drop_into_slot = False
         fits_in_hole = False
-        user_collected_enough = False
-
-
-        Dim collect_number As Integer = 500
 
 
         'define the location of the pegs on the work surface
         For i = 1 To 6
             scan_stops(i).x = 0
             scan_stops(i).y = 0
-            peg_location(i) = 10 'want to close the hand somewhat for grabbing the pegboard
+            close_amount(i) = 10 'want to close the hand somewhat for grabbing the pegboard
         Next
 
         'want initial display to be on different background; loads much more quickly
@@ -635,32 +612,31 @@ Partial Public Class Form1
         'this will hold the holes in the pegboard
         ReDim peg(3)
 
-        ReDim peg_info(3)
         ReDim pegboard_info(6)
 
         'probably want this first thing
-        hole_filename(1) = "peg_wood.jpg"
+        peg_filename(1) = "peg_wood.jpg"
         pegboard(1).color = "wood"
         pegboard_info(1).hasPeg = 1
 
 
-        hole_filename(2) = "peg_wood.jpg"
+        peg_filename(2) = "peg_wood.jpg"
         pegboard(2).color = "wood"
         pegboard_info(2).hasPeg = 2
 
 
-        hole_filename(3) = "peg_wood.jpg"
+        peg_filename(3) = "peg_wood.jpg"
         pegboard(3).color = "wood"
         pegboard_info(3).hasPeg = 3
 
         'now set up the pegboards (slots the pegs belong in)
-        temp_color(1) = "pegboard_wood.jpg"
+        slot_filename(1) = "pegboard_wood.jpg"
         pegboard_info(4).requiredColor = "wood"
 
-        temp_color(2) = "pegboard_wood.jpg"
+        slot_filename(2) = "pegboard_wood.jpg"
         pegboard_info(5).requiredColor = "wood"
 
-        temp_color(3) = "pegboard_wood.jpg"
+        slot_filename(3) = "pegboard_wood.jpg"
         pegboard_info(6).requiredColor = "wood"
 
 
@@ -674,7 +650,7 @@ Partial Public Class Form1
         If mix_up = True Then
             For i = 1 To 3
                 random_location = Int((3 * Rnd()) + 1)
-                switchStrings(hole_filename(i), hole_filename(random_location))
+                switchStrings(peg_filename(i), peg_filename(random_location))
                 switchStrings(pegboard(i).color, pegboard(random_location).color)
 
             Next
@@ -687,7 +663,7 @@ Partial Public Class Form1
             ' that only slot entries 4 to 6 are touched.
             For i = 1 To 3
                 random_location = Int((3 * Rnd()) + 1)
-                switchStrings(temp_color(i), temp_color(random_location))
+                switchStrings(slot_filename(i), slot_filename(random_location))
                 switchStrings(pegboard_info(i + 3).requiredColor, pegboard_info(random_location + 3).requiredColor)
 
             Next
@@ -696,15 +672,15 @@ Partial Public Class Form1
 
 
         'get the wooden pegs
-        set_file(appPath + hole_filename(1), 1, pegboard(1), 0, 0)
-        set_file(appPath + hole_filename(2), 2, pegboard(2), 0, 0)
-        set_file(appPath + hole_filename(3), 3, pegboard(3), 0, 0)
+        set_file(appPath + peg_filename(1), 1, pegboard(1), 0, 0)
+        set_file(appPath + peg_filename(2), 2, pegboard(2), 0, 0)
+        set_file(appPath + peg_filename(3), 3, pegboard(3), 0, 0)
 
 
         'mix it up so they do not all have the same pegboard
-        set_file(appPath + temp_color(1), 4, peg(1), 50, 60)
-        set_file(appPath + temp_color(2), 5, peg(2), 50, 60)
-        set_file(appPath + temp_color(3), 6, peg(3), 50, 60)
+        set_file(appPath + slot_filename(1), 4, peg(1), 50, 60)
+        set_file(appPath + slot_filename(2), 5, peg(2), 50, 60)
+        set_file(appPath + slot_filename(3), 6, peg(3), 50, 60)
 
         set_location(85, 430, pegboard(1).pb)
         set_location(215, 430, pegboard(2).pb)
@@ -765,20 +741,20 @@ Partial Public Class Form1
         Application.DoEvents()
 
         'can announce the activity
-        s.SoundLocation = appPath + "announce_wood_pegs_in_slots.wav"
-        s.Load()
-        s.PlaySync()
+        player.SoundLocation = appPath + "announce_wood_pegs_in_slots.wav"
+        player.Load()
+        player.PlaySync()
 
         'move the hand initially to the first scan position
         hand_holder.move_right_until(scan_stops(1).x, Settings.setKillCycles)
 
         'start at holder 1, though will be overwritten when scanning
-        num_collected_pegs = 1
+        scan_position = 1
 
         'start the scan sound
-        s.SoundLocation = appPath + "aobj_scan_noise.wav"
-        s.Load()
-        s.Play()
+        player.SoundLocation = appPath + "aobj_scan_noise.wav"
+        player.Load()
+        player.Play()
 
         Do
 
@@ -801,59 +777,59 @@ Partial Public Class Form1
                 Settings.activityNumPresses = Settings.activityNumPresses + 1
 
                 'play the enter sound
-                s.SoundLocation = appPath + "aobj_enter_pressed.wav"
-                s.Load()
-                s.Play()
+                player.SoundLocation = appPath + "aobj_enter_pressed.wav"
+                player.Load()
+                player.Play()
 
             Else
 
-                num_collected_pegs = num_collected_pegs + 1
+                scan_position = scan_position + 1
 
                 'can have 's' scan go back to the beginning too
-                If num_collected_pegs > 6 Then
+                If scan_position > 6 Then
                     'reset the scan to the beginning, and have 'tick' noise go while is doing it
-                    num_collected_pegs = 1
+                    scan_position = 1
 
                     'play the "rewinding" sound
-                    s.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
-                    s.Load()
-                    s.PlayLooping()
+                    player.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
+                    player.Load()
+                    player.PlayLooping()
 
                     'take 8 seconds for it to go back
-                    If end_collect_peg = 0 Then
+                    If held_peg = 0 Then
 
                         ' Same as the printer rewind, but this one goes 5 px past stop 1 before
                         ' the move-right loop.
-                        hand_holder.move_left_until(scan_stops(num_collected_pegs).x - 5, Settings.setKillCycles / 8)
+                        hand_holder.move_left_until(scan_stops(scan_position).x - 5, Settings.setKillCycles / 8)
 
                     Else
 
                         'move the hand with what it is carrying
-                        While picHand.Left > scan_stops(num_collected_pegs).x - 5
+                        While picHand.Left > scan_stops(scan_position).x - 5
 
                             hand_holder.move_left_amount(1, Settings.setKillCycles / 16)
 
                             'move the pegboard too
-                            move_amount(pegboard(end_collect_peg), "left", 1)
+                            move_amount(pegboard(held_peg), "left", 1)
 
                         End While
                     End If
 
-                    s.Stop()
+                    player.Stop()
 
                 End If
 
-                s.SoundLocation = appPath + "aobj_hand_next.wav"
-                s.Load()
-                s.Play()
+                player.SoundLocation = appPath + "aobj_hand_next.wav"
+                player.Load()
+                player.Play()
 
-                While picHand.Left < scan_stops(num_collected_pegs).x
-                    If end_collect_peg > 0 Then
+                While picHand.Left < scan_stops(scan_position).x
+                    If held_peg > 0 Then
 
                         hand_holder.move_right_amount(1, Settings.setKillCycles)
 
                         'move the pegboard too
-                        move_amount(pegboard(end_collect_peg), "right", 1)
+                        move_amount(pegboard(held_peg), "right", 1)
 
                     Else
                         'just move the hand by itself
@@ -863,9 +839,9 @@ Partial Public Class Form1
                 End While
 
                 'start the scan sound
-                s.SoundLocation = appPath + "aobj_scan_noise.wav"
-                s.Load()
-                s.Play()
+                player.SoundLocation = appPath + "aobj_scan_noise.wav"
+                player.Load()
+                player.Play()
 
                 Continue Do
 
@@ -873,59 +849,59 @@ Partial Public Class Form1
 
 
             'want to do stuff only if it's at a peg location, not a slot location
-            If num_collected_pegs >= 1 And num_collected_pegs <= 3 Then
+            If scan_position >= 1 And scan_position <= 3 Then
 
 
                 'they are picking something up
-                If pegboard_info(num_collected_pegs).hasPeg > 0 Then
+                If pegboard_info(scan_position).hasPeg > 0 Then
 
                     'if they're not carrying something, they pick it up
-                    If end_collect_peg = 0 Then
+                    If held_peg = 0 Then
 
-                        end_collect_peg = pegboard_info(num_collected_pegs).hasPeg
+                        held_peg = pegboard_info(scan_position).hasPeg
                         'want the pegs to fit into the hand a certain way
-                        hand_holder.move_down_until(pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).YoffSet - hand_holder.getYOffSet, Settings.setKillCycles)
-                        form_hand_close(peg_location(end_collect_peg))
+                        hand_holder.move_down_until(pegboard(held_peg).pb.Top + pegboard(held_peg).YoffSet - hand_holder.getYOffSet, Settings.setKillCycles)
+                        form_hand_close(close_amount(held_peg))
 
-                        s.SoundLocation = appPath + "aobj_grab_peg.wav"
-                        s.Load()
-                        s.Play()
+                        player.SoundLocation = appPath + "aobj_grab_peg.wav"
+                        player.Load()
+                        player.Play()
 
                         'return the hand to the top of the table
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
 
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "up", 1)
+                            move_amount(pegboard(held_peg), "up", 1)
                             'no longer collecting from this location
-                            pegboard_info(num_collected_pegs).hasPeg = 0
+                            pegboard_info(scan_position).hasPeg = 0
                         End While
                     Else
 
                         BADSTAT()
 
                         'it is already carrying a peg; can't pick up 2 at a time!
-                        While pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).pb.Height < pegboard(pegboard_info(num_collected_pegs).hasPeg).pb.Top
+                        While pegboard(held_peg).pb.Top + pegboard(held_peg).pb.Height < pegboard(pegboard_info(scan_position).hasPeg).pb.Top
 
                             hand_holder.move_down_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "down", 1)
+                            move_amount(pegboard(held_peg), "down", 1)
 
                         End While
 
-                        s.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        s.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         'move them back
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
 
                             ' The hand rises back to the scan height instead of counting pixels as
                             ' the printer version does.
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "up", 1)
+                            move_amount(pegboard(held_peg), "up", 1)
 
                         End While
                     End If
@@ -933,7 +909,7 @@ Partial Public Class Form1
                 Else
                     'they are placing something
 
-                    If end_collect_peg = 0 Then
+                    If held_peg = 0 Then
 
                         'they put something down that was not there
                         BADSTAT()
@@ -942,37 +918,37 @@ Partial Public Class Form1
                         hand_holder.move_down_until(picBack1.Top - pegboard(1).pb.Height - 200, Settings.setKillCycles)
                         form_hand_close(10)
 
-                        s.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
 
-                        hand_holder.move_up_until(scan_stops(num_collected_pegs).y, Settings.setKillCycles)
+                        hand_holder.move_up_until(scan_stops(scan_position).y, Settings.setKillCycles)
 
                     Else
 
                         'move down to the table
-                        While pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).pb.Height < picBack1.Top
+                        While pegboard(held_peg).pb.Top + pegboard(held_peg).pb.Height < picBack1.Top
 
                             hand_holder.move_down_amount(1, Settings.setKillCycles)
 
                             'move the peg down too
-                            move_amount(pegboard(end_collect_peg), "down", 1)
+                            move_amount(pegboard(held_peg), "down", 1)
 
                         End While
 
                         'no longer carrying a peg
-                        pegboard_info(num_collected_pegs).hasPeg = end_collect_peg
+                        pegboard_info(scan_position).hasPeg = held_peg
                         'now have no pegs to collect
-                        end_collect_peg = 0
+                        held_peg = 0
 
-                        s.SoundLocation = appPath + "aobj_peg_down_light.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_down_light.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        form_hand_open(peg_location(pegboard_info(num_collected_pegs).hasPeg))
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        form_hand_open(close_amount(pegboard_info(scan_position).hasPeg))
+                        While picHand.Top > scan_stops(scan_position).y
 
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
 
@@ -987,40 +963,40 @@ Partial Public Class Form1
 
 
             'if they are at one of the slots, put the peg in or pick it up
-            If num_collected_pegs >= 4 And num_collected_pegs <= 6 Then
+            If scan_position >= 4 And scan_position <= 6 Then
 
 
                 'they are carrying a peg
-                If end_collect_peg > 0 Then
+                If held_peg > 0 Then
 
                     ' Placing onto a filled slot counts as a mistake. The carried peg is lowered
                     ' until it touches the peg already in the slot.
-                    If pegboard_info(num_collected_pegs).hasPeg > 0 Then
+                    If pegboard_info(scan_position).hasPeg > 0 Then
 
                         'the slot already has a peg in it
                         BADSTAT()
 
-                        While pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).pb.Height < pegboard(pegboard_info(num_collected_pegs).hasPeg).pb.Top
+                        While pegboard(held_peg).pb.Top + pegboard(held_peg).pb.Height < pegboard(pegboard_info(scan_position).hasPeg).pb.Top
 
                             hand_holder.move_down_amount(1, Settings.setKillCycles)
 
                             'move the peg down too
-                            move_amount(pegboard(end_collect_peg), "down", 1)
+                            move_amount(pegboard(held_peg), "down", 1)
 
                         End While
 
-                        s.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        player.Load()
+                        player.PlaySync()
 
-                        s.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         'move them back
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "up", 1)
+                            move_amount(pegboard(held_peg), "up", 1)
 
                         End While
 
@@ -1035,33 +1011,33 @@ Partial Public Class Form1
 
                             ' Every peg colour and every slot requiredColor in this activity is
                             ' "wood", so this test passes for any peg and slot pair.
-                            If pegboard(end_collect_peg).color <> pegboard_info(num_collected_pegs).requiredColor Then
+                            If pegboard(held_peg).color <> pegboard_info(scan_position).requiredColor Then
 
                                 'peg in hand does not match the slot
                                 BADSTAT()
 
                                 'bring the collected peg to the top so the user can see it does not fit into the hole
-                                pegboard(end_collect_peg).pb.BringToFront()
+                                pegboard(held_peg).pb.BringToFront()
 
                                 'moving down
-                                While pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).pb.Height < peg(1).pb.Top + 40
+                                While pegboard(held_peg).pb.Top + pegboard(held_peg).pb.Height < peg(1).pb.Top + 40
 
                                     ' On a mismatch, the peg goes down until its bottom is 40 px
                                     ' below the slot row, showing that it does not fit.
                                     hand_holder.move_down_amount(1, Settings.setKillCycles)
 
-                                    move_amount(pegboard(end_collect_peg), "down", 1)
+                                    move_amount(pegboard(held_peg), "down", 1)
 
                                 End While
 
-                                s.SoundLocation = appPath + "aobj_say_colors_dont_match.wav"
-                                s.Load()
-                                s.PlaySync()
+                                player.SoundLocation = appPath + "aobj_say_colors_dont_match.wav"
+                                player.Load()
+                                player.PlaySync()
 
                                 'move them back
-                                While picHand.Top > scan_stops(num_collected_pegs).y
+                                While picHand.Top > scan_stops(scan_position).y
                                     hand_holder.move_up_amount(1, Settings.setKillCycles)
-                                    move_amount(pegboard(end_collect_peg), "up", 1)
+                                    move_amount(pegboard(held_peg), "up", 1)
 
                                 End While
 
@@ -1072,51 +1048,51 @@ Partial Public Class Form1
                                 'get the peg into the hole
 
                                 'move them down, then open the hand
-                                While pegboard(end_collect_peg).pb.Top < peg(num_collected_pegs - 3).pb.Top - pegboard(end_collect_peg).pb.Height
+                                While pegboard(held_peg).pb.Top < peg(scan_position - 3).pb.Top - pegboard(held_peg).pb.Height
 
                                     ' The peg is lowered until its bottom touches the slot's top.
                                     ' Only then does the hand open.
                                     hand_holder.move_down_amount(1, Settings.setKillCycles)
 
-                                    move_amount(pegboard(end_collect_peg), "down", 1)
+                                    move_amount(pegboard(held_peg), "down", 1)
 
                                 End While
 
 
                                 'open the hand so the peg can drop
-                                form_hand_open(peg_location(end_collect_peg))
+                                form_hand_open(close_amount(held_peg))
 
                                 ' The peg is raised so that it stays visible over the slot while
                                 ' it drops.
-                                pegboard(end_collect_peg).pb.BringToFront()
+                                pegboard(held_peg).pb.BringToFront()
 
                                 'have it "smoosh in" to work surface
-                                While pegboard(end_collect_peg).pb.Top < peg(num_collected_pegs - 3).pb.Top - peg(num_collected_pegs - 3).YoffSet
+                                While pegboard(held_peg).pb.Top < peg(scan_position - 3).pb.Top - peg(scan_position - 3).YoffSet
 
                                     ' The peg then falls by itself to the slot's top minus the
                                     ' slot's YoffSet, with kill_time pacing each pixel.
-                                    move_amount(pegboard(end_collect_peg), "down", 1)
+                                    move_amount(pegboard(held_peg), "down", 1)
 
                                     kill_time(Settings.setKillCycles)
 
                                 End While
 
-                                s.SoundLocation = appPath + "aobj_drop_peg.wav"
-                                s.Load()
-                                s.PlaySync()
+                                player.SoundLocation = appPath + "aobj_drop_peg.wav"
+                                player.Load()
+                                player.PlaySync()
 
                                 'after it smooshes - then say that it was correct
-                                s.SoundLocation = appPath + "aobj_say_very_good.wav"
-                                s.Load()
-                                s.PlaySync()
+                                player.SoundLocation = appPath + "aobj_say_very_good.wav"
+                                player.Load()
+                                player.PlaySync()
 
                                 'put it in the slot
-                                pegboard_info(num_collected_pegs).hasPeg = end_collect_peg
+                                pegboard_info(scan_position).hasPeg = held_peg
                                 'no longer carrying the peg
-                                end_collect_peg = 0
+                                held_peg = 0
 
                                 'return the hand to the top of the table
-                                While picHand.Top > scan_stops(num_collected_pegs).y
+                                While picHand.Top > scan_stops(scan_position).y
 
                                     hand_holder.move_up_amount(1, Settings.setKillCycles)
 
@@ -1131,25 +1107,25 @@ Partial Public Class Form1
                 Else
                     'if NOT carrying peg
 
-                    If pegboard_info(num_collected_pegs).hasPeg > 0 Then
+                    If pegboard_info(scan_position).hasPeg > 0 Then
                         'if socket has peg, pick it up
 
-                        end_collect_peg = pegboard_info(num_collected_pegs).hasPeg
+                        held_peg = pegboard_info(scan_position).hasPeg
                         ' An empty hand can take a peg back out of a filled slot. This is not a
                         ' mistake, and the slot becomes empty again.
-                        hand_holder.move_down_until(pegboard(end_collect_peg).pb.Top + pegboard(end_collect_peg).YoffSet - hand_holder.getYOffSet, Settings.setKillCycles)
-                        form_hand_close(peg_location(end_collect_peg))
+                        hand_holder.move_down_until(pegboard(held_peg).pb.Top + pegboard(held_peg).YoffSet - hand_holder.getYOffSet, Settings.setKillCycles)
+                        form_hand_close(close_amount(held_peg))
 
                         'move the peg back up to the top of the table
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
 
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
-                            move_amount(pegboard(end_collect_peg), "up", 1)
+                            move_amount(pegboard(held_peg), "up", 1)
 
                         End While
 
                         'now they have a socket without anything in it
-                        pegboard_info(num_collected_pegs).hasPeg = 0
+                        pegboard_info(scan_position).hasPeg = 0
 
                     Else
                         'nothing to pick up here
@@ -1165,14 +1141,14 @@ Partial Public Class Form1
                         form_hand_close(10)
 
 
-                        s.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        s.Load()
-                        s.PlaySync()
+                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        player.Load()
+                        player.PlaySync()
 
                         form_hand_open(10)
 
                         'return the hand to the top of the table
-                        While picHand.Top > scan_stops(num_collected_pegs).y
+                        While picHand.Top > scan_stops(scan_position).y
 
                             hand_holder.move_up_amount(1, Settings.setKillCycles)
 
