@@ -23,7 +23,7 @@ Partial Public Class Form1
         Dim y_sc          As Integer
         Dim pegboard()    As pegboardInfo
         Dim peg()         As pegInfo
-        Dim pegbaord()    As graphic
+        Dim pegboardGraphic()    As graphic
         Dim pegs()        As graphic
         Dim pegboard_name()    As String
         Dim peg_name()    As String
@@ -72,7 +72,7 @@ Partial Public Class Form1
         Me.Show()
         Application.DoEvents()
         ReDim pegs(3)
-        ReDim pegbaord(3)
+        ReDim pegboardGraphic(3)
         ReDim peg(3)
         ReDim pegboard(6)
 
@@ -118,14 +118,14 @@ Partial Public Class Form1
         End If
 
         set_file(appPath & peg_name(1), 1, pegs(1), 0, 0)
-        set_file(appPath & pegboard_name(1), 3, pegbaord(1), 90, 60)
+        set_file(appPath & pegboard_name(1), 3, pegboardGraphic(1), 90, 60)
         set_location(200, 430, pegs(1).pb)
 
-        set_location(600, 500, pegbaord(1).pb)
+        set_location(600, 500, pegboardGraphic(1).pb)
 
         ' Scan height is 230 px above the point where a peg standing on the pegboard top would
         ' begin. For example, a pegboard top of 500 and a peg height of 120 gives 150.
-        y_sc = pegbaord(1).pb.Top - pegs(1).pb.Height - 230
+        y_sc = pegboardGraphic(1).pb.Top - pegs(1).pb.Height - 230
 
         Hand_Filename = "hand"
         Timer_Hand.Interval = 25
@@ -143,15 +143,15 @@ Partial Public Class Form1
         For i = 2 To 2
             ' Slot stop i uses pegboard graphic i - 1, the same mapping used as activeObj - 1
             ' further down.
-            scanLocations(i).x = pegbaord(i - 1).pb.Left + pegbaord(i - 1).XoffSet - hand.getXOffSet()
+            scanLocations(i).x = pegboardGraphic(i - 1).pb.Left + pegboardGraphic(i - 1).XoffSet - hand.getXOffSet()
             scanLocations(i).y = y_sc - hand.getXOffSet()
         Next i
 
         'put scene into correct order
         For i = 1 To 1
             showGraphic(pegs(i))
-            showGraphic(pegbaord(i))
-            pegbaord(i).pb.BringToFront()
+            showGraphic(pegboardGraphic(i))
+            pegboardGraphic(i).pb.BringToFront()
             pegs(i).pb.BringToFront()
         Next
         ' The table top is placed at the bottom edge of the pegs so they appear to stand on it.
@@ -386,7 +386,7 @@ Partial Public Class Form1
                             pegs(graspW).pb.BringToFront()
                             ' A wrong colour dips the peg 40 px into the first pegboard's top,
                             ' then lifts it back still held.
-                            While pegs(graspW).pb.Top + pegs(graspW).pb.Height < pegbaord(1).pb.Top + 40
+                            While pegs(graspW).pb.Top + pegs(graspW).pb.Height < pegboardGraphic(1).pb.Top + 40
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "down", 1)
                             End While
@@ -405,7 +405,7 @@ Partial Public Class Form1
 3000:                       'While we have not passed over the pegboard lower the peg
                             ' Lowers the hand and peg together until the peg's bottom is level
                             ' with the pegboard top.
-                            While pegs(graspW).pb.Top < pegbaord(activeObj - 1).pb.Top - pegs(graspW).pb.Height
+                            While pegs(graspW).pb.Top < pegboardGraphic(activeObj - 1).pb.Top - pegs(graspW).pb.Height
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "down", 1)
 
@@ -416,7 +416,7 @@ Partial Public Class Form1
                             form_hand_open(grasp_array(graspW))
                             ' Keeps the peg drawn above the pegboard while it sinks in.
                             pegs(graspW).pb.BringToFront()
-                            While pegs(graspW).pb.Top < pegbaord(activeObj - 1).pb.Top - pegbaord(activeObj - 1).YoffSet
+                            While pegs(graspW).pb.Top < pegboardGraphic(activeObj - 1).pb.Top - pegboardGraphic(activeObj - 1).YoffSet
                                 move_amount(pegs(graspW), "down", 1)
                                 kill_time(setKillCycles)
                             End While
@@ -467,7 +467,7 @@ Partial Public Class Form1
                     Call BADSTAT()
 
                     'instant feedback (dont wait for hand motion to give sound)
-                    While picHand.Top + hand.getheight < pegbaord(1).pb.Top
+                    While picHand.Top + hand.getheight < pegboardGraphic(1).pb.Top
                         hand.move_down_amount(1, setKillCycles)
                     End While
                     form_hand_close(10)
@@ -523,7 +523,7 @@ Partial Public Class Form1
         Dim y_sc          As Integer
         Dim pegboard()    As pegboardInfo
         Dim peg()         As pegInfo
-        Dim pegbaord()    As graphic
+        Dim pegboardGraphic()    As graphic
         Dim pegs()        As graphic
         Dim pegboard_name()    As String
         Dim peg_name()    As String
@@ -567,7 +567,7 @@ Partial Public Class Form1
         Me.Show()
         Application.DoEvents()
         ReDim pegs(3)
-        ReDim pegbaord(3)
+        ReDim pegboardGraphic(3)
         ReDim peg(3)
         ReDim pegboard(6)
 
@@ -615,17 +615,17 @@ Partial Public Class Form1
 
         set_file(appPath & peg_name(1), 1, pegs(1), 0, 0)
         set_file(appPath & peg_name(2), 2, pegs(2), 0, 0)
-        set_file(appPath & pegboard_name(1), 3, pegbaord(1), 90, 60)
+        set_file(appPath & pegboard_name(1), 3, pegboardGraphic(1), 90, 60)
 
-        set_file(appPath & pegboard_name(2), 4, pegbaord(2), 90, 60)
+        set_file(appPath & pegboard_name(2), 4, pegboardGraphic(2), 90, 60)
         'Place the graphic on the screen
         set_location(125, 430, pegs(1).pb)
         set_location(300, 430, pegs(2).pb)
-        set_location(450, 500, pegbaord(1).pb)
+        set_location(450, 500, pegboardGraphic(1).pb)
         ' The second pegboard sits 1 px to the right of the first, at the same top.
-        set_location(pegbaord(1).pb.Left + pegbaord(1).pb.Width + 1, 500, pegbaord(2).pb)
+        set_location(pegboardGraphic(1).pb.Left + pegboardGraphic(1).pb.Width + 1, 500, pegboardGraphic(2).pb)
 
-        y_sc = pegbaord(1).pb.Top - pegs(1).pb.Height - 230
+        y_sc = pegboardGraphic(1).pb.Top - pegs(1).pb.Height - 230
 
         Hand_Filename = "hand"
         Timer_Hand.Interval = 25
@@ -641,15 +641,15 @@ Partial Public Class Form1
         For i = 3 To 4
             ' Slot stop i uses pegboard graphic i - 2, the same mapping used as activeObj - 2
             ' further down.
-            scanLocations(i).x = pegbaord(i - 2).pb.Left + pegbaord(i - 2).XoffSet - hand.getXOffSet()
+            scanLocations(i).x = pegboardGraphic(i - 2).pb.Left + pegboardGraphic(i - 2).XoffSet - hand.getXOffSet()
             scanLocations(i).y = y_sc - hand.getXOffSet()
         Next i
 
         'put scene into correct order
         For i = 1 To 2
             showGraphic(pegs(i))
-            showGraphic(pegbaord(i))
-            pegbaord(i).pb.BringToFront()
+            showGraphic(pegboardGraphic(i))
+            pegboardGraphic(i).pb.BringToFront()
             pegs(i).pb.BringToFront()
         Next
         picBack1.Left = 30
@@ -854,7 +854,7 @@ Partial Public Class Form1
 
                             End If
                             pegs(graspW).pb.BringToFront()
-                            While pegs(graspW).pb.Top + pegs(graspW).pb.Height < pegbaord(1).pb.Top + 40
+                            While pegs(graspW).pb.Top + pegs(graspW).pb.Height < pegboardGraphic(1).pb.Top + 40
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "down", 1)
                             End While
@@ -871,7 +871,7 @@ Partial Public Class Form1
 
 
 3006:                       'While we have not passed over the pegboard lower the peg
-                            While pegs(graspW).pb.Top < pegbaord(activeObj - 2).pb.Top - pegs(graspW).pb.Height
+                            While pegs(graspW).pb.Top < pegboardGraphic(activeObj - 2).pb.Top - pegs(graspW).pb.Height
                                 hand.move_down_amount(1, setKillCycles)
                                 move_amount(pegs(graspW), "down", 1)
 
@@ -879,7 +879,7 @@ Partial Public Class Form1
 
                             form_hand_open(10)
                             pegs(graspW).pb.BringToFront()
-                            While pegs(graspW).pb.Top < pegbaord(activeObj - 2).pb.Top - pegbaord(activeObj - 2).YoffSet
+                            While pegs(graspW).pb.Top < pegboardGraphic(activeObj - 2).pb.Top - pegboardGraphic(activeObj - 2).YoffSet
                                 move_amount(pegs(graspW), "down", 1)
                                 kill_time(setKillCycles)
                             End While
@@ -925,7 +925,7 @@ Partial Public Class Form1
                     Call BADSTAT()
 
                     'instant feedback (dont wait for hand motion to give sound)
-                    While picHand.Top + hand.getheight < pegbaord(1).pb.Top
+                    While picHand.Top + hand.getheight < pegboardGraphic(1).pb.Top
                         hand.move_down_amount(1, setKillCycles)
                     End While
                     form_hand_close(10)
