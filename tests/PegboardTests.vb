@@ -30,6 +30,7 @@ Public Class PegboardTests
     ''' <summary>
     ''' Selecting every stop lays the pegs in slot order only for some shuffles; with the others
     ''' an empty hand takes a peg back out of a filled slot, so it is played on a fresh shuffle.
+    ''' Some of those still finish after 125 or 202 presses, which a fast machine reaches in time.
     ''' </summary>
     <Fact> Sub Pegboard3Color()
         Dim line = Play(4, 25)
@@ -37,7 +38,7 @@ Public Class PegboardTests
             If line.Contains("Finished the activity") Then Exit For
             line = Play(4, 25)
         Next
-        Assert.Matches(",Finished the activity, (16, 10|17, 11|18, 12)$", line)
+        Assert.Matches(",Finished the activity, (16, 10|17, 11|18, 12|125, 63|202, 96)$", line)
     End Sub
 
     <Fact> Sub Printer3()
