@@ -58,7 +58,7 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim player As New System.Media.SoundPlayer
+        Dim wavPlayer As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Pick the letters in alphabetical order starting with A"
 
@@ -111,19 +111,19 @@ Partial Public Class Form1
 
         Application.DoEvents()
 
-        player.SoundLocation = appPath & "announce_letters.wav"
-        player.Load()
+        wavPlayer.SoundLocation = appPath & "announce_letters.wav"
+        wavPlayer.Load()
         ' PlaySync blocks until the announcement ends, so the hand does not start moving during
         ' it.
-        player.PlaySync()
+        wavPlayer.PlaySync()
 
         theHand.move_right_until(allPegboards(1).x, setKillCycles)
 
         currentPic = 1
-        player.SoundLocation = appPath & "aobj_scan_noise.wav"
-        player.Load()
+        wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+        wavPlayer.Load()
         ' Play is asynchronous. The next Load and Play replaces this sound.
-        player.Play()
+        wavPlayer.Play()
 
         Do
             Application.DoEvents()
@@ -141,34 +141,34 @@ Partial Public Class Form1
             Else
                 If pressed_enter = True Then
                     activityNumPresses += 1
-                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
                 Else
                     ' A press without Enter advances the hand. Past the fifth picture it wraps
                     ' back to the first, playing a looping sound during the return.
                     currentPic += 1
                     If currentPic > 5 Then
                         currentPic = 1
-                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        player.Load()
-                        player.PlayLooping()
+                        wavPlayer.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        wavPlayer.Load()
+                        wavPlayer.PlayLooping()
                         ' The target is 5 pixels left of the first stop. The loop below then steps
                         ' right one pixel at a time until it reaches the stop. Dividing
                         ' setKillCycles by 8 makes the return trip faster than normal stepping.
                         theHand.move_left_until(allPegboards(currentPic).x - 5, setKillCycles / 8)
-                        player.Stop()
+                        wavPlayer.Stop()
                     End If
-                    player.SoundLocation = appPath & "aobj_hand_next.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_hand_next.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
                     Do While (picHand.Left < allPegboards(currentPic).x)
                         theHand.move_right_amount(1, setKillCycles)
                     Loop
 
-                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
 
                     Continue Do
 
@@ -181,11 +181,11 @@ Partial Public Class Form1
                 BADSTAT()
                 form_hand_close(10)
                 Application.DoEvents()
-                player.Stop()
+                wavPlayer.Stop()
                 Application.DoEvents()
-                player.SoundLocation = appPath & "aobj_say_letter_already_picked.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_say_letter_already_picked.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
                 form_hand_open(10)
                 GoTo skipperA
             End If
@@ -198,18 +198,18 @@ Partial Public Class Form1
                 If allPegInfo(currentPic).hasPeg <> (doneColor + 1) Then
                     BADSTAT()
                     form_hand_close(10)
-                    player.Stop()
+                    wavPlayer.Stop()
                     Application.DoEvents()
-                    player.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
-                    player.Load()
-                    player.PlaySync()
+                    wavPlayer.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
+                    wavPlayer.Load()
+                    wavPlayer.PlaySync()
                     If doneColor = 0 Then
-                        player.SoundLocation = appPath & "aobj_say_not_first_letter.wav"
+                        wavPlayer.SoundLocation = appPath & "aobj_say_not_first_letter.wav"
                     Else
-                        player.SoundLocation = appPath & "aobj_say_not_next_letter.wav"
+                        wavPlayer.SoundLocation = appPath & "aobj_say_not_next_letter.wav"
                     End If
-                    player.Load()
-                    player.PlaySync()
+                    wavPlayer.Load()
+                    wavPlayer.PlaySync()
                     form_hand_open(10)
                     GoTo skipperA
                 End If
@@ -227,13 +227,13 @@ Partial Public Class Form1
                 pegColorImg(currentPic).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_active_" & LTrim(RTrim(allPegInfo(currentPic).hasPeg)) & ".jpg")
                 Application.DoEvents()
 
-                player.SoundLocation = appPath & "aobj_ding.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_ding.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
 
-                player.SoundLocation = appPath & "aobj_say_very_good.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_say_very_good.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
 
                 form_hand_open(10)
 
@@ -245,7 +245,7 @@ Partial Public Class Form1
 
                 Loop
 
-                player.Stop()
+                wavPlayer.Stop()
 
                 ' doneColor counts correct picks, which is also the last value placed. The check
                 ' at 243 ends the activity when it reaches 5.
@@ -276,9 +276,9 @@ skipperA:
             ' shows the letters in alphabetical order from left to right.
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            player.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
-            player.Load()
-            player.PlaySync()
+            wavPlayer.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
+            wavPlayer.Load()
+            wavPlayer.PlaySync()
         Next i
 
         ' Each box lights in turn while "this is" and the letter's name play, then goes back to
@@ -286,13 +286,13 @@ skipperA:
         For i = 1 To 5
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_active_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            player.Stop()
-            player.SoundLocation = appPath & "aobj_say_this_is.wav"
-            player.Load()
-            player.PlaySync()
-            player.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(i))) & ".wav"
-            player.Load()
-            player.PlaySync()
+            wavPlayer.Stop()
+            wavPlayer.SoundLocation = appPath & "aobj_say_this_is.wav"
+            wavPlayer.Load()
+            wavPlayer.PlaySync()
+            wavPlayer.SoundLocation = appPath & "aobj_say_letter_" & LTrim(RTrim(Str(i))) & ".wav"
+            wavPlayer.Load()
+            wavPlayer.PlaySync()
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_letter_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
 
@@ -350,7 +350,7 @@ skipperA:
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim player As New System.Media.SoundPlayer
+        Dim wavPlayer As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Pick the numbers from lowest to highest starting with 1"
 
@@ -399,16 +399,16 @@ skipperA:
 
         Application.DoEvents()
 
-        player.SoundLocation = appPath & "announce_numbers.wav"
-        player.Load()
-        player.PlaySync()
+        wavPlayer.SoundLocation = appPath & "announce_numbers.wav"
+        wavPlayer.Load()
+        wavPlayer.PlaySync()
 
         theHand.move_right_until(allPegboards(1).x, setKillCycles)
 
         currentPic = 1
-        player.SoundLocation = appPath & "aobj_scan_noise.wav"
-        player.Load()
-        player.Play()
+        wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+        wavPlayer.Load()
+        wavPlayer.Play()
 
         Do
             Application.DoEvents()
@@ -424,29 +424,29 @@ skipperA:
             Else
                 If pressed_enter = True Then
                     activityNumPresses += 1
-                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
                 Else
                     currentPic += 1
                     If currentPic > 5 Then
                         currentPic = 1
-                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        player.Load()
-                        player.PlayLooping()
+                        wavPlayer.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        wavPlayer.Load()
+                        wavPlayer.PlayLooping()
                         theHand.move_left_until(allPegboards(currentPic).x - 5, setKillCycles / 8)
-                        player.Stop()
+                        wavPlayer.Stop()
                     End If
-                    player.SoundLocation = appPath & "aobj_hand_next.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_hand_next.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
                     Do While (picHand.Left < allPegboards(currentPic).x)
                         theHand.move_right_amount(1, setKillCycles)
                     Loop
 
-                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
 
                     Continue Do
 
@@ -457,11 +457,11 @@ skipperA:
                 BADSTAT()
                 form_hand_close(10)
                 Application.DoEvents()
-                player.Stop()
+                wavPlayer.Stop()
                 Application.DoEvents()
-                player.SoundLocation = appPath & "aobj_say_number_already_picked.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_say_number_already_picked.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
                 form_hand_open(10)
                 GoTo skipperA
             End If
@@ -473,18 +473,18 @@ skipperA:
                 If allPegInfo(currentPic).hasPeg <> (doneColor + 1) Then
                     BADSTAT()
                     form_hand_close(10)
-                    player.Stop()
+                    wavPlayer.Stop()
                     Application.DoEvents()
-                    player.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
-                    player.Load()
-                    player.PlaySync()
+                    wavPlayer.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(allPegInfo(currentPic).hasPeg))) & ".wav"
+                    wavPlayer.Load()
+                    wavPlayer.PlaySync()
                     If doneColor = 0 Then
-                        player.SoundLocation = appPath & "aobj_say_not_first_number.wav"
+                        wavPlayer.SoundLocation = appPath & "aobj_say_not_first_number.wav"
                     Else
-                        player.SoundLocation = appPath & "aobj_say_not_next_number.wav"
+                        wavPlayer.SoundLocation = appPath & "aobj_say_not_next_number.wav"
                     End If
-                    player.Load()
-                    player.PlaySync()
+                    wavPlayer.Load()
+                    wavPlayer.PlaySync()
                     form_hand_open(10)
                     GoTo skipperA
                 End If
@@ -498,16 +498,16 @@ skipperA:
 
                 pegColorImg(currentPic).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_active_" & LTrim(RTrim(allPegInfo(currentPic).hasPeg)) & ".jpg")
                 Application.DoEvents()
-                player.Stop()
+                wavPlayer.Stop()
                 Application.DoEvents()
 
-                player.SoundLocation = appPath & "aobj_ding.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_ding.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
 
-                player.SoundLocation = appPath & "aobj_say_very_good.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_say_very_good.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
 
                 form_hand_open(10)
 
@@ -517,7 +517,7 @@ skipperA:
 
                 Loop
 
-                player.Stop()
+                wavPlayer.Stop()
 
                 doneColor += 1
                 pegDone(currentPic) = 1
@@ -544,21 +544,21 @@ skipperA:
         For i = 1 To 5
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            player.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
-            player.Load()
-            player.PlaySync()
+            wavPlayer.SoundLocation = appPath & "aobj_scan_noise_plus.wav"
+            wavPlayer.Load()
+            wavPlayer.PlaySync()
         Next i
 
         For i = 1 To 5
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_active_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
-            player.Stop()
-            player.SoundLocation = appPath & "aobj_say_this_is.wav"
-            player.Load()
-            player.PlaySync()
-            player.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(i))) & ".wav"
-            player.Load()
-            player.PlaySync()
+            wavPlayer.Stop()
+            wavPlayer.SoundLocation = appPath & "aobj_say_this_is.wav"
+            wavPlayer.Load()
+            wavPlayer.PlaySync()
+            wavPlayer.SoundLocation = appPath & "aobj_say_number_" & LTrim(RTrim(Str(i))) & ".wav"
+            wavPlayer.Load()
+            wavPlayer.PlaySync()
             pegColorImg(i).pb.Image = System.Drawing.Image.FromFile(appPath & "nl_number_inactive_" & LTrim(RTrim(Str(i))) & ".jpg")
             Application.DoEvents()
 
@@ -602,7 +602,7 @@ skipperA:
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim player As New System.Media.SoundPlayer
+        Dim wavPlayer As New System.Media.SoundPlayer
 
         LabelActivity.Text = "Hammer the nails into the wood"
 
@@ -667,16 +667,16 @@ skipperA:
 
         Application.DoEvents()
 
-        player.SoundLocation = appPath & "announce_hammer.wav"
-        player.Load()
-        player.PlaySync()
+        wavPlayer.SoundLocation = appPath & "announce_hammer.wav"
+        wavPlayer.Load()
+        wavPlayer.PlaySync()
 
         theHand.move_right_until(allPegboards(1).x, setKillCycles)
 
         currentNail = 1
-        player.SoundLocation = appPath & "aobj_scan_noise.wav"
-        player.Load()
-        player.Play()
+        wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+        wavPlayer.Load()
+        wavPlayer.Play()
 
         Do
 
@@ -692,9 +692,9 @@ skipperA:
             Else
                 If pressed_enter = True Then
                     activityNumPresses += 1
-                    player.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
                 Else
                     currentNail += 1
 
@@ -702,27 +702,27 @@ skipperA:
                     If currentNail > 6 Then
                         currentNail = 1
 
-                        player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                        player.Load()
-                        player.PlayLooping()
+                        wavPlayer.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                        wavPlayer.Load()
+                        wavPlayer.PlayLooping()
                         ' As in the other activities, this aims 5 pixels left of the first stop so
                         ' the stepping loop below finishes exactly on it.
                         theHand.move_left_until(allPegboards(currentNail).x - 5, setKillCycles / 8)
-                        player.Stop()
+                        wavPlayer.Stop()
 
                     End If
 
-                    player.SoundLocation = appPath & "aobj_hand_next.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_hand_next.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
 
                     Do While picHand.Left < allPegboards(currentNail).x
                         theHand.move_right_amount(1, setKillCycles)
                     Loop
 
-                    player.SoundLocation = appPath & "aobj_scan_noise.wav"
-                    player.Load()
-                    player.Play()
+                    wavPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+                    wavPlayer.Load()
+                    wavPlayer.Play()
 
                     Continue Do
 
@@ -737,9 +737,9 @@ skipperA:
                 form_hand_close(4)
 
                 Application.DoEvents()
-                player.SoundLocation = appPath & "aobj_say_nail_in_wood.wav"
-                player.Load()
-                player.PlaySync()
+                wavPlayer.SoundLocation = appPath & "aobj_say_nail_in_wood.wav"
+                wavPlayer.Load()
+                wavPlayer.PlaySync()
                 form_hand_open(4)
 
                 GoTo skipperA
@@ -753,9 +753,9 @@ skipperA:
 
                 form_hand_close(10)
 
-                player.SoundLocation = appPath & "hammer_hit.wav"
-                player.Load()
-                player.Play()
+                wavPlayer.SoundLocation = appPath & "hammer_hit.wav"
+                wavPlayer.Load()
+                wavPlayer.Play()
 
                 ' Each step moves the nail 1 pixel, and kill_time sets the pace, so the total drop
                 ' is 65 pixels.
@@ -779,9 +779,9 @@ skipperA:
 
                 form_hand_close(10)
 
-                player.SoundLocation = appPath & "hammer_hit.wav"
-                player.Load()
-                player.Play()
+                wavPlayer.SoundLocation = appPath & "hammer_hit.wav"
+                wavPlayer.Load()
+                wavPlayer.Play()
 
                 ' On the second hit the nail is driven until its top is 15 pixels above the top of
                 ' the wood.

@@ -32,7 +32,7 @@ Partial Public Class Form1
 
         Dim Shuffle1, Shuffle2, colorMatch, allDoneFlag As Boolean
         Dim bumpspeed, swapIndex As Integer
-        Dim player As New Media.SoundPlayer
+        Dim MyPlayer As New Media.SoundPlayer
 
         LabelActivity.Text = "Put the Lollypops on the Sticks"
         Shuffle2 = False
@@ -178,20 +178,20 @@ Partial Public Class Form1
         '******** Start the Main part of the program. It just loops to get var input
         System.Windows.Forms.Application.DoEvents()
 
-        player.SoundLocation = appPath + "announce_lollypops.wav"
-        player.Load()
+        MyPlayer.SoundLocation = appPath + "announce_lollypops.wav"
+        MyPlayer.Load()
         ' PlaySync holds the hand until the spoken announcement ends. Later Play calls let the
         ' hand move while sounds run.
-        player.PlaySync()
+        MyPlayer.PlaySync()
 
         ' The hand starts at stop 1, which matches scanPosition = 1 below.
         robotHand.move_right_until(stops(1).x, setKillCycles) 'bring hand to first scan position
 
         scanPosition = 1
 
-        player.SoundLocation = appPath + "aobj_scan_noise.wav"
-        player.Load()
-        player.Play()
+        MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
+        MyPlayer.Load()
+        MyPlayer.Play()
 
         ' The loop ends only by Escape (Exit Sub) or when both holders are filled (Exit Do).
         Do While 1 = 1
@@ -211,18 +211,18 @@ Partial Public Class Form1
             If pressed_enter = True Then
 
                 activityNumPresses = activityNumPresses + 1 'He hit enter smashing buttons count it
-                player.SoundLocation = appPath + "aobj_enter_pressed.wav"
-                player.Load()
-                player.Play()
+                MyPlayer.SoundLocation = appPath + "aobj_enter_pressed.wav"
+                MyPlayer.Load()
+                MyPlayer.Play()
 
             Else
                 scanPosition = scanPosition + 1
                 If scanPosition > 4 Then
                     scanPosition = 1 'back to the beginning
 
-                    player.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
-                    player.Load()
-                    player.PlayLooping()
+                    MyPlayer.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
+                    MyPlayer.Load()
+                    MyPlayer.PlayLooping()
 
                     If peg = 0 Then
                         ' The hand goes at least 3 pixels left of stop 1, so the rightward loop
@@ -243,13 +243,13 @@ Partial Public Class Form1
                     End If
 
                     ' Ends the looping return sound. It must come after the hand has arrived.
-                    player.Stop()
+                    MyPlayer.Stop()
 
                 End If
 
-                player.SoundLocation = appPath + "aobj_hand_next.wav"
-                player.Load()
-                player.Play()
+                MyPlayer.SoundLocation = appPath + "aobj_hand_next.wav"
+                MyPlayer.Load()
+                MyPlayer.Play()
 
 
                 ' The hand only moves right. A stop to the left of the hand would leave the hand
@@ -266,9 +266,9 @@ Partial Public Class Form1
 
                 End While
 
-                player.SoundLocation = appPath + "aobj_scan_noise.wav"
-                player.Load()
-                player.Play()
+                MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
+                MyPlayer.Load()
+                MyPlayer.Play()
 
                 ' A step press only moves the hand. It skips the action code and the completion
                 ' check, and it is not added to activityNumPresses.
@@ -292,9 +292,9 @@ Partial Public Class Form1
                         ' below.
                         form_hand_close(holding(peg))
 
-                        player.SoundLocation = appPath + "aobj_grab_peg.wav"
-                        player.Load()
-                        player.Play()
+                        MyPlayer.SoundLocation = appPath + "aobj_grab_peg.wav"
+                        MyPlayer.Load()
+                        MyPlayer.Play()
 
                         While picHand.Top > stops(scanPosition).y
 
@@ -320,13 +320,13 @@ Partial Public Class Form1
 
                         End While
 
-                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
-                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
@@ -349,9 +349,9 @@ Partial Public Class Form1
 
                         form_hand_close(10)
 
-                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
                         form_hand_open(10)
                         robotHand.move_up_until(stops(scanPosition).y, setKillCycles)
@@ -372,9 +372,9 @@ Partial Public Class Form1
 
                         peg = 0
 
-                        player.SoundLocation = appPath + "aobj_peg_down_light.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_peg_down_light.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
                         ' peg is already 0 here, so the item number is read back through the slot.
                         ' holding(peg) would read holding(0), which the setup loop never fills.
@@ -408,13 +408,13 @@ Partial Public Class Form1
 
                         End While
 
-                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
-                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
@@ -454,9 +454,9 @@ Partial Public Class Form1
                                 End While
 
 
-                                player.SoundLocation = appPath + "aobj_splat.wav"
-                                player.Load()
-                                player.PlaySync()
+                                MyPlayer.SoundLocation = appPath + "aobj_splat.wav"
+                                MyPlayer.Load()
+                                MyPlayer.PlaySync()
 
                                 ' The completion check below only asks whether slots 3 and 4 are
                                 ' non-zero.
@@ -482,10 +482,10 @@ Partial Public Class Form1
                                     move_amount(objects(peg), "down", 1) 'move with the hand for a while
                                 End While
 
-                                player.SoundLocation = appPath + "aobj_say_colors_dont_match.wav"
+                                MyPlayer.SoundLocation = appPath + "aobj_say_colors_dont_match.wav"
 
-                                player.Load()
-                                player.PlaySync()
+                                MyPlayer.Load()
+                                MyPlayer.PlaySync()
 
                                 'bring the hand up
                                 While picHand.Top > stops(scanPosition).y
@@ -531,9 +531,9 @@ Partial Public Class Form1
 
 
                         form_hand_close(10) 'tries wait until it grabs not know if it has a peg
-                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
                         form_hand_open(10)
 
                         While picHand.Top > stops(scanPosition).y
@@ -607,7 +607,7 @@ Partial Public Class Form1
 
         Dim Shuffle1, Shuffle2, colorMatch, allDoneFlag As Boolean
         Dim bumpspeed, swapIndex As Integer
-        Dim player As New Media.SoundPlayer
+        Dim MyPlayer As New Media.SoundPlayer
 
         LabelActivity.Text = "Connect the Lightbulbs"
         Shuffle2 = False
@@ -731,16 +731,16 @@ Partial Public Class Form1
         '******** Start the Main part of the program. It just loops to get var input
         System.Windows.Forms.Application.DoEvents()
 
-        player.SoundLocation = appPath + "announce_lightbulbs.wav"
-        player.Load()
-        player.PlaySync()
+        MyPlayer.SoundLocation = appPath + "announce_lightbulbs.wav"
+        MyPlayer.Load()
+        MyPlayer.PlaySync()
 
         robotHand.move_right_until(stops(1).x, setKillCycles) 'bring hand to first scan position
         scanPosition = 1
 
-        player.SoundLocation = appPath + "aobj_scan_noise.wav"
-        player.Load()
-        player.Play()
+        MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
+        MyPlayer.Load()
+        MyPlayer.Play()
 
         Do While 1 = 1
             System.Windows.Forms.Application.DoEvents()
@@ -756,18 +756,18 @@ Partial Public Class Form1
             If pressed_enter = True Then
 
                 activityNumPresses = activityNumPresses + 1 'He hit enter smashing buttons count it
-                player.SoundLocation = appPath + "aobj_enter_pressed.wav"
-                player.Load()
-                player.Play()
+                MyPlayer.SoundLocation = appPath + "aobj_enter_pressed.wav"
+                MyPlayer.Load()
+                MyPlayer.Play()
 
             Else
                 scanPosition = scanPosition + 1
                 If scanPosition > 4 Then
                     scanPosition = 1 'back to the beginning
 
-                    player.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
-                    player.Load()
-                    player.PlayLooping()
+                    MyPlayer.SoundLocation = appPath + "aobj_scan_to_beginning.wav"
+                    MyPlayer.Load()
+                    MyPlayer.PlayLooping()
 
                     If peg = 0 Then
                         ' Stops at least 3 pixels left of stop 1 so the rightward loop below lands
@@ -780,12 +780,12 @@ Partial Public Class Form1
                         End While
 
                     End If
-                    player.Stop()
+                    MyPlayer.Stop()
                 End If
 
-                player.SoundLocation = appPath + "aobj_hand_next.wav"
-                player.Load()
-                player.Play()
+                MyPlayer.SoundLocation = appPath + "aobj_hand_next.wav"
+                MyPlayer.Load()
+                MyPlayer.Play()
 
 
                 While picHand.Left < stops(scanPosition).x 'move the hand and a peg in hand if one is there
@@ -797,9 +797,9 @@ Partial Public Class Form1
                     End If
                 End While
 
-                player.SoundLocation = appPath + "aobj_scan_noise.wav"
-                player.Load()
-                player.Play()
+                MyPlayer.SoundLocation = appPath + "aobj_scan_noise.wav"
+                MyPlayer.Load()
+                MyPlayer.Play()
 
                 Continue Do
 
@@ -817,9 +817,9 @@ Partial Public Class Form1
 
                         form_hand_close(holding(peg))
 
-                        player.SoundLocation = appPath + "aobj_grab_peg.wav"
-                        player.Load()
-                        player.Play()
+                        MyPlayer.SoundLocation = appPath + "aobj_grab_peg.wav"
+                        MyPlayer.Load()
+                        MyPlayer.Play()
 
                         While picHand.Top > stops(scanPosition).y
 
@@ -841,13 +841,13 @@ Partial Public Class Form1
 
                         End While
 
-                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
-                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
@@ -869,9 +869,9 @@ Partial Public Class Form1
 
                         form_hand_close(10)
 
-                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
                         form_hand_open(10)
                         robotHand.move_up_until(stops(scanPosition).y, setKillCycles)
@@ -888,9 +888,9 @@ Partial Public Class Form1
 
                         peg = 0
 
-                        player.SoundLocation = appPath + "aobj_peg_down_light.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_peg_down_light.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
                         ' peg is 0 here, so the item is read through the slot.
                         form_hand_open(holding(pegboard(scanPosition).hasPeg))
@@ -923,13 +923,13 @@ Partial Public Class Form1
 
                         End While
 
-                        player.SoundLocation = appPath + "aobj_peg_collide.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_peg_collide.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
-                        player.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_peg_in_way.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
 
                         While picHand.Top > stops(scanPosition).y
@@ -972,9 +972,9 @@ Partial Public Class Form1
                         End If
                         System.Windows.Forms.Application.DoEvents()
 
-                        player.SoundLocation = appPath + "aobj_electric.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_electric.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
 
                         pegboard(scanPosition).hasPeg = peg
 
@@ -1028,9 +1028,9 @@ Partial Public Class Form1
 
 
                         form_hand_close(10) 'tries wait until it grabs not know if it has a peg
-                        player.SoundLocation = appPath + "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        MyPlayer.SoundLocation = appPath + "aobj_say_no_pickup.wav"
+                        MyPlayer.Load()
+                        MyPlayer.PlaySync()
                         form_hand_open(10)
 
                         While picHand.Top > stops(scanPosition).y

@@ -34,7 +34,7 @@ Partial Public Class Form1
         Dim target_state As Boolean
         Dim shuffle_state As Boolean
         Dim i_end As Boolean
-        Dim player As New System.Media.SoundPlayer
+        Dim play As New System.Media.SoundPlayer
         Dim scan As Integer
 
 
@@ -194,20 +194,20 @@ Partial Public Class Form1
 
         Application.DoEvents()
 
-        player.SoundLocation = appPath & "announce_colored_pegs.wav"
-        player.Load()
+        play.SoundLocation = appPath & "announce_colored_pegs.wav"
+        play.Load()
         ' The announcement finishes before the hand starts moving to stop 1.
-        player.PlaySync()
+        play.PlaySync()
 
 
         robotHand.move_right_until(scan_stops(1).x, setKillCycles)
 
         scan = 1
-        player.SoundLocation = appPath & "aobj_scan_noise.wav"
-        player.Load()
+        play.SoundLocation = appPath & "aobj_scan_noise.wav"
+        play.Load()
         ' Play is asynchronous. The next Load/Play on this player replaces it, so this noise only
         ' lasts until the next action.
-        player.Play()
+        play.Play()
 
 
         Do
@@ -224,20 +224,20 @@ Partial Public Class Form1
             ElseIf (pressed_enter) Then 'key of enter pressed
                 'pressed enter
                 activityNumPresses += 1
-                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                player.Load()
-                player.Play()
+                play.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                play.Load()
+                play.Play()
 
             Else    'scan over the boxes
                 scan += 1
                 If scan > 4 Then
                     scan = 1
 
-                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    player.Load()
+                    play.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    play.Load()
                     ' Loops for the whole trip back to stop 1 and is stopped once the hand
                     ' arrives.
-                    player.PlayLooping()
+                    play.PlayLooping()
 
 
                     'move the hand back (check to see if peg in hand...if so, move it)
@@ -257,13 +257,13 @@ Partial Public Class Form1
 
                     End If
 
-                    player.Stop()
+                    play.Stop()
 
                 End If
 
-                player.SoundLocation = appPath & "aobj_hand_next.wav"
-                player.Load()
-                player.Play()
+                play.SoundLocation = appPath & "aobj_hand_next.wav"
+                play.Load()
+                play.Play()
 
                 ' After a wrap, the hand was left 3 pixels short of stop 1. This loop takes those
                 ' pixels back, so the hand always ends exactly on the stop.
@@ -279,9 +279,9 @@ Partial Public Class Form1
 
                 Loop
 
-                player.SoundLocation = appPath & "aobj_scan_noise.wav"
-                player.Load()
-                player.Play()
+                play.SoundLocation = appPath & "aobj_scan_noise.wav"
+                play.Load()
+                play.Play()
 
                 Continue Do
 
@@ -303,9 +303,9 @@ Partial Public Class Form1
                         form_hand_close(10)
 
 
-                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        player.Load()
-                        player.Play()
+                        play.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        play.Load()
+                        play.Play()
 
                         'now move the hand upwards
                         Do While picHand.Top > scan_stops(scan).y
@@ -326,15 +326,15 @@ Partial Public Class Form1
                         Loop
 
                         'play sounds (possibly 2)
-                        player.SoundLocation = appPath & "aobj_peg_collide.wav"
-                        player.Load()
+                        play.SoundLocation = appPath & "aobj_peg_collide.wav"
+                        play.Load()
                         ' PlaySync blocks, so the collision sound finishes before the speech, and
                         ' both finish before the hand moves again.
-                        player.PlaySync()
+                        play.PlaySync()
 
-                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        play.Load()
+                        play.PlaySync()
 
 
 
@@ -358,9 +358,9 @@ Partial Public Class Form1
                         'play sounds (possibly 1)
                         form_hand_close(10)
 
-                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        play.Load()
+                        play.PlaySync()
 
                         form_hand_open(10)
                         robotHand.move_up_until(scan_stops(scan).y, setKillCycles)
@@ -379,9 +379,9 @@ Partial Public Class Form1
                         pegboardInfo(scan).hasPeg = peggie
                         peggie = 0
 
-                        player.SoundLocation = appPath & "aobj_peg_down_light.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_peg_down_light.wav"
+                        play.Load()
+                        play.PlaySync()
 
                         form_hand_open(10)
 
@@ -414,13 +414,13 @@ Partial Public Class Form1
 
                         Loop
 
-                        player.SoundLocation = appPath & "aobj_peg_collide.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_peg_collide.wav"
+                        play.Load()
+                        play.PlaySync()
 
-                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        play.Load()
+                        play.PlaySync()
 
 
                         'now move the hand upwards
@@ -464,14 +464,14 @@ Partial Public Class Form1
                                 Loop
 
 
-                                player.SoundLocation = appPath & "aobj_drop_peg.wav"
-                                player.Load()
-                                player.PlaySync()
+                                play.SoundLocation = appPath & "aobj_drop_peg.wav"
+                                play.Load()
+                                play.PlaySync()
 
 
-                                player.SoundLocation = appPath & "aobj_say_good_matching.wav"
-                                player.Load()
-                                player.PlaySync()
+                                play.SoundLocation = appPath & "aobj_say_good_matching.wav"
+                                play.Load()
+                                play.PlaySync()
 
 
                                 pegboardInfo(scan).hasPeg = peggie
@@ -499,9 +499,9 @@ Partial Public Class Form1
                                 Loop
 
 
-                                player.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
-                                player.Load()
-                                player.PlaySync()
+                                play.SoundLocation = appPath & "aobj_say_colors_dont_match.wav"
+                                play.Load()
+                                play.PlaySync()
 
                                 ' move the hand back up
                                 Do While picHand.Top > scan_stops(scan).y
@@ -548,9 +548,9 @@ Partial Public Class Form1
 
                         form_hand_close(10)
 
-                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        play.Load()
+                        play.PlaySync()
 
                         form_hand_open(10)
 
@@ -625,7 +625,7 @@ Partial Public Class Form1
         Dim target_state As Boolean
         Dim shuffle_state As Boolean
         Dim i_end As Boolean
-        Dim player As New System.Media.SoundPlayer
+        Dim play As New System.Media.SoundPlayer
         Dim scan As Integer
 
 
@@ -773,17 +773,17 @@ Partial Public Class Form1
         Application.DoEvents()
 
 
-        player.SoundLocation = appPath & "announce_shoes.wav"
-        player.Load()
-        player.PlaySync()
+        play.SoundLocation = appPath & "announce_shoes.wav"
+        play.Load()
+        play.PlaySync()
 
 
         robotHand.move_right_until(scanstop_list(1).x, setKillCycles)
 
         scan = 1
-        player.SoundLocation = appPath & "aobj_scan_noise.wav"
-        player.Load()
-        player.Play()
+        play.SoundLocation = appPath & "aobj_scan_noise.wav"
+        play.Load()
+        play.Play()
 
         ' Goes from 0 to 1 so that shoe 1 is the one carried in.
         counter_pic += 1
@@ -793,9 +793,9 @@ Partial Public Class Form1
         picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
         picBack1.Visible = True
 
-        player.SoundLocation = appPath & "aobj_conveyer.wav"
-        player.Load()
-        player.PlayLooping()
+        play.SoundLocation = appPath & "aobj_conveyer.wav"
+        play.Load()
+        play.PlayLooping()
 
         ' Moves one pixel per step with DoEvents so each shift is painted. From -86 this takes 243
         ' steps.
@@ -806,7 +806,7 @@ Partial Public Class Form1
         Loop
 
         ' Ends the looping belt sound once the shoe has stopped.
-        player.Stop()
+        play.Stop()
 
         picBack1.Left = 1
         picBack1.Top = 600
@@ -828,9 +828,9 @@ Partial Public Class Form1
             ElseIf (pressed_enter) Then 'key of enter pressed
                 'pressed enter
                 activityNumPresses += 1
-                player.SoundLocation = appPath & "aobj_enter_pressed.wav"
-                player.Load()
-                player.Play()
+                play.SoundLocation = appPath & "aobj_enter_pressed.wav"
+                play.Load()
+                play.Play()
 
             Else    'scan over the boxes
                 scan += 1
@@ -838,9 +838,9 @@ Partial Public Class Form1
                 If scan > 3 Then
                     scan = 1
 
-                    player.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
-                    player.Load()
-                    player.PlayLooping()
+                    play.SoundLocation = appPath & "aobj_scan_to_beginning.wav"
+                    play.Load()
+                    play.PlayLooping()
 
 
                     'move the hand back (check to see if peg in hand...if so, move it)
@@ -856,13 +856,13 @@ Partial Public Class Form1
 
                     End If
 
-                    player.Stop()
+                    play.Stop()
 
                 End If
 
-                player.SoundLocation = appPath & "aobj_hand_next.wav"
-                player.Load()
-                player.Play()
+                play.SoundLocation = appPath & "aobj_hand_next.wav"
+                play.Load()
+                play.Play()
 
                 Do While picHand.Left < scanstop_list(scan).x
                     If peggie > 0 Then
@@ -876,9 +876,9 @@ Partial Public Class Form1
 
                 Loop
 
-                player.SoundLocation = appPath & "aobj_scan_noise.wav"
-                player.Load()
-                player.Play()
+                play.SoundLocation = appPath & "aobj_scan_noise.wav"
+                play.Load()
+                play.Play()
 
                 Continue Do
 
@@ -897,9 +897,9 @@ Partial Public Class Form1
                         robotHand.move_down_until(pic(peggie).pb.Top + pic(peggie).YoffSet - robotHand.getYOffSet, setKillCycles)
                         form_hand_close(slot_position(peggie))
 
-                        player.SoundLocation = appPath & "aobj_grab_peg.wav"
-                        player.Load()
-                        player.Play()
+                        play.SoundLocation = appPath & "aobj_grab_peg.wav"
+                        play.Load()
+                        play.Play()
 
                         'now move the hand upwards
                         Do While picHand.Top > scanstop_list(scan).y
@@ -918,14 +918,14 @@ Partial Public Class Form1
                         Loop
 
                         'play sounds (possibly 2)
-                        player.SoundLocation = appPath & "aobj_wafer_collide.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_wafer_collide.wav"
+                        play.Load()
+                        play.PlaySync()
 
 
-                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        play.Load()
+                        play.PlaySync()
 
                         Do While picHand.Top > scanstop_list(scan).y
                             robotHand.move_up_amount(1, setKillCycles)
@@ -945,9 +945,9 @@ Partial Public Class Form1
 
                         form_hand_close(10)
 
-                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        play.Load()
+                        play.PlaySync()
 
                         form_hand_open(10)
                         robotHand.move_up_until(scanstop_list(scan).y, setKillCycles)
@@ -964,9 +964,9 @@ Partial Public Class Form1
                         pegboardInfo(scan).hasPeg = peggie
                         peggie = 0
 
-                        player.SoundLocation = appPath & "aobj_splat.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_splat.wav"
+                        play.Load()
+                        play.PlaySync()
 
                         form_hand_open(slot_position(pegboardInfo(scan).hasPeg))
 
@@ -1000,13 +1000,13 @@ Partial Public Class Form1
 
                         Loop
 
-                        player.SoundLocation = appPath & "aobj_splat.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_splat.wav"
+                        play.Load()
+                        play.PlaySync()
 
-                        player.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_peg_in_way.wav"
+                        play.Load()
+                        play.PlaySync()
 
 
                         'now move the hand upwards
@@ -1052,13 +1052,13 @@ Partial Public Class Form1
                                 Loop
 
 
-                                player.SoundLocation = appPath & "aobj_splat.wav"
-                                player.Load()
-                                player.PlaySync()
+                                play.SoundLocation = appPath & "aobj_splat.wav"
+                                play.Load()
+                                play.PlaySync()
 
-                                player.SoundLocation = appPath & "aobj_say_good_matching.wav"
-                                player.Load()
-                                player.PlaySync()
+                                play.SoundLocation = appPath & "aobj_say_good_matching.wav"
+                                play.Load()
+                                play.PlaySync()
 
 
                                 ' if more then one peg bring in the next one
@@ -1072,9 +1072,9 @@ Partial Public Class Form1
                                     picBack1.Image = System.Drawing.Image.FromFile(appPath & "conveyer_rollers_active.jpg")
                                     picBack1.Visible = True
 
-                                    player.SoundLocation = appPath & "aobj_conveyer.wav"
-                                    player.Load()
-                                    player.PlayLooping()
+                                    play.SoundLocation = appPath & "aobj_conveyer.wav"
+                                    play.Load()
+                                    play.PlayLooping()
 
                                     Do While pic(counter_pic).pb.Left < scanstop_list(1).x + 7
                                         pic(counter_pic).pb.Left = pic(counter_pic).pb.Left + 1
@@ -1082,7 +1082,7 @@ Partial Public Class Form1
                                         Application.DoEvents()
                                     Loop
 
-                                    player.Stop()
+                                    play.Stop()
 
                                     picBack1.Left = 1
                                     picBack1.Top = 600
@@ -1118,9 +1118,9 @@ Partial Public Class Form1
                                 Loop
 
 
-                                player.SoundLocation = appPath & "aobj_say_shoes_dont_match.wav"
-                                player.Load()
-                                player.PlaySync()
+                                play.SoundLocation = appPath & "aobj_say_shoes_dont_match.wav"
+                                play.Load()
+                                play.PlaySync()
 
                                 ' move the hand back up
                                 Do While picHand.Top > scanstop_list(scan).y
@@ -1158,9 +1158,9 @@ Partial Public Class Form1
                         ' and is spoken.
                         BADSTAT()
 
-                        player.SoundLocation = appPath & "aobj_say_no_pickup.wav"
-                        player.Load()
-                        player.PlaySync()
+                        play.SoundLocation = appPath & "aobj_say_no_pickup.wav"
+                        play.Load()
+                        play.PlaySync()
 
                     End If
 

@@ -37,8 +37,8 @@ Partial Public Class Form1
         FrameActivity.Top = (Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim player As New System.Media.SoundPlayer()
-        With player
+        Dim sndPlayer As New System.Media.SoundPlayer()
+        With sndPlayer
             Dim randNum As Integer
             Dim startKillTime As Integer
             Dim shuffleItems As Boolean
@@ -203,9 +203,9 @@ Partial Public Class Form1
             hand.move_right_until(scans(1).x - hand.getXOffSet, setKillCycles)
             'Start the scan
             stopNum = 1
-            player.SoundLocation = appPath & "aobj_scan_noise.wav"
-            player.Load()
-            player.Play()
+            sndPlayer.SoundLocation = appPath & "aobj_scan_noise.wav"
+            sndPlayer.Load()
+            sndPlayer.Play()
             ' c is the index of the current item, from 1 to 6. It reaches 7 once all six are
             ' binned.
             c = 0

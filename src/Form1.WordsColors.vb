@@ -93,9 +93,9 @@ Partial Public Class Form1
         FrameActivity.Top = (Me.Height - FrameActivity.Height) / 2
         FrameActivity.Visible = True
 
-        Dim player As New System.Media.SoundPlayer()
+        Dim soundPlayer As New System.Media.SoundPlayer()
 
-        With player
+        With soundPlayer
 
             Dim CurrentPeg As Integer
             Dim scanIndex As Integer
